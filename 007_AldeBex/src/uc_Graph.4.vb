@@ -1,0 +1,450 @@
+Imports Microsoft.VisualBasic
+Imports Proficy.Historian.ClientAccess.API
+Imports System.Data.OleDb
+Imports AldeBex_Class.modFunction
+Imports AldeBex_Class.modSQLite
+
+Partial Public Class uc_Graph
+    Inherits System.Windows.Forms.UserControl
+
+
+#Region "Display Graph Tags"
+
+    Private Sub DisplayGraphTags()
+        Try
+            ' The LEFT OUTER JOIN keeps series whose TagConfigId has no tag configuration, so
+            ' ValueName can be NULL. The grid click reads GraphTagId, TagConfigId, Series_Title,
+            ' Series_Color and Series_Axsis from this result.
+            strQuery = "SELECT GraphTagId,GC.TagConfigId,TagName AS ValueName, Series_Title,Series_Color,Series_Axsis  " _
+                & " FROM Reports_Tables_Cells_Controls_Tags_Graph GC LEFT OUTER JOIN Tag_Configuration TC ON GC.TagConfigId=TC.TagConfigId" _
+                & " WHERE GC.ControlTagId=" & lngControlTagId
+            dtGraphTags = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
+            ' On Nothing the grid keeps its previous data source.
+            If dtGraphTags Is Nothing Then
+                Exit Sub
+            Else
+                grdGraphReportsTags.DataSource = dtGraphTags
+                ' Loads the current grid row into the series editor so it matches the freshly
+                ' bound list; EventArgs is not used there.
+                grdGraphReportsTags_Click(grdGraphReportsTags, Nothing)
+                If dtGraphTags IsNot Nothing Then dtGraphTags.Dispose()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "DISPLAY TAG RECORDS")
+        Finally
+
+        End Try
+    End Sub
+
+#End Region
+
+#Region "Control Graph Detail"
+
+    'CHECK IF INPUT IS NUMERIC ONLY
+    Private Sub txtSafety_Limit_KeyPress(sender As Object,
+    ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtUpperSafety_Limit.KeyPress,
+    txtLowerSafety_Limit.KeyPress, txtAxis_Y_P_Upper_Limt.KeyPress, txtAxis_Y_P_Lower_Limt.KeyPress, txtAxis_Y_S_Upper_Limt.KeyPress,
+    txtAxis_Y_S_Lower_Limt.KeyPress
+        ' Enter (13), Backspace (8), digits and "-" pass; every other key is swallowed. A "-" can
+        ' land anywhere, so text like "5-" gets through and later makes CDbl in ValidateMe throw.
+        If Asc(e.KeyChar) <> 13 AndAlso Asc(e.KeyChar) <> 8 AndAlso Not IsNumeric(e.KeyChar) AndAlso e.KeyChar <> "-" Then
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub cmbTag_Validated(sender As Object, e As EventArgs) Handles cmbTag.Validated
+        ' Falls back to the first item, so the tag list must hold at least one item or this
+        ' throws.
+        If cmbTag.SelectedIndex = -1 Then
+            cmbTag.SelectedIndex = 0
+        End If
+    End Sub
+
+    Private Sub GetControlGraphDetail()
+        Try
+            'Get record by control (based on control tag id)
+            strQuery = "SELECT ControlTagId,TagConfigId,ControlFormat,GraphType,GraphTitle,Display_Legends,Axis_X_Title,Upper_Safety_Limit_Title,Upper_Safety_Limit," _
+            & vbCrLf & "            Lower_Safety_Limit_Title,Lower_Safety_Limit,Axis_Y_P_Title,Axis_Y_P_Limit_Display," _
+            & vbCrLf & "            Axis_Y_P_Upper_Limt,Axis_Y_P_Lower_Limt,Axis_Y_S_Title,Axis_Y_S_Limit_Display,Axis_Y_S_Upper_Limt,Axis_Y_S_Lower_Limt,LegendFont,Legend_Display_Position,LegendTextColor," _
+            & vbCrLf & "            Axis_X_Label_Angle,Axis_X_MajorGrid_Interval,Axis_X_MinorGrid_Interval,Axis_X_Label_Font,Axis_Y_P_Label_Font,Axis_Y_S_Label_Font," _
+            & vbCrLf & "            Axis_X_Title_Font,Axis_Y_P_Title_Font,Axis_Y_S_Title_Font,Legend_Alignment,Ledgend_Border_Color,Legend_Border_Width," _
+            & vbCrLf & "            Axis_Y_P2_Title,Axis_Y_P3_Title,Axis_Y_P4_Title,Axis_Y_P5_Title,Axis_Y_P2_Upper_Limt,Axis_Y_P2_Lower_Limt,Axis_Y_P3_Upper_Limt,Axis_Y_P3_Lower_Limt," _
+            & vbCrLf & "            Axis_Y_P4_Upper_Limt,Axis_Y_P4_Lower_Limt,Axis_Y_P5_Upper_Limt,Axis_Y_P5_Lower_Limt," _
+            & vbCrLf & "            Axis_Y_S2_Title,Axis_Y_S3_Title,Axis_Y_S4_Title,Axis_Y_S5_Title,Axis_Y_S2_Upper_Limt,Axis_Y_S2_Lower_Limt,Axis_Y_S3_Upper_Limt,Axis_Y_S3_Lower_Limt," _
+            & vbCrLf & "            Axis_Y_S4_Upper_Limt,Axis_Y_S4_Lower_Limt,Axis_Y_S5_Upper_Limt,Axis_Y_S5_Lower_Limt" _
+            & vbCrLf & "            FROM Reports_Tables_Cells_Controls_Tags WHERE ControlId=" & lngControlId
+            ' Unit index 0 counts as "no unit", which matches rows whose UnitId is NULL, empty or
+            ' 0.
+            If pnlUnit.Visible = True And cmbUnit.SelectedIndex > 0 Then
+                'pasok lang to pag may unit id
+                strQuery = strQuery & " AND UnitId=" & cmbUnit.SelectedValue
+            Else
+                'pag walang unit id or ung unitid value ay zero
+                strQuery = strQuery & " AND (UnitId IS NULL OR UnitId='' or UnitId=0)"
+            End If
+            'pasok lang to pag may product id
+            If pnlProduct.Visible = True And cmbProduct.SelectedIndex > 0 Then
+                strQuery = strQuery & " AND ProductId=" & cmbProduct.SelectedValue
+            Else
+                ' Without a product, only rows with ProductId 0 match; a NULL ProductId is not
+                ' equal to 0 in SQL, so such rows are not found.
+                strQuery = strQuery & " AND ProductId=0"
+            End If
+
+            MyDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
+            ' Only the first matching row is read if several rows share this control, unit and
+            ' product.
+            If MyDataTable.Rows.Count > 0 Then
+                lngControlTagId = CLng(MyDataTable.Rows(0).Item("ControlTagId").ToString)
+                cmbGraphType.SelectedValue = MyDataTable.Rows(0).Item("GraphType").ToString
+                ' The handler is called directly because setting SelectedValue to the value it
+                ' already has raises no SelectedIndexChanged, and the dependent controls must
+                ' still be set up.
+                cmbGraphType_SelectedIndexChanged(cmbGraphType, Nothing)
+                txtControlFormat.Text = MyDataTable.Rows(0).Item("ControlFormat").ToString
+                txtGraphTitle.Text = MyDataTable.Rows(0).Item("GraphTitle").ToString
+                ' When Display_Legends is NULL, neither branch runs and the legend fields keep
+                ' whatever the previous record left in them.
+                If Not IsDBNull(MyDataTable.Rows(0).Item("Display_Legends")) Then
+                    If CBool(MyDataTable.Rows(0).Item("Display_Legends")) = True Then
+                        optDisplay_Legends_Yes.Checked = True
+                        txtLegend_Font.Text = MyDataTable.Rows(0).Item("LegendFont").ToString
+                        ' A NULL position gives an empty string, and CInt of that throws, so the
+                        ' Catch shows the message and the fields below are not loaded.
+                        cmbLegend_Display_Position.SelectedIndex = CInt(MyDataTable.Rows(0).Item("Legend_Display_Position").ToString)
+                        cmbLedgend_Text_Color.Text = MyDataTable.Rows(0).Item("LegendTextColor").ToString
+                        cmbLegend_Alignment.SelectedIndex = CInt(MyDataTable.Rows(0).Item("Legend_Alignment").ToString)
+                        cmbLedgend_Border_Color.Text = MyDataTable.Rows(0).Item("Ledgend_Border_Color").ToString
+                        txtLegend_Border_Width.Text = MyDataTable.Rows(0).Item("Legend_Border_Width").ToString
+                    Else
+                        optDisplay_Legends_No.Checked = True
+                        txtLegend_Font.Text = ""
+                        cmbLegend_Display_Position.SelectedIndex = 0
+                        cmbLedgend_Text_Color.SelectedIndex = -1
+                        cmbLegend_Alignment.SelectedIndex = 0
+                        cmbLedgend_Border_Color.SelectedIndex = -1
+                        ' The integer 0 is converted implicitly and shows as "0".
+                        txtLegend_Border_Width.Text = 0
+                    End If
+                End If
+                txtAxis_X_Title.Text = MyDataTable.Rows(0).Item("Axis_X_Title").ToString
+                ' A NULL TagConfigId leaves the X-axis tag selection as it was.
+                If Not IsDBNull(MyDataTable.Rows(0).Item("TagConfigId")) Then cmbTagXAxis.SelectedValue = MyDataTable.Rows(0).Item("TagConfigId").ToString
+                txtUpperSafety_Limit_Title.Text = MyDataTable.Rows(0).Item("Upper_Safety_Limit_Title").ToString
+                txtUpperSafety_Limit.Text = MyDataTable.Rows(0).Item("Upper_Safety_Limit").ToString
+                txtLowerSafety_Limit_Title.Text = MyDataTable.Rows(0).Item("Lower_Safety_Limit_Title").ToString
+                txtLowerSafety_Limit.Text = MyDataTable.Rows(0).Item("Lower_Safety_Limit").ToString
+                txtAxis_Y_P_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P_Title").ToString
+                txtAxis_Y_P_2_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P2_Title").ToString
+                txtAxis_Y_P_3_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P3_Title").ToString
+                txtAxis_Y_P_4_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P4_Title").ToString
+                txtAxis_Y_P_5_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P5_Title").ToString
+                ' Limit boxes are filled only when the flag is true; otherwise they keep their
+                ' earlier text, and the P2 to P5 boxes are not cleared on the new-record path
+                ' either.
+                If Not IsDBNull(MyDataTable.Rows(0).Item("Axis_Y_P_Limit_Display")) Then
+                    If CBool(MyDataTable.Rows(0).Item("Axis_Y_P_Limit_Display")) = True Then
+                        optAxis_Y_P_Limit_Display_Yes.Checked = True
+                        ' Setting Checked to its current state raises no CheckedChanged, so the
+                        ' shared handler is called directly to bring the limit fields in line.
+                        optAxis_Y_P_Limit_Display_Yes_CheckedChanged(optAxis_Y_P_Limit_Display_Yes, Nothing)
+                        txtAxis_Y_P_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P_Upper_Limt").ToString
+                        txtAxis_Y_P_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P_Lower_Limt").ToString
+                        txtAxis_Y_P_2_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P2_Upper_Limt").ToString
+                        txtAxis_Y_P_2_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P2_Lower_Limt").ToString
+                        txtAxis_Y_P_3_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P3_Upper_Limt").ToString
+                        txtAxis_Y_P_3_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P3_Lower_Limt").ToString
+                        txtAxis_Y_P_4_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P4_Upper_Limt").ToString
+                        txtAxis_Y_P_4_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P4_Lower_Limt").ToString
+                        txtAxis_Y_P_5_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P5_Upper_Limt").ToString
+                        txtAxis_Y_P_5_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_P5_Lower_Limt").ToString
+                    Else
+                        optAxis_Y_P_Limit_Display_No.Checked = True
+                        optAxis_Y_P_Limit_Display_Yes_CheckedChanged(optAxis_Y_P_Limit_Display_No, Nothing)
+                    End If
+                Else
+                    optAxis_Y_P_Limit_Display_No.Checked = True
+                    optAxis_Y_P_Limit_Display_Yes_CheckedChanged(optAxis_Y_P_Limit_Display_No, Nothing)
+                End If
+
+                txtAxis_Y_S_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_S_Title").ToString
+                txtAxis_Y_S_2_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_S2_Title").ToString
+                txtAxis_Y_S_3_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_S3_Title").ToString
+                txtAxis_Y_S_4_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_S4_Title").ToString
+                txtAxis_Y_S_5_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_S5_Title").ToString
+                If Not IsDBNull(MyDataTable.Rows(0).Item("Axis_Y_S_Limit_Display")) Then
+                    If CBool(MyDataTable.Rows(0).Item("Axis_Y_S_Limit_Display")) = True Then
+                        optAxis_Y_S_Limit_Display_Yes.Checked = True
+                        optAxis_Y_S_Limit_Display_Yes_CheckedChanged(optAxis_Y_S_Limit_Display_Yes, Nothing)
+                        txtAxis_Y_S_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S_Upper_Limt").ToString
+                        txtAxis_Y_S_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S_Lower_Limt").ToString
+                        txtAxis_Y_S_2_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S2_Upper_Limt").ToString
+                        txtAxis_Y_S_2_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S2_Lower_Limt").ToString
+                        txtAxis_Y_S_3_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S3_Upper_Limt").ToString
+                        txtAxis_Y_S_3_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S3_Lower_Limt").ToString
+                        txtAxis_Y_S_4_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S4_Upper_Limt").ToString
+                        txtAxis_Y_S_4_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S4_Lower_Limt").ToString
+                        txtAxis_Y_S_5_Upper_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S5_Upper_Limt").ToString
+                        txtAxis_Y_S_5_Lower_Limt.Text = MyDataTable.Rows(0).Item("Axis_Y_S5_Lower_Limt").ToString
+                    Else
+                        optAxis_Y_S_Limit_Display_No.Checked = True
+                        optAxis_Y_S_Limit_Display_Yes_CheckedChanged(optAxis_Y_S_Limit_Display_No, Nothing)
+                    End If
+                Else
+                    optAxis_Y_S_Limit_Display_No.Checked = True
+                    optAxis_Y_S_Limit_Display_Yes_CheckedChanged(optAxis_Y_S_Limit_Display_No, Nothing)
+                End If
+                cmbAxis_X_Label_Angle.Text = MyDataTable.Rows(0).Item("Axis_X_Label_Angle").ToString
+                txtAxis_X_MajorGrid_Interval.Text = MyDataTable.Rows(0).Item("Axis_X_MajorGrid_Interval").ToString
+                txtAxis_X_MinorGrid_Interval.Text = MyDataTable.Rows(0).Item("Axis_X_MinorGrid_Interval").ToString
+                txtAxis_X_Label_Font.Text = MyDataTable.Rows(0).Item("Axis_X_Label_Font").ToString
+                txtAxis_Y_P_Label_Font.Text = MyDataTable.Rows(0).Item("Axis_Y_P_Label_Font").ToString
+                txtAxis_Y_S_Label_Font.Text = MyDataTable.Rows(0).Item("Axis_Y_S_Label_Font").ToString
+                txtAxis_X_Title_Font.Text = MyDataTable.Rows(0).Item("Axis_X_Title_Font").ToString
+                txtAxis_Y_P_Title_Font.Text = MyDataTable.Rows(0).Item("Axis_Y_P_Title_Font").ToString
+                txtAxis_Y_S_Title_Font.Text = MyDataTable.Rows(0).Item("Axis_Y_S_Title_Font").ToString
+
+                'Display Graph Tag
+                DisplayGraphTags()
+            Else
+                'bago lang to
+                lngControlTagId = 0
+                cmbGraphType.SelectedValue = 0
+                cmbLegend_Display_Position.SelectedIndex = 0
+                cmbLegend_Alignment.SelectedIndex = 0
+                txtControlFormat.Text = ""
+                txtGraphTitle.Text = String.Empty
+                optDisplay_Legends_Yes.Checked = True
+                txtAxis_X_Title.Text = String.Empty
+                cmbTagXAxis.SelectedValue = -1
+                txtUpperSafety_Limit_Title.Text = String.Empty
+                txtUpperSafety_Limit.Text = String.Empty
+                txtLowerSafety_Limit_Title.Text = String.Empty
+                txtLowerSafety_Limit.Text = String.Empty
+                txtAxis_Y_P_Title.Text = String.Empty
+                optAxis_Y_P_Limit_Display_No.Checked = True
+                optAxis_Y_P_Limit_Display_Yes_CheckedChanged(optAxis_Y_P_Limit_Display_No, Nothing)
+                txtAxis_Y_P_Upper_Limt.Text = String.Empty
+                txtAxis_Y_P_Lower_Limt.Text = String.Empty
+                txtAxis_Y_S_Title.Text = String.Empty
+                optAxis_Y_S_Limit_Display_No.Checked = True
+                optAxis_Y_S_Limit_Display_Yes_CheckedChanged(optAxis_Y_S_Limit_Display_No, Nothing)
+                txtAxis_Y_S_Upper_Limt.Text = String.Empty
+                txtAxis_Y_S_Lower_Limt.Text = String.Empty
+                ' The rows are cleared instead of replacing the table, so the grid keeps its
+                ' columns while showing no series.
+                If dtGraphTags IsNot Nothing AndAlso dtGraphTags.Rows.Count > 0 Then dtGraphTags.Rows.Clear()
+                grdGraphReportsTags.DataSource = dtGraphTags
+                ' PerformClick raises the click only while the button can be selected, meaning it
+                ' is visible and enabled, so the series entry fields are reset only when the panel
+                ' is showing.
+                btnClear.PerformClick()
+            End If
+            ' Built after both branches, so a new record shows CTId=0.
+            lblId.Text = "RId=" & lngRecordId.ToString & " CId=" & lngControlId.ToString _
+                & " CTId=" & lngControlTagId.ToString
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "DISPLAY CONTROL GRAPH DETAIL")
+        End Try
+    End Sub
+#End Region
+
+#Region "TagGrid"
+
+
+
+    Private Sub grdGraphReportsTags_Click(sender As Object, e As EventArgs) Handles grdGraphReportsTags.Click
+        If grdGraphReportsTags.Rows.Count > 0 Then
+            ' The grid row index is used as a row index into dtGraphTags, so this holds only while
+            ' the grid lists the table's rows in their stored order.
+            txtGraphTagId.Text = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("GraphTagId").ToString
+            cmbTag.SelectedValue = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("TagConfigId").ToString
+            txtSeries_Title.Text = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Title").ToString
+            ' FindStringExact returns -1 when the stored name is not in the list, which leaves no
+            ' colour or axis selected.
+            cmbSeries_Color.SelectedIndex = cmbSeries_Color.FindStringExact(dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Color").ToString)
+            cmbSeries_Axsis.SelectedIndex = cmbSeries_Axsis.FindStringExact(dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Axsis").ToString)
+            cmdAddTags.Text = "Update Tags"
+        End If
+    End Sub
+
+#End Region
+
+
+#Region "Validation and Saving"
+    'Function used to validate data
+    Private Function ValidateMe() As Boolean
+        ' The result stays False unless every check passes and ValidateMe reaches the end; an
+        ' exception also returns False.
+        ValidateMe = False
+        Try
+            If cmbGraphType.SelectedIndex = -1 Then
+                MsgBox("PLEASE SELECT GRAPH TYPE", MsgBoxStyle.Information)
+                cmbGraphType.Focus()
+                Exit Function
+            End If
+            'X-Axis Tag Name
+            If cmbGraphType.SelectedIndex = 1 Then
+                ' Graph type index 1 needs an X-axis tag; index 0 of the tag list is treated as no
+                ' selection.
+                If cmbTagXAxis.SelectedIndex = 0 Or cmbTagXAxis.SelectedIndex = -1 Then
+                    MsgBox("PLEASE SELECT TAG NAME", MsgBoxStyle.Information)
+                    cmbTagXAxis.Focus()
+                    Exit Function
+                End If
+            End If
+
+
+            'Check Graph Title
+            If txtGraphTitle.Text.Trim = String.Empty Then
+                MsgBox("PLEASE ENTER GRAPH TITLE", MsgBoxStyle.Information)
+                txtGraphTitle.Focus()
+                Exit Function
+            End If
+
+
+            'Check X-Axis Title
+            If txtAxis_X_Title.Text.Trim = String.Empty Then
+                MsgBox("PLEASE ENTER X-AXIS TITLE", MsgBoxStyle.Information)
+                txtAxis_X_Title.Focus()
+                Exit Function
+            End If
+
+
+            'check upper safety limit
+            If txtUpperSafety_Limit_Title.Text.Trim <> String.Empty Then
+                If txtUpperSafety_Limit.Text.Trim = String.Empty Then
+
+                    MsgBox("PLEASE ENTER UPPER SAFETY LIMIT", MsgBoxStyle.Information)
+                    txtUpperSafety_Limit.Focus()
+                    Exit Function
+                End If
+            End If
+
+
+            'Check Lower Safety limit
+            If txtLowerSafety_Limit_Title.Text.Trim <> String.Empty Then
+                If txtLowerSafety_Limit.Text.Trim = String.Empty Then
+                    MsgBox("PLEASE ENTER LOWER SAFETY LIMIT", MsgBoxStyle.Information)
+                    txtLowerSafety_Limit.Focus()
+                    Exit Function
+                End If
+            End If
+
+            'Check Y Axis Title
+            If txtAxis_Y_P_Title.Text.Trim = String.Empty Then
+                MsgBox("PLEASE ENTER PRIMARY Y AXIS TITLE", MsgBoxStyle.Information)
+                txtAxis_Y_P_Title.Focus()
+                Exit Function
+            End If
+            'CHECK P Y-AXIS LIMITS
+            If optAxis_Y_P_Limit_Display_Yes.Checked = True Then
+                If txtAxis_Y_P_Upper_Limt.Text.Trim = String.Empty Then
+
+                    MsgBox("PLEASE ENTER PRIMARY Y AXIS UPPER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_P_Upper_Limt.Focus()
+                    Exit Function
+                End If
+                If txtAxis_Y_P_Lower_Limt.Text.Trim = String.Empty Then
+
+                    MsgBox("PLEASE ENTER PRIMARY Y AXIS LOWER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_P_Lower_Limt.Focus()
+                    Exit Function
+                End If
+
+                ' Strictly greater is required, so equal limits such as 10 and 10 are refused.
+                ' Text that CDbl cannot read ends in the generic validation error.
+                If CDbl(txtAxis_Y_P_Upper_Limt.Text) <= CDbl(txtAxis_Y_P_Lower_Limt.Text) Then
+                    MsgBox("PRIMARY Y AXIS UPPER LIMIT MUST BE GREATER THAN LOWER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_P_Upper_Limt.Focus()
+                    Exit Function
+                End If
+            End If
+
+            'CHECK S Y-AXIS LIMITS
+            If optAxis_Y_S_Limit_Display_Yes.Checked = True Then
+                ' The secondary title is required only when secondary limits are displayed, while
+                ' the primary title is always required.
+                If txtAxis_Y_S_Title.Text.Trim = String.Empty Then
+
+                    MsgBox("PLEASE ENTER SECONDARY Y AXIS TITLE", MsgBoxStyle.Information)
+                    txtAxis_Y_S_Title.Focus()
+                    Exit Function
+                End If
+
+                ' Val returns 0 for "0", "-" or empty text, so a secondary limit of zero counts as
+                ' missing. For example, lower 0 and upper 100 is refused here, while the same
+                ' values pass for the primary axis.
+                If txtAxis_Y_S_Upper_Limt.Text.Trim = String.Empty Or Val(txtAxis_Y_S_Upper_Limt.Text) = 0 Then
+
+                    MsgBox("PLEASE ENTER SECONDARY Y AXIS UPPER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_S_Upper_Limt.Focus()
+                    Exit Function
+                End If
+                If txtAxis_Y_S_Lower_Limt.Text.Trim = String.Empty Or Val(txtAxis_Y_S_Lower_Limt.Text) = 0 Then
+
+                    MsgBox("PLEASE ENTER SECONDARY Y AXIS LOWER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_S_Lower_Limt.Focus()
+                    Exit Function
+                End If
+
+                If CDbl(txtAxis_Y_S_Upper_Limt.Text) <= CDbl(txtAxis_Y_S_Lower_Limt.Text) Then
+                    MsgBox("SECONDARY Y AXIS UPPER LIMIT MUST BE GREATER THAN LOWER LIMIT", MsgBoxStyle.Information)
+                    txtAxis_Y_S_Upper_Limt.Focus()
+                    Exit Function
+                End If
+
+            End If
+
+            ' At least one series row must be in the grid before the settings are valid.
+            If grdGraphReportsTags.Rows.Count = 0 Then
+                MsgBox("PLEASE ENTER GRAPH REPORT TAG", MsgBoxStyle.Information)
+                cmbTag.Focus()
+                Exit Function
+            End If
+            ValidateMe = True
+        Catch ex As Exception
+            MsgBox("ERROR IN VALIDATING DATA", MsgBoxStyle.Information, "VALIDATE DATA")
+        End Try
+    End Function
+
+#End Region
+
+
+#Region "Font Color"
+
+    ''' <summary>
+    ''' Shared by the three colour lists, whose items must be colour-name strings because they are
+    ''' passed to Color.FromName and drawn as text.
+    ''' </summary>
+    Private Sub cmbSeries_Color_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles cmbSeries_Color.DrawItem,
+        cmbLedgend_Border_Color.DrawItem, cmbLedgend_Text_Color.DrawItem
+
+        ' Index -1 comes when there is no item to draw, and reading Items would throw.
+        If e.Index = -1 Then Exit Sub
+
+        ' A name that is not a known colour gives a colour with all components 0, so the swatch
+        ' shows nothing.
+        Dim myBrush As Brush = New SolidBrush(Color.FromName(sender.Items(e.Index)))
+        ' The 30-pixel border starts 2 pixels in and the 29-pixel fill 1 pixel inside it, so the
+        ' fill sits within the outline.
+        e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+        e.Graphics.FillRectangle(myBrush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
+
+        ' X is a fixed 35, just right of the swatch, rather than an offset from e.Bounds.Left.
+        e.Graphics.DrawString(sender.Items(e.Index), sender.Font, Brushes.Black, 35, e.Bounds.Top + 2)
+
+    End Sub
+#End Region
+    Private Sub btnClear_Click(sender As Object, e As EventArgs) Handles btnClear.Click
+        txtGraphTagId.Text = String.Empty
+        ' Needs at least one item in cmbTag, as in cmbTag_Validated.
+        cmbTag.SelectedIndex = 0
+        txtSeries_Title.Text = String.Empty
+        cmbSeries_Color.SelectedIndex = -1
+        cmbSeries_Axsis.SelectedIndex = -1
+        cmdAddTags.Text = "Add Tags"
+
+    End Sub
+
+End Class
