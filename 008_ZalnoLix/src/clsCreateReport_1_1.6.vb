@@ -7,7 +7,6 @@ Imports System.Math
 Imports IHCPTImports
 Imports IHU_IMS_Functions
 Imports IHUAPI_Class
-Imports Interop.TagProcessorProServer
 Imports iTextSharp.text
 Imports iTextSharp.text.pdf
 Imports Newtonsoft.Json

@@ -8,7 +8,7 @@ Imports System.Data
 Imports System.Web.Script.Serialization
 Imports AldeBex_Functions
 
-Module modGeneralFunctions
+Public Module modGeneralFunctions
 
     Private objStreamReader As StreamReader
     Private objline As String
@@ -16,6 +16,14 @@ Module modGeneralFunctions
     Private MyCSVDataTable As DataTable
     Private MyCSVDataRow As DataRow
     Private lngFileIndex As Long
+
+    ''' <summary>
+    ''' The rows as a new table, or Nothing when there are none.
+    ''' </summary>
+    Public Function CopyToDataTable(ByVal MyDataRows As DataRow()) As DataTable
+        If MyDataRows Is Nothing OrElse MyDataRows.Length = 0 Then Return Nothing
+        Return MyDataRows.CopyToDataTable()
+    End Function
 
     Public Function ReplaceStr1(ByVal str As String) As String
         Return Replace(Trim(str), "'", "''")
@@ -304,24 +312,19 @@ CleanUp1:
         ' an array of values
 
         ' Setup the regular expression
-        Dim rxParser As VBScript_RegExp_55.RegExp
-        rxParser = New VBScript_RegExp_55.RegExp
-        With rxParser
+        Dim rxParser As Regex
             ' Each match begins with the delimiter or the start of the line. Submatch 1 holds the
             ' inside of a quoted field and submatch 2 an unquoted one. The delimiter goes into the
             ' pattern unescaped, so it must be a character with no special meaning in a regular
             ' expression.
-            .Pattern = "(" & delimiter & "|^)(?:\""([^\""]*(?:\""\""[^\""]*)*)\""|([^\""\""" & delimiter & """]*))"
-            .Global = True
-            .IgnoreCase = True
-        End With
+        rxParser = New Regex("(" & delimiter & "|^)(?:\""([^\""]*(?:\""\""[^\""]*)*)\""|([^\""\""" & delimiter & """]*))", RegexOptions.IgnoreCase)
 
         ' Get the collection of matches
-        Dim mcMatches As VBScript_RegExp_55.MatchCollection
-        mcMatches = rxParser.Execute(csvText)
+        Dim mcMatches As MatchCollection
+        mcMatches = rxParser.Matches(csvText)
 
         ' Iterate the matches
-        Dim matResult As VBScript_RegExp_55.Match
+        Dim matResult As Match
         Dim sReturnVal As String
         Dim SplitResult As String()
 
@@ -337,14 +340,14 @@ CleanUp1:
 
         For Each matResult In mcMatches
 
-            If Len(matResult.SubMatches(1)) > 0 Then
+            If Len(matResult.Groups(2).Value) > 0 Then
                 ' If the first submatch length is greater than 0
                 ' this submatch is quoted and extra double quotes should
                 ' be removed from the value before adding the value
                 ' to the results
-                sReturnVal = Replace(matResult.SubMatches(1), """""", """")
+                sReturnVal = Replace(matResult.Groups(2).Value, """""", """")
             Else
-                sReturnVal = matResult.SubMatches(2)
+                sReturnVal = matResult.Groups(3).Value
             End If
             ReDim Preserve SplitResult(indexer)
             ' The index must stay below the column count, or this lookup throws and the caller
