@@ -213,7 +213,7 @@ Partial Public Class clsCreateReport_1_1
                 ' The Replace only takes effect on a query containing exactly "SELECT
                 ' LogDateTime".
                 strQuery = "SELECT * FROM ( " & vbCrLf & strQuery.Replace("SELECT LogDateTime", "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '1990-01-01T00:00:00', CONVERT(CHAR(19), LogDateTime,20)) /1  ) * 1,'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
-                Dim strRefFromDateTime As String = CDate(ReportFormDataTable.Rows(0)("FromDateTime")).ToString("yyyy-MM-ddTHH:mm:ss.fff", Globalization.CultureInfo.InvariantCulture)
+                Dim strRefFromDateTime As String = CDate(ReportFormDataTable.Rows(0)("FromDateTime")).ToString("yyyy-MM-ddTHH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                 ' The second layer anchors the same one-second grid at the report FromDateTime. A
                 ' row is kept when its time, cut to whole seconds, lies a whole number of seconds
                 ' after that start. If FromDateTime has a milliseconds part, every grid point

@@ -414,7 +414,7 @@ Partial Public Class clsCreateReport_1_1
 
         ElseIf MyTempDataTable.Rows(0)("SourceType").ToString = "PROFICY HISTORIAN" Then
             clsPROFICY_HISTORIAN = New clsPROFICY_HISTORIAN_API
-            ihuHandel = clsPROFICY_HISTORIAN.ConnectPROFICY_HISTORIANServer(MyTempDataTable.Rows(0)("SourceServer").ToString, MyTempDataTable.Rows(0)("SourceUserName").ToString, MyTempDataTable.Rows(0)("SourcePassword").ToString, OutEx:=OutEx)
+            ihuHandel = clsPROFICY_HISTORIAN.ConnectPROFICY_HISTORIANServer(MyTempDataTable.Rows(0)("SourceServer").ToString, MyTempDataTable.Rows(0)("SourceUserName").ToString, MyTempDataTable.Rows(0)("SourcePassword").ToString, FuncEx:=OutEx)
             If OutEx IsNot Nothing Then
                 WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Connecting To Server", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), "", "", OutEx.Message)
                 OutEx = Nothing
@@ -431,7 +431,7 @@ Partial Public Class clsCreateReport_1_1
             End If
             If Reports_DT.Rows(0)("ReportType") = "BH" Then
                 GetSourceDataTable = clsPROFICY_HISTORIAN.ReadTagValue(MyTempDataTable, TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")),
-                TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, OutEx:=OutEx)
+                TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, FuncEx:=OutEx)
 
 
                 If OutEx IsNot Nothing Then
@@ -443,7 +443,7 @@ Partial Public Class clsCreateReport_1_1
             Else
 
                 GetSourceDataTable = clsPROFICY_HISTORIAN.ReadTagValue(MyTempDataTable, TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")),
-                TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, OutEx:=OutEx)
+                TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, FuncEx:=OutEx)
 
 
                 If OutEx IsNot Nothing Then
@@ -486,7 +486,7 @@ Partial Public Class clsCreateReport_1_1
             strProgress = strProgressSection & " " & MyTempDataTable.Rows(0)("SourceType")
 
             If ihuHandel > 0 Then
-                clsPROFICY_HISTORIAN.DisConnectPROFICY_HISTORIANServer(MyTempDataTable.Rows(0)("SourceServer"), OutEx:=OutEx)
+                clsPROFICY_HISTORIAN.DisConnectPROFICY_HISTORIANServer(MyTempDataTable.Rows(0)("SourceServer"), FuncEx:=OutEx)
                 If OutEx IsNot Nothing Then
                     WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "DisConnecting To Server", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), "", "", OutEx.Message)
                     OutEx = Nothing
@@ -510,7 +510,7 @@ Partial Public Class clsCreateReport_1_1
             Else
                 strQuery = "Select * from " & MyTempDataTable.Rows(0)("DataTable") & ""
             End If
-            GetSourceDataTable = GetAccessDataTable(strQuery, strSQLConnectionString, OutEx:=OutEx)
+            GetSourceDataTable = GetAccessDataTable(strQuery, strSQLConnectionString, FuncEx:=OutEx)
             If OutEx IsNot Nothing Then
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", clsCryptography.Encrypt(strSQLConnectionString), clsCryptography.Encrypt(strQuery), "", OutEx.Message)
                 OutEx = Nothing

@@ -203,7 +203,7 @@ Partial Public Class clsCreateReport_1_1
                                 strProgress = strProgressSection + " APPLYING CUSTOMIZE BUSINESS LOGIC... "
                                 MyTableDataTable = GetAlarmEventTable(MyTableDataTable, MyReports_Tables.Rows(indexLoop1).Item("CustomFunction_Parameter"), Reports_Tables_Cells_Controls_Tags_DT, ReportFormDataTable, objBackGroundWorker, OutEx)
                             Else
-                                MyTableDataTable = SARLA_PROCESS_TABLE(MyTableDataTable, MyReports_Tables.Rows(indexLoop1).Item("CustomFunction_Parameter"), intLogInterval, OutEx)
+                                MyTableDataTable = QUADANO_PROCESS_TABLE(MyTableDataTable, MyReports_Tables.Rows(indexLoop1).Item("CustomFunction_Parameter"), intLogInterval, OutEx)
                             End If
                             ' The formula table is replaced so that formulas evaluate over the
                             ' same processed rows that are printed.

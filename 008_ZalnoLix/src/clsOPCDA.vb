@@ -278,7 +278,7 @@ Public Class clsOPCDA
                     ' TagPath is left empty.
                     MyDataTabel.Rows(MyDataTabel.Rows.Count - 1)("TagConfigId") = ObjOPCItem.ClientHandle.ToString
                     MyDataTabel.Rows(MyDataTabel.Rows.Count - 1)("TagPath") = String.Empty
-                    MyDataTabel.Rows(MyDataTabel.Rows.Count - 1)("LogDateTime") = modGeneralFunctions.TranslateDateTime(strTagTime)
+                    MyDataTabel.Rows(MyDataTabel.Rows.Count - 1)("LogDateTime") = TranslateDateTime(strTagTime)
                     MyDataTabel.Rows(MyDataTabel.Rows.Count - 1)("TagValue") = ObjOPCItem.Value.ToString
 
                     WriteErrorLogFile("TagPath:- & " & ObjOPCItem.ItemID.ToString & ",TagConfigId:-" & ObjOPCItem.ClientHandle.ToString & ",TagValue:-" & ObjOPCItem.Value.ToString)

@@ -25,8 +25,8 @@ Public Class clsPROFICY_HISTORIAN_API
     Dim percents() As Single
     Dim errors() As Proficy.Historian.UserAPI.ihuErrorCode = Nothing
     Dim intLogInterval As UInteger
-    Dim multitagvalues As IHUAPI_Class.IHU_RETRIEVED_RAW_VALUES() = Nothing
-    Dim retrieverawvalue As IHUAPI_Class.IHU_RETRIEVED_RAW_VALUES
+    Dim multitagvalues As Proficy.Historian.UserAPI.IHU_RETRIEVED_RAW_VALUES() = Nothing
+    Dim retrieverawvalue As Proficy.Historian.UserAPI.IHU_RETRIEVED_RAW_VALUES
     Dim SubsecondsPerMillisecond As Integer = 1000000
     ''' <summary>
     ''' Subseconds run at 1,000,000 per millisecond and a tick is 10,000 per millisecond, so this is
@@ -359,7 +359,7 @@ Public Class clsPROFICY_HISTORIAN_API
                         ' The JSON round trip copies the API samples into IHUAPI_Class.Values,
                         ' whose TimeStamp and Quality members the projection below reads.
                         Dim jsonSerialize = JsonConvert.SerializeObject(multitagvalues(i).Values, Newtonsoft.Json.Formatting.Indented)
-                        Dim deserialize = JsonConvert.DeserializeObject(Of IHUAPI_Class.Values())(jsonSerialize)
+                        Dim deserialize = JsonConvert.DeserializeObject(Of Values())(jsonSerialize)
 
                         ' IIf evaluates both branches, so ValueObject.ToString runs for every
                         ' sample, including those shown as "*" when QualityStatus is "2". Because

@@ -214,14 +214,14 @@ Public Class clsPageHeader
         End Try
         ' The application folder is tried first, then the web root through HttpContext. If neither
         ' file exists, the logo is left unchanged.
-        If File.Exists(Application.StartupPath & "\Logo\Logo_R.jpg") Then
-            imgLogoRight = iTextSharp.text.Image.GetInstance(Application.StartupPath & "\Logo\Logo_R.jpg")
+        If File.Exists(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_R.jpg") Then
+            imgLogoRight = iTextSharp.text.Image.GetInstance(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_R.jpg")
         ElseIf File.Exists(Current.Server.MapPath("~\Logo\Logo_R.jpg")) Then
             imgLogoRight = iTextSharp.text.Image.GetInstance(Current.Server.MapPath("~\Logo\Logo_R.jpg"))
         End If
 
-        If File.Exists(Application.StartupPath & "\Logo\Logo_L.jpg") Then
-            imgLogoLeft = iTextSharp.text.Image.GetInstance(Application.StartupPath & "\Logo\Logo_L.jpg")
+        If File.Exists(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_L.jpg") Then
+            imgLogoLeft = iTextSharp.text.Image.GetInstance(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_L.jpg")
         ElseIf File.Exists(Current.Server.MapPath("~\Logo\Logo_L.jpg")) Then
             imgLogoLeft = iTextSharp.text.Image.GetInstance(Current.Server.MapPath("~\Logo\Logo_L.jpg"))
         End If

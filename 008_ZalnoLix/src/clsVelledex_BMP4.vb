@@ -46,7 +46,7 @@ Public Class clsVelledex_BMP4
                         ' The hold window comes from the first row of the hold table.
                         ' CopyToDataTable throws when no logged row falls inside it, so the result
                         ' is Nothing.
-                        Me.strQuery = "LogDateTime>=#" & modGeneralFunctions.TranslateDateTime(TempDataTable.Rows(0).Item(dr.Item("TagPath"))) & "# AND LogDateTime<=#" & modGeneralFunctions.TranslateDateTime(TempDataTable.Rows(0).Item(dr1.Item("TagPath"))) & "#"
+                        Me.strQuery = "LogDateTime>=#" & TranslateDateTime(TempDataTable.Rows(0).Item(dr.Item("TagPath"))) & "# AND LogDateTime<=#" & TranslateDateTime(TempDataTable.Rows(0).Item(dr1.Item("TagPath"))) & "#"
                         TempDataTable1 = DT.Select(strQuery).CopyToDataTable
 
                     Else

@@ -224,7 +224,7 @@ Partial Public Class clsiTextSharpClass
 			' One second is taken off the end so that an event logged exactly at the next record's
 			' time is printed after that record, not before it. The final window keeps its end
 			' time.
-			strToDate = TranslateDateTime(DateAdd(DateInterval.Second, -1, strToDate))
+			strToDate = TranslateDateTime(DateAdd(DateInterval.Second, -1, CDate(strToDate)))
 		End If
 
 		dtAlarmEvent = objActuateControl_Norsabex_AC002_1076.GetAlarmEventData(strCustomPara, dsDataSource, strFromDate, strToDate)

@@ -191,11 +191,11 @@ Partial Public Class clsiTextSharpClass
                         MyMKTDataTable = TableDataTable.Clone()
                     End If
 
-                    WriteErrorLogFileXml("Report Processing", String.Empty, "ReportDataTable Printing Started " & TableDataTable.Rows.Count.ToString, String.Empty, String.Empty, modGeneralFunctions.TranslateDateTime(Now), String.Empty)
+                    WriteErrorLogFileXml("Report Processing", String.Empty, "ReportDataTable Printing Started " & TableDataTable.Rows.Count.ToString, String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
                     Dim RowLoopCount As Long = TableDataTable.Rows.Count - 1
                     Dim CellLoopCount As Long = 0
 
-                    objDataTable.Complete = False
+                    objDataTable.ElementComplete = False
                     ' The cells of the last RowNo, in column order, form the template that is
                     ' repeated for each data row.
                     MyTempDataTable = MyCellDataTable.Select("RowNo=" & MyCellDataTable.Rows(MyCellDataTable.Rows.Count - 1)("RowNo"), "ColumnNo").CopyToDataTable
@@ -267,8 +267,8 @@ Partial Public Class clsiTextSharpClass
                     Next
                     ' The table is marked incomplete while rows are appended, and is marked
                     ' complete only after every data row is in.
-                    objDataTable.Complete = True
-                    WriteErrorLogFileXml("Report Processing", String.Empty, "ReportDataTable Printing Completed", String.Empty, String.Empty, modGeneralFunctions.TranslateDateTime(Now), String.Empty)
+                    objDataTable.ElementComplete = True
+                    WriteErrorLogFileXml("Report Processing", String.Empty, "ReportDataTable Printing Completed", String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
                     If clsReports_Tables.Rows(TableIndex)("TableType") = "MKT" Then
 
                         ' The table returned for MKT is the one built by MKTColumnValue, not the

@@ -41,7 +41,7 @@ Partial Public Class clsiTextSharpClass
         objParagraph = New Paragraph
         objParagraph.Add(objPhrase)
         ' Right alignment places "of " directly against the placeholder cell.
-        objParagraph.Alignment = Paragraph.ALIGN_RIGHT
+        objParagraph.Alignment = Element.ALIGN_RIGHT
 
         LocalTempCell = New PdfPCell
         LocalTempCell.AddElement(objParagraph)

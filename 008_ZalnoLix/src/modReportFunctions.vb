@@ -648,11 +648,11 @@ Public Module modReportFunctions
         If strPaperSize = "A7" Then GetPaperSize = PageSize.A7
         If strPaperSize = "A8" Then GetPaperSize = PageSize.A8
         If strPaperSize = "A9" Then GetPaperSize = PageSize.A9
-        If strPaperSize = "ARCH_A" Then GetPaperSize = PageSize.ARCH_A
-        If strPaperSize = "ARCH_B" Then GetPaperSize = PageSize.ARCH_B
-        If strPaperSize = "ARCH_C" Then GetPaperSize = PageSize.ARCH_C
-        If strPaperSize = "ARCH_D" Then GetPaperSize = PageSize.ARCH_D
-        If strPaperSize = "ARCH_E" Then GetPaperSize = PageSize.ARCH_E
+        If strPaperSize = "ARCH_A" Then GetPaperSize = New Rectangle(648, 864)
+        If strPaperSize = "ARCH_B" Then GetPaperSize = New Rectangle(864, 1296)
+        If strPaperSize = "ARCH_C" Then GetPaperSize = New Rectangle(1296, 1728)
+        If strPaperSize = "ARCH_D" Then GetPaperSize = New Rectangle(1728, 2592)
+        If strPaperSize = "ARCH_E" Then GetPaperSize = New Rectangle(2592, 3456)
         If strPaperSize = "B0" Then GetPaperSize = PageSize.B0
         If strPaperSize = "B1" Then GetPaperSize = PageSize.B1
         If strPaperSize = "B10" Then GetPaperSize = PageSize.B10
@@ -664,10 +664,10 @@ Public Module modReportFunctions
         If strPaperSize = "B7" Then GetPaperSize = PageSize.B7
         If strPaperSize = "B8" Then GetPaperSize = PageSize.B8
         If strPaperSize = "B9" Then GetPaperSize = PageSize.B9
-        If strPaperSize = "CROWN_OCTAVO" Then GetPaperSize = PageSize.CROWN_OCTAVO
-        If strPaperSize = "CROWN_QUARTO" Then GetPaperSize = PageSize.CROWN_QUARTO
-        If strPaperSize = "DEMY_OCTAVO" Then GetPaperSize = PageSize.DEMY_OCTAVO
-        If strPaperSize = "DEMY_QUARTO" Then GetPaperSize = PageSize.DEMY_QUARTO
+        If strPaperSize = "CROWN_OCTAVO" Then GetPaperSize = New Rectangle(348, 527)
+        If strPaperSize = "CROWN_QUARTO" Then GetPaperSize = New Rectangle(535, 697)
+        If strPaperSize = "DEMY_OCTAVO" Then GetPaperSize = New Rectangle(391, 612)
+        If strPaperSize = "DEMY_QUARTO" Then GetPaperSize = New Rectangle(620, 782)
         If strPaperSize = "EXECUTIVE" Then GetPaperSize = PageSize.EXECUTIVE
         If strPaperSize = "FLSA" Then GetPaperSize = PageSize.FLSA
         If strPaperSize = "FLSE" Then GetPaperSize = PageSize.FLSA

@@ -72,6 +72,7 @@ Public Module modStructures
         TagName = 44
         LogDate = 45
         CurrentLogDateTime = 46
+        LogDateTime = 46
         EventName = 47
         EventDuration = 48
         TableDuration = 49
