@@ -19,7 +19,8 @@ Module modFunctions
     Public strLoginName As String
     '''''''''''''''end of user control'''''''''''''''''''''''
 
-    Public intApplicationType As Integer = 3
+    ' The tool to open comes from the exe's .config (appSettings ApplicationType); 3 when the key is absent.
+    Public intApplicationType As Integer = Val(If(System.Configuration.ConfigurationManager.AppSettings("ApplicationType"), "3"))
     Public Function AddPleaseWaitControl(ByVal frmActive As Form) As UserControl
         'creates dynamic control
         frmWait = New ucWait

@@ -1,6 +1,7 @@
+Namespace EvteVia_CheckedComboBox
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class CheckedComboBox
-    Inherits System.Windows.Forms.Control
+    Inherits System.Windows.Forms.ComboBox
 
     'Control overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -26,3 +27,4 @@ Partial Class CheckedComboBox
     End Sub
 
 End Class
+End Namespace
