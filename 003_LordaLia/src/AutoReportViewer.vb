@@ -17,7 +17,7 @@ Public Class AutoReportViewer
     Private Filetext As String = ""
     Private tmpTbl As DataTable
     Private FolderName As String = ""
-    Dim chekHeader As New CheckBox
+    Dim WithEvents chekHeader As New CheckBox
     Dim strWidth As String
     Dim strHight As String
 
@@ -83,7 +83,7 @@ Public Class AutoReportViewer
         ' real subfolders.
         rootNode.Nodes.Add("FILLER")
     End Sub
-    Private Sub chekHeader_Click(sender As Object, e As EventArgs)
+    Private Sub chekHeader_Click(sender As Object, e As EventArgs) Handles chekHeader.Click
         dgvFileDtl.EndEdit()
 
         For Each row As DataGridViewRow In dgvFileDtl.Rows
@@ -160,6 +160,7 @@ Public Class AutoReportViewer
 
         End If
         If tmpTbl.Rows.Count > 0 Then
+            AddCheckBoxColumn()
             ' Column 0 is FileName and column 1 is FilePath. The double-click handler reads the
             ' path from Cells(1), so the column order must stay.
             dgvFileDtl.Columns(0).Width = 800
@@ -170,17 +171,27 @@ Public Class AutoReportViewer
 
     End Sub
 
-    Private Sub tvFilePath_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub tvFilePath_AfterSelect(sender As Object, e As System.Windows.Forms.TreeViewEventArgs) Handles tvFilePath.AfterSelect
         btnView.Enabled = True
 
         If tvFilePath.SelectedNode Is Nothing Then
             dgvFileDtl.DataSource = Nothing
         End If
 
-        Dim strTree As String = tvFilePath.SelectedNode.Name
+    End Sub
 
-        dgvFileDtl.DataSource = strTree
-
+    ''' <summary>
+    ''' The delete check box column goes after FileName and FilePath, so their indices stay 0 and 1;
+    ''' the header check box over it ticks every row.
+    ''' </summary>
+    Private Sub AddCheckBoxColumn()
+        If dgvFileDtl.Columns.Contains("checkBoxColumn") Then dgvFileDtl.Columns.Remove("checkBoxColumn")
+        Dim checkBoxColumn As New DataGridViewCheckBoxColumn With {.Name = "checkBoxColumn", .HeaderText = String.Empty, .Width = 30}
+        dgvFileDtl.Columns.Add(checkBoxColumn)
+        Dim rect As Rectangle = dgvFileDtl.GetCellDisplayRectangle(checkBoxColumn.Index, -1, True)
+        chekHeader.Size = New Size(15, 15)
+        chekHeader.Location = New Point(rect.X + (rect.Width - 15) \ 2, rect.Y + (rect.Height - 15) \ 2)
+        If Not dgvFileDtl.Controls.Contains(chekHeader) Then dgvFileDtl.Controls.Add(chekHeader)
     End Sub
 
 
@@ -268,7 +279,7 @@ Public Class AutoReportViewer
         Dim lastRowIndex As Integer = 0
 
         lastRowIndex = dgvFileDtl.Rows.Count - 1
-        For Each rws As DataGridViewRow In dgvFileDtl.Rows
+        For Each rws As DataGridViewRow In dgvFileDtl.Rows.Cast(Of DataGridViewRow).ToList()
             Dim retVal As Boolean = Convert.ToBoolean(rws.Cells("checkBoxColumn").Value)
             If retVal Then
 
@@ -277,11 +288,11 @@ Public Class AutoReportViewer
                     If tmpTbl.Rows.Count > 0 Then
                         DvRow = dgvFileDtl.Rows.IndexOf(rws)
                         FileName = dgvFileDtl.Rows(DvRow).Cells(1).Value.ToString
-                        fileInfo = dgvFileDtl.Rows(DvRow).Cells(2).Value.ToString.Replace("\\", "\")
+                        fileInfo = dgvFileDtl.Rows(DvRow).Cells(1).Value.ToString.Replace("\\", "\")
 
                     End If
                 Else
-                    fileInfo = dgvFileDtl.Rows(DvRow).Cells(2).Value.ToString
+                    fileInfo = dgvFileDtl.Rows(DvRow).Cells(1).Value.ToString
                 End If
                 If System.IO.File.Exists(fileInfo) Then
                     IO.File.Delete(fileInfo)
@@ -344,6 +355,7 @@ Public Class AutoReportViewer
             End If
 
 
+            AddCheckBoxColumn()
             dgvFileDtl.Columns(0).Width = 800
             dgvFileDtl.Columns(1).Width = 0
             dgvFileDtl.Columns(0).ReadOnly = True
@@ -368,7 +380,7 @@ Public Class AutoReportViewer
         Me.Controls.Remove(chekHeader)
     End Sub
 
-    Private Sub cmdClose_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdClose_Click(sender As System.Object, e As System.EventArgs) Handles Me.FormClosed
         Application.Exit()
     End Sub
 

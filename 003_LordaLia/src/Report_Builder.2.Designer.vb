@@ -20,6 +20,9 @@ Partial Class Report_Builder
     Friend WithEvents cmbTBLT As LordaLia.EvteVia_CheckedComboBox.CheckedComboBox
     Friend WithEvents txtTBLT As System.Windows.Forms.TextBox
     Friend WithEvents lblTBLT As System.Windows.Forms.Label
+    Friend WithEvents pnlCF As System.Windows.Forms.Panel
+    Friend WithEvents lblCF As System.Windows.Forms.Label
+    Friend WithEvents cmbCF As System.Windows.Forms.ComboBox
     Friend WithEvents pnlButton As System.Windows.Forms.Panel
     Friend WithEvents btnReport As System.Windows.Forms.Button
     Friend WithEvents pnlLI As System.Windows.Forms.Panel

@@ -271,7 +271,7 @@ Partial Public Class Report_Builder
                                                                                                                                                        r("PollSimilarDB") = MyTempDataTable2.Rows(0)("PollSimilarDB")
                                                                                                                                                        r("DateTimeCol") = MyTempDataTable2.Rows(0)("DateTimeCol")
                                                                                                                                                        r("TimeOffSet") = MyTempDataTable2.Rows(0)("TimeOffSet")
-                                                                                                                                                       r("SourceServer") = MyTempDataTable2.Rows(0)("ServerName")
+                                                                                                                                                       r("SourceServer") = MyTempDataTable2.Rows(0)("SourceServer")
                                                                                                                                                        r("SplitDataLimit") = MyTempDataTable2.Rows(0)("SplitDataLimit")
                                                                                                                                                        r("BadQuality") = MyTempDataTable2.Rows(0)("BadQuality")
                                                                                                                                                        r("StartSourceId") = MyTempDataTable2.Rows(0)("SourceId")

@@ -99,6 +99,9 @@ Partial Class Report_Builder
         Me.pnlBS = New System.Windows.Forms.Panel()
         Me.txtBS = New System.Windows.Forms.TextBox()
         Me.lblBS = New System.Windows.Forms.Label()
+        Me.pnlCF = New System.Windows.Forms.Panel()
+        Me.cmbCF = New System.Windows.Forms.ComboBox()
+        Me.lblCF = New System.Windows.Forms.Label()
         Me.pnlBHN = New System.Windows.Forms.Panel()
         Me.cmdSearchBatch = New System.Windows.Forms.Button()
         Me.lblBHN = New System.Windows.Forms.Label()
@@ -518,6 +521,7 @@ Partial Class Report_Builder
         Me.tblControls.Controls.Add(Me.pnlFD, 0, 0)
         Me.tblControls.Controls.Add(Me.pnlRN, 0, 4)
         Me.tblControls.Controls.Add(Me.pnlBS, 0, 11)
+        Me.tblControls.Controls.Add(Me.pnlCF, 0, 12)
         Me.tblControls.Controls.Add(Me.pnlBHN, 0, 5)
         Me.tblControls.Controls.Add(Me.pnlSH, 0, 7)
         Me.tblControls.Dock = System.Windows.Forms.DockStyle.Fill
@@ -1388,6 +1392,37 @@ Partial Class Report_Builder
         Me.lblBS.TabIndex = 230
         Me.lblBS.Text = "Batch Size"
         Me.lblBS.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlCF
+        '
+        Me.pnlCF.Controls.Add(Me.cmbCF)
+        Me.pnlCF.Controls.Add(Me.lblCF)
+        Me.pnlCF.Location = New System.Drawing.Point(7, 589)
+        Me.pnlCF.Name = "pnlCF"
+        Me.pnlCF.Size = New System.Drawing.Size(773, 43)
+        Me.pnlCF.TabIndex = 93
+        '
+        'cmbCF
+        '
+        Me.cmbCF.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmbCF.FormattingEnabled = True
+        Me.cmbCF.Location = New System.Drawing.Point(213, 8)
+        Me.cmbCF.Name = "cmbCF"
+        Me.cmbCF.Size = New System.Drawing.Size(384, 28)
+        Me.cmbCF.TabIndex = 0
+        '
+        'lblCF
+        '
+        Me.lblCF.BackColor = System.Drawing.Color.Transparent
+        Me.lblCF.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblCF.ForeColor = System.Drawing.Color.Black
+        Me.lblCF.Location = New System.Drawing.Point(1, 6)
+        Me.lblCF.Name = "lblCF"
+        Me.lblCF.Size = New System.Drawing.Size(206, 30)
+        Me.lblCF.TabIndex = 230
+        Me.lblCF.Text = "Custom Function"
+        Me.lblCF.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'pnlBHN
         '
