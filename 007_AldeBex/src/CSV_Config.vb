@@ -578,11 +578,7 @@ Public Class CSV_Config
             End If
             Dim cnn As System.Data.SqlClient.SqlConnection = New System.Data.SqlClient.SqlConnection(constring)
             cnn.Open()
-            Dim command As SqlCommand
-
             Using command = New SqlCommand("SELECT name from sys.databases WHERE database_id > 4 Order By name", cnn)
-                Dim reader As SqlDataReader
-
                 Using reader = command.ExecuteReader
                     While reader.Read()
                     End While

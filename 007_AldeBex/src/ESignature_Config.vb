@@ -158,7 +158,7 @@ Public Class ESignature_Config
         ' The timer is turned off first so the load runs only once. The read happens on the first
         ' tick after Load, behind the wait control.
         Timer1.Enabled = False
-        DisplayPleaseWaitControl(frmWait)
+        DisplayPleaseWaitControl(frmWait, True)
         Delay(1)
 
         Try

@@ -5,6 +5,7 @@ Public Class OPC_Config
     Dim strQuery, strSourceType As String
     Friend frmtoolBar As ucToolBar
     Dim objOPCUA As clsOPCUA
+    Dim objOPCDA As clsOPCDA
     Dim objOPCHDA As clsOPCHDA
     Dim objPROFICY_HISTORIAN As clsPROFICY_HISTORIAN_API
     Dim MyDataSet As DataSet

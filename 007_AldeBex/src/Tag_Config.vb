@@ -25,6 +25,7 @@ Public Class Tag_Config
     Dim objHDAOPCServer As Opc.Hda.Server
     Dim strTagAdditionError As String
     Dim objOPCServer As GBDAAutomation.OPCServer
+    Dim clsOPCDAClass As clsOPCDA
     Dim strTagPath As String
     Dim strTagId As String
     Dim strTagName As String

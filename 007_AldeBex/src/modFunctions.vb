@@ -372,7 +372,7 @@ Module modFunctions
         Next
     End Sub
 
-    Private Sub CheckTempLicense()
+    Public Sub CheckTempLicense()
         Dim LicenseFilePath As String = Application.StartupPath & "\PeltetraLT.dll"
         If File.Exists(LicenseFilePath) Then
             Dim dtStartDate As Date
