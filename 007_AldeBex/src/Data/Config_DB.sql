@@ -219,9 +219,10 @@ INSERT INTO ApplicationSetup VALUES (
 INSERT INTO Brand VALUES (1, 'WinCC');
 
 INSERT INTO Users_Group VALUES (1, 'Administrator');
--- Login admin / admin: UserPassword = Encrypt('admin'), compared by CheckLoginPassword.
+-- Login admin / admin: UserPassword = Encrypt('admin'), compared by CheckLoginPassword; status 0 = active
+-- (enmUserStatus), as the other status columns of this database.
 INSERT INTO Users (UserId, UserName, LoginName, UserPassword, UserGroupId, UserStatus, EmailAddress, BlockStatus,
-  PasswordChangeFrequency, CreatedBy, ModifedBy) VALUES (1, 'Administrator', 'admin', 'gnD5zUGCxQ8=', 1, 1, '', 1, 99, 'admin', 'admin');
+  PasswordChangeFrequency, CreatedBy, ModifedBy) VALUES (1, 'Administrator', 'admin', 'gnD5zUGCxQ8=', 1, 0, '', 0, 99, 'admin', 'admin');
 
 -- One menu entry for every MenuCommand that MDIParent1.SelectedChildMenu_OnClick dispatches.
 INSERT INTO Project_Module VALUES
