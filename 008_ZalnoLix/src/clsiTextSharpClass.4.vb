@@ -83,7 +83,7 @@ Partial Public Class clsiTextSharpClass
 
                         If IsNumeric(strLabelText) Then
                             If MyControlTagDataTable.Rows(0).Item("ControlFormat") > 0 Then
-                                strLabelText = Math.Round(CDbl(strLabelText), MyControlTagDataTable.Rows(0).Item("ControlFormat"))
+                                strLabelText = Math.Round(CDbl(strLabelText), CInt(MyControlTagDataTable.Rows(0).Item("ControlFormat")))
                             End If
                             ' Digit grouping is turned off, so values print without thousands
                             ' separators.

@@ -84,7 +84,7 @@ Partial Public Class clsiTextSharpClass
                         ' Rounds to ControlFormat decimals before formatting. FormatNumber then
                         ' pads to the same number of digits with no group separator: 1234.567 with
                         ' format 2 gives "1234.57".
-                        strLabelText = Math.Round(CDbl(strLabelText), MyControlDataRow("ControlFormat"))
+                        strLabelText = Math.Round(CDbl(strLabelText), CInt(MyControlDataRow("ControlFormat")))
                     End If
                     strLabelText = FormatNumber(strLabelText, MyControlDataRow("ControlFormat"), TriState.UseDefault, TriState.UseDefault, TriState.False)
                 ElseIf IsDate(strLabelText) And MyControlDataRow("TagType") = "S" Then
@@ -199,7 +199,7 @@ Partial Public Class clsiTextSharpClass
                             ' format 5 gives "2.67". Truncation goes toward zero, so -2.679 with
                             ' format 5 gives "-2.67".
                             If MyControlDataRow("ControlFormat") > 0 AndAlso MyControlDataRow("ControlFormat") < 4 Then
-                                strLabelText = Math.Round(CDbl(strLabelText), MyControlDataRow("ControlFormat"))
+                                strLabelText = Math.Round(CDbl(strLabelText), CInt(MyControlDataRow("ControlFormat")))
                                 strLabelText = FormatNumber(strLabelText, MyControlDataRow("ControlFormat"), TriState.UseDefault, TriState.UseDefault, TriState.False)
                             ElseIf MyControlDataRow("ControlFormat") > 3 Then
                                 If MyControlDataRow("ControlFormat") = 4 Then
@@ -252,7 +252,7 @@ Partial Public Class clsiTextSharpClass
                             ' on the next line.
                             If MyControlDataRow("ControlFormat") <> String.Empty Then
                                 If MyControlDataRow("ControlFormat") > 0 Then
-                                    strLabelText = Math.Round(CDbl(strLabelText), MyControlDataRow("ControlFormat"))
+                                    strLabelText = Math.Round(CDbl(strLabelText), CInt(MyControlDataRow("ControlFormat")))
                                 End If
                                 strLabelText = FormatNumber(strLabelText, MyControlDataRow("ControlFormat"), TriState.UseDefault, TriState.UseDefault, TriState.False)
                             End If

@@ -158,7 +158,7 @@ Public Module modStructures
         Signature_L1_ReasonCategory_Name = 65
         Signature_L2_ReasonCategory_Name = 66
         Signature_L3_ReasonCategory_Name = 67
-        AutoProcessGraph = 68
+        AutoProcessGraph = Control_Type.TextLabel
         Event_Name = Control_Type.EventName
         Event_Start_DateandTime = Control_Type.EventStartDateTime
         Event_End_DateandTime = Control_Type.EventEndDateTime

@@ -9,7 +9,7 @@ Public Module TestHome
 
     Public ReadOnly Property RepoBin As String
         Get
-            Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(TestHome).Assembly.Location), "..", "..", "..", "..", "..", "bin"))
+            Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(New Uri(GetType(TestHome).Assembly.CodeBase).LocalPath), "..", "..", "..", "..", "..", "bin"))
         End Get
     End Property
 

@@ -1,0 +1,102 @@
+Imports System.IO
+Imports ZalnoLix
+
+' The engine keeps its state in shared modules (modDeclaration, modStructures), so tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A report defined in a copy of the shipped Config_DB: one DS data table whose header row holds two labels
+''' and whose data row holds two tags of an SQLite source, loaded the way Report_Schedule loads it.
+''' </summary>
+Public Class EngineReportTests
+
+    Private Shared Function Insert(strQuery As String) As Long
+        Dim lngId As Long = modSQLite.InsertSQLLiteRecordQuery(strQuery, modDeclaration.strConfigDBName, False)
+        Assert.True(lngId <> 0, modDeclaration.strSQlError & " " & strQuery)
+        Return lngId
+    End Function
+
+    Private Shared Function DefineReport(strOutput As String) As Long
+        TestHome.Prepare()
+        Dim strDir As String = Path.Combine(Path.GetTempPath(), "EngineReportTests_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strDir)
+        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
+        modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
+        ' The plant's data source: an SQLite file with one column per tag.
+        Dim strSource As String = Path.Combine(strDir, "Plant.db")
+        File.Copy(Path.Combine(strDir, "Config_DB.db"), strSource)
+        modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
+            "INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5, 1.25), ('2024-01-05 10:01:00', 22.75, 1.5)", strSource, False)
+
+        Dim lngSourceId As Long = Insert("INSERT INTO Source_Config (SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES ('SQLite', 'Plant', '" & strSource & "', 'ProcessLog', 'LogDateTime')")
+        Dim lngReportId As Long = Insert("INSERT INTO Reports (ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES ('Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', '" & strOutput & "')")
+        Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (" & lngReportId & ", 1, 'DAT', 'DS', 1, 2, 2, '2', 1, '')")
+        For Each objCell As Object() In New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}}
+            Dim lngCellId As Long = Insert("INSERT INTO Reports_Tables_Cells (TableId, ReportId, RowNo, RowSpan, ColumnNo, ColSpan, CellBgColor, CellBorder, CellAlignment, CellWidth, CellHeight, CellPadding, ControlAlignment, CellRotation) VALUES (" & lngTableId & ", " & lngReportId & ", " & objCell(0) & ", 0, " & objCell(1) & ", 0, 'White', 15, 32, 40, 0, '2,2,2,2', 32, 0)")
+            Dim lngControlId As Long = Insert("INSERT INTO Reports_Tables_Cells_Controls (CellId, ReportId, ControlType) VALUES (" & lngCellId & ", " & lngReportId & ", " & objCell(2) & ")")
+            Dim strTagConfigId As String = "NULL"
+            If objCell(4) <> "" Then strTagConfigId = Insert("INSERT INTO Tag_Configuration (SourceId, SourceType, TagName, TagPath, TagId) VALUES (" & lngSourceId & ", 'SQLite', '" & objCell(4) & "', '" & objCell(4) & "', '" & objCell(4) & "')").ToString
+            Insert("INSERT INTO Reports_Tables_Cells_Controls_Tags (ControlId, ReportId, TagConfigId, TagType, ControlText, ControlColor, ControlFonts, ControlFormat, ControlDataPosition, ReplaceTextCondition, ReplaceFontCondition, ReplaceColorCondition) VALUES (" & lngControlId & ", " & lngReportId & ", " & strTagConfigId & ", 'N', '" & objCell(3) & "', '#000000', 'Arial, 9pt', '2', '0', '', '', '')")
+        Next
+
+        ' What Report_Schedule.GenerateReport and PopulateTagDataTable load before CreateReport.
+        Dim strId As String = lngReportId.ToString
+        modDeclaration.ApplicationSetup_DT = modSQLite.GetSQLiteDataTable("Select * from ApplicationSetup", modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tables_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports_Tables where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tables_Cells_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tables_Cells_Controls_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tables_Cells_Controls_Tags_DT = modSQLite.GetSQLiteDataTable("SELECT RTCCT.*,TC.TagName,TC.TagPath FROM Reports_Tables_Cells_Controls_Tags RTCCT Left Outer Join Tag_Configuration TC on TC.TagConfigId=RTCCT.TagConfigId where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tables_Cells_Controls_Graph_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls_Tags_Graph where ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modDeclaration.Reports_Tag_DataTable = modSQLite.GetSQLiteDataTable("SELECT RTCCT.ControlTagId,RTCCT.TagConfigId,RTCCT.UnitId,ControlType,TagPath,TagId,TagGroup,RTCCT.ControlText,SC.*,RT.*,RTC.RowNo,RTC.ColumnNo,RT.ReportSection,RT.SummaryTableRows,SummarySectionDisplay " &
+            "FROM Reports_Tables_Cells_Controls_Tags RTCCT INNER JOIN Reports_Tables_Cells_Controls RTCC ON RTCCT.ControlId=RTCC.ControlId INNER JOIN Reports_Tables_Cells RTC ON RTCC.CellId = RTC.CellId " &
+            "INNER JOIN Reports_Tables RT ON RTC.TableId = RT.TableId INNER JOIN Tag_Configuration TC ON RTCCT.TagConfigId = TC.TagConfigId INNER JOIN Source_Config SC ON SC.SourceId=TC.SourceId WHERE RTCC.ReportId=" & strId, modDeclaration.strConfigDBName, False)
+        modStructures.CreateReportFormDataTable()
+        Dim drForm As DataRow = modStructures.ReportFormDataTable.Rows.Add()
+        For Each objColumn As DataColumn In modStructures.ReportFormDataTable.Columns
+            If objColumn.DataType Is GetType(String) Then drForm(objColumn) = String.Empty
+        Next
+        drForm("FromDateTime") = "2024-01-05 10:00:00"
+        drForm("ToDateTime") = "2024-01-05 11:00:00"
+        drForm("PrintDateTime") = "2024-01-05 12:00:00"
+        drForm("ReportId") = strId
+        drForm("ReportType") = "DL"
+        drForm("ReportTypeTitle") = "Data Log"
+        drForm("ReportName") = "Plant Log"
+        drForm("LogIntervalType") = "M"
+        drForm("LogInterval") = "1 (In Min)"
+        drForm("CurrentUser") = "Auto Schedule"
+        modDeclaration.intLogInterval = 60
+        Return lngReportId
+    End Function
+
+    <Fact>
+    Public Sub CreateReport_WritesThePdfOfTheSQLiteSource()
+        Dim lngReportId As Long = DefineReport("PDF")
+        Dim objReport As New clsCreateReport_1_1
+        objReport.CreateReport(lngReportId, "R", New System.ComponentModel.BackgroundWorker, True)
+
+        Assert.True(File.Exists(modDeclaration.pdfPath), modDeclaration.pdfPath)
+        Dim objReader As New iTextSharp.text.pdf.PdfReader(modDeclaration.pdfPath)
+        Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
+        For Each strText As String In {"Temperature", "Pressure", "21.50", "22.75", "1.25", "1.50"}
+            Assert.Contains("(" & strText & ")", strPage)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CreateReport_WritesTheSameReportAsXlsx()
+        Dim lngReportId As Long = DefineReport("XLS")
+        Dim objReport As New clsCreateReport_1_1
+        objReport.CreateReport(lngReportId, "R", New System.ComponentModel.BackgroundWorker, True)
+
+        Assert.EndsWith(".xlsx", modDeclaration.pdfPath)
+        Using objBook As New ClosedXML.Excel.XLWorkbook(modDeclaration.pdfPath)
+            Dim lstCells As List(Of String) = objBook.Worksheet(1).CellsUsed().Select(Function(c) c.GetString()).ToList()
+            For Each strText As String In {"Temperature", "Pressure", "21.5", "22.75", "1.25", "1.5"}
+                Assert.Contains(strText, lstCells)
+            Next
+        End Using
+    End Sub
+
+End Class
