@@ -245,7 +245,7 @@ Public Class clsOPCHDA
     ''' missing or disconnected, when any tag fails validation, or when the read fails. Errors go to
     ''' strOPCError and FuncEx, and to a message box when blnMsgBoxAlert is True.
     ''' </summary>
-    Function ReadTagValue(ByVal MyTagDataTable As DataTable, ByVal dtpFromDate As String, ByVal dtpToDate As String, ByVal lngInterval As Long, ByVal objHDAOPCServer As Opc.Hda.Server, ByVal objBackGroundWorker As System.ComponentModel.BackgroundWorker, _
+    Function ReadTagValue_BAK(ByVal MyTagDataTable As DataTable, ByVal dtpFromDate As String, ByVal dtpToDate As String, ByVal lngInterval As Long, ByVal objHDAOPCServer As Opc.Hda.Server, ByVal objBackGroundWorker As System.ComponentModel.BackgroundWorker, _
                                             Optional ByVal TableType As String = "", Optional blnMsgBoxAlert As Boolean = True, Optional ByRef strOPCError As String = "", Optional ByRef FuncEx As Exception = Nothing) As DataTable
         Dim objOPCItem As ItemIdentifier
         strOPCErrorMessage = String.Empty
@@ -454,7 +454,7 @@ Public Class clsOPCHDA
 
                 ' This is set only after every collection is merged. If the read throws, the
                 ' function returns Nothing but still releases the items.
-                ReadTagValue = myDataTabel
+                ReadTagValue_BAK = myDataTabel
 
             Catch ex As Exception
                 strOPCErrorMessage = ex.Message & vbCrLf & vbCrLf & " SYSTEM BUSY PLEASE TRY AFTER 5 MINS (" & intSteps.ToString & ")"
@@ -492,9 +492,9 @@ Public Class clsOPCHDA
     ''' <summary>
     ''' Builds one row per sample instead of one per timestamp, with TagConfigId, TagPath,
     ''' LogDateTime and TagValue. TagValue is Decimal for "MKT" tables and String otherwise.
-    ''' Validation, error handling and item release follow ReadTagValue.
+    ''' Validation, error handling and item release follow ReadTagValue_BAK.
     ''' </summary>
-    Function ReadTagValue_BAK(ByVal MyTagDataTable As DataTable, ByVal dtpFromDate As String, ByVal dtpToDate As String, ByVal lngInterval As Long, ByVal objHDAOPCServer As Opc.Hda.Server, ByVal objBackGroundWorker As System.ComponentModel.BackgroundWorker, _
+    Function ReadTagValue(ByVal MyTagDataTable As DataTable, ByVal dtpFromDate As String, ByVal dtpToDate As String, ByVal lngInterval As Long, ByVal objHDAOPCServer As Opc.Hda.Server, ByVal objBackGroundWorker As System.ComponentModel.BackgroundWorker, _
                                             Optional ByVal TableType As String = "", Optional blnMsgBoxAlert As Boolean = True, Optional ByRef strOPCError As String = "", Optional ByRef FuncEx As Exception = Nothing) As DataTable
         Dim objOPCItem As ItemIdentifier
         strOPCErrorMessage = String.Empty
@@ -696,7 +696,7 @@ Public Class clsOPCHDA
 
                 WriteErrorLogFile("NORTHWIND COMPLETE ADDING TAGS:- " & TranslateDateTime(Now))
 
-                ReadTagValue_BAK = myDataTabel
+                ReadTagValue = myDataTabel
 
             Catch ex As Exception
                 strOPCErrorMessage = ex.Message & vbCrLf & vbCrLf & " SYSTEM BUSY PLEASE TRY AFTER 5 MINS (" & intSteps.ToString & ")"
