@@ -27,6 +27,7 @@ Partial Class ucTagSelection
         Me.cmbTag = New System.Windows.Forms.ComboBox()
         Me.Label6 = New System.Windows.Forms.Label()
         Me.cmdAddTag = New System.Windows.Forms.Button()
+        Me.cmdClose = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'lstTags
@@ -75,6 +76,16 @@ Partial Class ucTagSelection
         Me.cmdAddTag.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.cmdAddTag.UseVisualStyleBackColor = False
         '
+        'cmdClose
+        '
+        Me.cmdClose.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cmdClose.Location = New System.Drawing.Point(3, 280)
+        Me.cmdClose.Name = "cmdClose"
+        Me.cmdClose.Size = New System.Drawing.Size(68, 30)
+        Me.cmdClose.TabIndex = 274
+        Me.cmdClose.Text = "&Close"
+        Me.cmdClose.Visible = False
+        '
         'ucTagSelection
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -83,6 +94,7 @@ Partial Class ucTagSelection
         Me.Controls.Add(Me.cmdAddTag)
         Me.Controls.Add(Me.cmbTag)
         Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.cmdClose)
         Me.Name = "ucTagSelection"
         Me.Size = New System.Drawing.Size(492, 323)
         Me.ResumeLayout(False)
@@ -93,4 +105,5 @@ Partial Class ucTagSelection
     Friend WithEvents cmdAddTag As Button
     Friend WithEvents cmbTag As ComboBox
     Friend WithEvents Label6 As Label
+    Friend WithEvents cmdClose As Button
 End Class
