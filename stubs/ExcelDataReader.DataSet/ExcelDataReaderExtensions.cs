@@ -22,7 +22,7 @@ namespace ExcelDataReader
                 while (reader.Read())
                 {
                     var objValues = new object[reader.FieldCount];
-                    reader.GetValues(objValues);
+                    for (int i = 0; i < objValues.Length; i++) objValues[i] = reader.GetValue(i);
                     lstRows.Add(objValues);
                 }
                 var dtSheet = new DataTable(reader.Name);
