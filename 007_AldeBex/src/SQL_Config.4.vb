@@ -335,4 +335,224 @@ Partial Public Class SQL_Config
             MsgBox("RECORD UPDATED SUCESSFULLY", MsgBoxStyle.Information, Nothing)
         End If
     End Sub
+    ''' <summary>
+    ''' The required fields of the form (the labels marked *). The table fields are skipped when the
+    ''' run-time tool hides them or a custom query takes their place.
+    ''' </summary>
+    Private Function ValidateSQL() As Boolean
+        ValidateSQL = False
+        If txtSQLAlias.Text.Trim = String.Empty Then
+            MsgBox("PLEASE ENTER SQL ALIAS NAME", vbInformation)
+            txtSQLAlias.Focus()
+            Exit Function
+        End If
+        If cmbSQLServer.Text.Trim = String.Empty Then
+            MsgBox("PLEASE ENTER SQL SERVER NAME", vbInformation)
+            cmbSQLServer.Focus()
+            Exit Function
+        End If
+        If cmbAuthentication.SelectedIndex = 1 Then
+            If txtSQLUserName.Text.Trim = String.Empty Then
+                MsgBox("PLEASE ENTER SQL DATABASE USER NAME", vbInformation)
+                txtSQLUserName.Focus()
+                Exit Function
+            End If
+            If txtSQLPassword.Text.Trim = String.Empty Then
+                MsgBox("PLEASE ENTER SQL DATABASE PASSWORD", vbInformation)
+                txtSQLPassword.Focus()
+                Exit Function
+            End If
+        End If
+        If txtPort.Text.Trim = String.Empty Then
+            MsgBox("PLEASE ENTER PORT", vbInformation)
+            txtPort.Focus()
+            Exit Function
+        End If
+        If cmbDatabase.Text.Trim = String.Empty Then
+            MsgBox("PLEASE ENTER SQL DATABASE NAME", vbInformation)
+            cmbDatabase.Focus()
+            Exit Function
+        End If
+        If txtTimeOffSet.Text.Trim = String.Empty Then
+            MsgBox("PLEASE ENTER TIME OFFSET", vbInformation)
+            txtTimeOffSet.Focus()
+            Exit Function
+        End If
+        If intApplicationType <> 1 AndAlso txtCustomQuery.Text.Trim = String.Empty Then
+            If cmbTableType.SelectedIndex < 0 Then
+                MsgBox("PLEASE SELECT TABLE TYPE", vbInformation)
+                cmbTableType.Focus()
+                Exit Function
+            End If
+            If cmbDataTable.Text.Trim = String.Empty Then
+                MsgBox("PLEASE SELECT DATA TABLE", vbInformation)
+                cmbDataTable.Focus()
+                Exit Function
+            End If
+            If cmbDateTimeCol.Text.Trim = String.Empty Then
+                MsgBox("PLEASE SELECT DATE TIME COL", vbInformation)
+                cmbDateTimeCol.Focus()
+                Exit Function
+            End If
+        End If
+        ValidateSQL = True
+    End Function
+
+    ''' <summary>
+    ''' PCS alarm and event sources keep the PCS 7 project UID in BadQualityValue, which the tag
+    ''' screen and the engine pass as @projectUID to the message-table procedure.
+    ''' </summary>
+    Private Sub SavePCSSourceProjectId()
+        Dim strProjectId As String = GetSQLiteDataString("Select BadQualityValue From Source_Config Where SourceId=" & Val(txtRecordId.Text), strConfigDBName)
+        strProjectId = InputBox("PLEASE ENTER PCS 7 PROJECT UID", lblFormName.Text, strProjectId).Trim
+        If strProjectId = String.Empty Then Exit Sub
+        ExecuteSQLiteQuery("Update Source_Config Set BadQualityValue=@p0 Where SourceId=@p1", Params(strProjectId, Val(txtRecordId.Text)))
+    End Sub
+
+    Private Sub Label3_Click(sender As Object, e As EventArgs) Handles Label3.Click
+        cmbAuthentication.Focus()
+    End Sub
+
+    Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+
+    Private Sub cmdSQLServer_Click(sender As Object, e As EventArgs) Handles cmdSQLServer.Click
+        Try
+            cmbSQLServer.Items.Clear() : DisplayPleaseWaitControl(frmWait, True) : Delay(1)
+            Dim dt As DataTable = System.Data.Sql.SqlDataSourceEnumerator.Instance.GetDataSources()
+            For Each rowEach As DataRow In dt.Rows
+                If rowEach("InstanceName").ToString = rowEach("ServerName").ToString Then
+                    cmbSQLServer.Items.Add(rowEach("InstanceName"))
+                Else
+                    cmbSQLServer.Items.Add(rowEach("ServerName") & "\" & rowEach("InstanceName"))
+                End If
+            Next
+            DisplayPleaseWaitControl(frmWait, False)
+        Catch ex As Exception
+            DisplayPleaseWaitControl(frmWait, False)
+            MsgBox(ex.Message, vbInformation)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs a query on the server and database of the form (the connection CheckSQLConnectivity
+    ''' builds) and gives the values of its first column; Nothing when it cannot connect.
+    ''' </summary>
+    Private Function GetServerList(ByVal strListQuery As String) As List(Of String)
+        Dim lstValues As New List(Of String)
+        Try
+            DisplayPleaseWaitControl(frmWait, True)
+            Delay(1)
+            CheckSQLConnectivity()
+            Using cnn As New SqlConnection(strSQlConnectionString)
+                cnn.Open()
+                Using command = New SqlCommand(strListQuery, cnn)
+                    Using reader = command.ExecuteReader
+                        While reader.Read()
+                            lstValues.Add(reader(0).ToString)
+                        End While
+                    End Using
+                End Using
+            End Using
+            DisplayPleaseWaitControl(frmWait, False)
+        Catch ex As Exception
+            DisplayPleaseWaitControl(frmWait, False)
+            MsgBox(ex.Message, vbInformation)
+            Return Nothing
+        End Try
+        Return lstValues
+    End Function
+
+    Private Sub FillCombo(ByVal lstValues As List(Of String), ByVal ParamArray cmbObjects() As ComboBox)
+        If lstValues Is Nothing Then Exit Sub
+        For Each cmbObj As ComboBox In cmbObjects
+            Dim strText As String = cmbObj.Text
+            cmbObj.Items.Clear()
+            cmbObj.Items.AddRange(lstValues.ToArray)
+            cmbObj.Text = strText
+        Next
+    End Sub
+
+    Private Sub cmbSQLDatabase_Click(sender As Object, e As EventArgs) Handles cmbSQLDatabase.Click
+        Dim strDatabase As String = cmbDatabase.Text
+        cmbDatabase.Text = String.Empty
+        Dim lstDatabases As List(Of String) = GetServerList("SELECT name from sys.databases WHERE database_id > 4 Order By name")
+        cmbDatabase.Text = strDatabase
+        FillCombo(lstDatabases, cmbDatabase)
+    End Sub
+
+    Private Sub cmdSQLTable_Click(sender As Object, e As EventArgs) Handles cmdSQLTable.Click
+        FillCombo(GetServerList("SELECT TABLE_SCHEMA + '.' + TABLE_NAME FROM INFORMATION_SCHEMA.TABLES Order By TABLE_SCHEMA,TABLE_NAME"), cmbDataTable, cmbSDataTable, cmbDDataTable)
+    End Sub
+
+    Private Sub cmdSQLTable1_Click(sender As Object, e As EventArgs) Handles cmdSQLTable1.Click
+        FillCombo(GetServerList("SELECT TABLE_SCHEMA + '.' + TABLE_NAME FROM INFORMATION_SCHEMA.TABLES Order By TABLE_SCHEMA,TABLE_NAME"), cmbTagTable)
+    End Sub
+
+    ''' <summary>
+    ''' The column names of a table chosen or typed as schema.table (or table).
+    ''' </summary>
+    Private Function GetTableColumns(ByVal strTable As String) As List(Of String)
+        If strTable.Trim = String.Empty Or cmbSQLServer.Text.Trim = String.Empty Then Return Nothing
+        Dim strParts() As String = strTable.Replace("[", "").Replace("]", "").Split(".")
+        Return GetServerList("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME='" & ReplaceStr1(strParts(strParts.Length - 1)) & "'" & IIf(strParts.Length > 1, " AND TABLE_SCHEMA='" & ReplaceStr1(strParts(0)) & "'", "") & " Order By ORDINAL_POSITION")
+    End Function
+
+    Private Sub cmbDataTable_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDataTable.SelectedIndexChanged, cmbDataTable.Validated
+        FillCombo(GetTableColumns(cmbDataTable.Text), cmbDateTimeCol, cmbTagValueCol, cmbTagIdValueCol, cmbUnitFilterCol, cmbProductFilterCol)
+    End Sub
+
+    Private Sub cmbTagTable_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTagTable.SelectedIndexChanged, cmbTagTable.Validated
+        FillCombo(GetTableColumns(cmbTagTable.Text), cmbTagIdCol, cmbTagPathCol)
+    End Sub
+
+    ''' <summary>
+    ''' The column names are saved from the text, so typed names are only trimmed.
+    ''' </summary>
+    Private Sub Column_Validated(sender As Object, e As EventArgs) Handles cmbDateTimeCol.Validated, cmbTagValueCol.Validated, cmbTagIdCol.Validated, cmbTagPathCol.Validated, cmbUnitFilterCol.Validated, cmbProductFilterCol.Validated, cmbTagValueCol.SelectedIndexChanged
+        If sender.Text <> sender.Text.Trim Then sender.Text = sender.Text.Trim
+    End Sub
+
+    ''' <summary>
+    ''' Column (C) and batch (B) tables hold one column per tag and need no tag table; the other
+    ''' types keep tags in a tag table and values in rows of the data tables.
+    ''' </summary>
+    Private Sub cmbTableType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTableType.SelectedIndexChanged
+        If intApplicationType = 1 Then Exit Sub
+        Dim blnRowTable As Boolean = Not (cmbTableType.SelectedValue & "" = "C" Or cmbTableType.SelectedValue & "" = "B")
+        pnlTagTable.Visible = blnRowTable
+        lblTagValueCol.Visible = blnRowTable : cmbTagValueCol.Visible = blnRowTable
+        lblTagIdValueCol.Visible = blnRowTable : cmbTagIdValueCol.Visible = blnRowTable
+        lblSDataTable.Visible = blnRowTable : cmbSDataTable.Visible = blnRowTable
+        lblDDataTable.Visible = blnRowTable : cmbDDataTable.Visible = blnRowTable
+    End Sub
+
+    Private Sub cmdStartTimeWhereClause_Click(sender As Object, e As EventArgs) Handles cmdStartTimeWhereClause.Click, cmdEndTimeWhereClause.Click
+        If txtRecordId.Text.Trim = String.Empty Then
+            MsgBox("PLEASE SAVE OR SELECT SQL SOURCE", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        objWhereClause.frmActiveForm = Me
+        objWhereClause.txtTableId.Text = txtRecordId.Text
+        objWhereClause.Name = "SC"
+        objWhereClause.Tag = sender.Tag
+        objWhereClause.Visible = True
+        objWhereClause.Timer1.Enabled = True
+        objWhereClause.BringToFront()
+    End Sub
+
+    ''' <summary>
+    ''' The offset is subtracted from times by the engine, so only digits are taken.
+    ''' </summary>
+    Private Sub txtTimeOffSet_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtTimeOffSet.KeyPress
+        If Asc(e.KeyChar) <> 13 AndAlso Asc(e.KeyChar) <> 8 AndAlso Not Char.IsDigit(e.KeyChar) Then
+            e.Handled = True
+        End If
+    End Sub
+
+    Private Sub txtTimeOffSet_TextChanged(sender As Object, e As EventArgs) Handles txtTimeOffSet.TextChanged
+        Dim strDigits As String = New String(txtTimeOffSet.Text.Where(Function(c) Char.IsDigit(c)).ToArray)
+        If strDigits <> txtTimeOffSet.Text Then txtTimeOffSet.Text = strDigits
+    End Sub
 End Class

@@ -125,7 +125,7 @@ Partial Public Class Tag_Import
                          vbCrLf & "                        ON RTCCT.ControlId=RTCC.ControlId" &
                          vbCrLf & "                        LEFT OUTER JOIN Tag_Configuration TC On TC.TagConfigId=RTCCT.Axsis_TagConfigId" &
                          vbCrLf & "                        WHERE RT.ReportId=" & CLng(Val(strSource_Report_Id)) & " AND ReportSection='DS'" &
-                         vbCrLf & "                        AND (ControlType='" & ReportControlType.Graph & "')"
+                         vbCrLf & "                        AND (ControlType='" & Control_Type.Graph & "')"
 
             MyReportTagDataTable = modSQLite.GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
 

@@ -22,3 +22,33 @@ End Enum
 Public Enum enmBrandId
     app_gmp = 5
 End Enum
+
+''' <summary>
+''' The choices TableCellControlProperties offers in its property grid for the Reports_Tables and
+''' Reports_Tables_Cells columns the engine reads: PageBreakAfter 1 starts a new page after the table,
+''' TableFlowBreak numbers the rows of horizontally flowing tables (0 none), ControlAlignment 0 stacks
+''' a cell's controls and any other value sets them side by side.
+''' </summary>
+Public Enum Page_Break
+    No = 0
+    Yes = 1
+End Enum
+
+Public Enum Table_Border
+    No = 0
+    Yes = 1
+End Enum
+
+Public Enum Table_Flow_Break
+    No_Break = 0
+    Break_1 = 1
+    Break_2 = 2
+    Break_3 = 3
+    Break_4 = 4
+    Break_5 = 5
+End Enum
+
+Public Enum Control_Aligment
+    Vertical = 0
+    Horizontal = 1
+End Enum
