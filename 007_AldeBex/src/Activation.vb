@@ -8,7 +8,7 @@ Public NotInheritable Class Activation
 
         lblApplicationName.Text = strApplicationName
         If IO.File.Exists(Application.StartupPath & "\Images\Activation.jpg") = True Then
-            BackgroundImage = Image.FromFile(Application.StartupPath & "\Images\Activation.jpg")
+            BackgroundImage = Image.FromFile((Application.StartupPath & "\Images\Activation.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
     End Sub
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click

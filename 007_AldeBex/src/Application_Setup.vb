@@ -130,7 +130,7 @@ Public Class Application_Setup
     Public Sub ResizeImage(ByVal originalPath As String, ByVal originalFileName As String, ByVal newPath As String, ByVal newFileName As String, ByVal maximumWidth As Int32, _
                           ByVal maximumHeight As Int32, ByVal enforceRatio As Boolean, ByVal addPadding As Boolean)
         ' GDI+ keeps the source file open until the image is disposed.
-        Dim originalImage As Image = Image.FromFile(originalPath)
+        Dim originalImage As Image = Image.FromFile(originalPath.Replace("\", IO.Path.DirectorySeparatorChar))
 
         Dim encoders As System.Drawing.Imaging.ImageCodecInfo() = System.Drawing.Imaging.ImageCodecInfo.GetImageEncoders()
         Dim Params As New System.Drawing.Imaging.EncoderParameters(1)
@@ -197,7 +197,7 @@ Public Class Application_Setup
             thumbnailGraph.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
 
             thumbnailGraph.DrawImage(originalImage, padLeft, padTop, destinationWidth, destinationHeight)
-            thumbnailBitmap.Save(newPath & "\" & newFileName, encoders(1), Params)
+            thumbnailBitmap.Save((newPath & "\" & newFileName).Replace("\", IO.Path.DirectorySeparatorChar), encoders(1), Params)
 
             thumbnailGraph.Dispose()
             originalImage.Dispose()

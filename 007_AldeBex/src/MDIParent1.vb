@@ -71,7 +71,7 @@ Public Class MDIParent1
         ' The background is scaled to the form's size at load time. If the file is missing or
         ' unreadable, the form keeps its plain background.
         Try
-            Me.BackgroundImage = New Bitmap(Image.FromFile(Application.StartupPath & "\Images\main-bg.jpg"), New System.Drawing.Size(Me.Width, Me.Height))
+            Me.BackgroundImage = New Bitmap(Image.FromFile((Application.StartupPath & "\Images\main-bg.jpg").Replace("\", IO.Path.DirectorySeparatorChar)), New System.Drawing.Size(Me.Width, Me.Height))
         Catch ex As Exception
         End Try
     End Sub
@@ -114,7 +114,7 @@ Public Class MDIParent1
 
                     mnuModuleRight.ForeColor = Color.FromArgb(45, 37, 88)
 
-                    mnuModuleRight.Image = Image.FromFile(strIcon)
+                    mnuModuleRight.Image = Image.FromFile(strIcon.Replace("\", IO.Path.DirectorySeparatorChar))
                 End If
             Else
                 'sub menu for level menu items
@@ -133,7 +133,7 @@ Public Class MDIParent1
                     Else
                         strIcon = strStartupPath & "default.png"
                     End If
-                    mnuModuleChildRight.Image = Image.FromFile(strIcon)
+                    mnuModuleChildRight.Image = Image.FromFile(strIcon.Replace("\", IO.Path.DirectorySeparatorChar))
                     ' The tag has the form "Command@AEDP", with one digit each for the add, edit,
                     ' delete and print rights. For example, "Tag_Config@1101" allows add, edit and
                     ' print but not delete. SelectedChildMenu_OnClick splits it on "@".
@@ -188,7 +188,7 @@ SetMouldeAccess_Error:
         End If
 
         If strMenuFileName <> String.Empty Then
-            Menuitem.Image = Image.FromFile(strMenuFileName)
+            Menuitem.Image = Image.FromFile(strMenuFileName.Replace("\", IO.Path.DirectorySeparatorChar))
         End If
         If intLevel = 0 Then
             MenuStrip1.Items.Add(Menuitem)

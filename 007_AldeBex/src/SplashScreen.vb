@@ -40,7 +40,7 @@ Public NotInheritable Class SplashScreen
 
         ' The background picture is optional. Without the file the panel stays plain.
         If IO.File.Exists(Application.StartupPath & "\Images\SplashScreen.jpg") = True Then
-            pnlBg.BackgroundImage = Image.FromFile(Application.StartupPath & "\Images\SplashScreen.jpg")
+            pnlBg.BackgroundImage = Image.FromFile((Application.StartupPath & "\Images\SplashScreen.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
 

@@ -1,4 +1,3 @@
-Imports Proficy.Historian.ClientAccess.API
 Imports AldeBex_Class
 Imports Microsoft.Win32.TaskScheduler
 Public Class Tag_Grouping
