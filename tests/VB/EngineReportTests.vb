@@ -9,6 +9,7 @@ Imports ZalnoLix
 ''' and whose data row holds two tags of an SQLite source, loaded the way Report_Schedule loads it.
 ''' </summary>
 Public Class EngineReportTests
+    Inherits EngineConfigCopy
 
     Private Shared Function Insert(strQuery As String) As Long
         Dim lngId As Long = modSQLite.InsertSQLLiteRecordQuery(strQuery, modDeclaration.strConfigDBName, False)
@@ -16,12 +17,8 @@ Public Class EngineReportTests
         Return lngId
     End Function
 
-    Private Shared Function DefineReport(strOutput As String) As Long
+    Private Function DefineReport(strOutput As String) As Long
         TestHome.Prepare()
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "EngineReportTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strDir)
-        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
-        modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
         ' The plant's data source: an SQLite file with one column per tag.
         Dim strSource As String = Path.Combine(strDir, "Plant.db")
         File.Copy(Path.Combine(strDir, "Config_DB.db"), strSource)

@@ -5,13 +5,7 @@ Imports ZalnoLix
 ''' modSQLite's return values on a copy of the shipped Config_DB, as its callers test them.
 ''' </summary>
 Public Class EngineSQLiteTests
-
-    Public Sub New()
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "EngineSQLiteTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strDir)
-        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
-        modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
-    End Sub
+    Inherits EngineConfigCopy
 
     <Fact>
     Public Sub QueriesReturnTheirResultsOnSuccess()
@@ -37,4 +31,23 @@ Public Class EngineSQLiteTests
         Assert.NotEqual(String.Empty, modSQLite.ConnectSQLiteDatbase())
     End Sub
 
+End Class
+
+''' <summary>
+''' Points modDeclaration.strDBPath at a fresh copy of the shipped Config_DB for one test and back afterwards.
+''' </summary>
+Public MustInherit Class EngineConfigCopy
+    Implements IDisposable
+    Private ReadOnly strOldDBPath As String = modDeclaration.strDBPath
+    Protected ReadOnly strDir As String = Path.Combine(Path.GetTempPath(), "EngineTests_" & Guid.NewGuid().ToString("N"))
+
+    Protected Sub New()
+        Directory.CreateDirectory(strDir)
+        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
+        modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        modDeclaration.strDBPath = strOldDBPath
+    End Sub
 End Class

@@ -7,13 +7,10 @@ Imports ZalnoLix
 ''' make the stored comma list, and a stored list is shown again.
 ''' </summary>
 Public Class EngineTagSelectionTests
+    Inherits EngineConfigCopy
 
     <Fact>
     Public Sub AddedTagsMakeTheListThatDisplayTagsShowsAgain()
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "EngineTagSelectionTests_" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strDir)
-        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
-        modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
         Dim lngTT As Long = modSQLite.InsertSQLLiteRecordQuery("INSERT INTO Tag_Configuration (SourceId, TagName, TagPath) VALUES (4, 'TT101', 'Line1.TT101')", "Config_DB.db", False)
         Dim lngPT As Long = modSQLite.InsertSQLLiteRecordQuery("INSERT INTO Tag_Configuration (SourceId, TagName, TagPath) VALUES (4, 'PT102', 'Line1.PT102')", "Config_DB.db", False)
 
