@@ -262,14 +262,14 @@ Partial Public Class Report_Builder
         Try
             Dim imgLogo As Image = Nothing
             If File.Exists(Application.StartupPath & "\Logo\Logo_R.jpg") Then
-                picRightLogo.ImageLocation = Application.StartupPath & "\Logo\Logo_R.jpg"
-                imgLogo = Image.FromFile(Application.StartupPath & "\Logo\Logo_R.jpg")
+                picRightLogo.ImageLocation = (Application.StartupPath & "\Logo\Logo_R.jpg").Replace("\", IO.Path.DirectorySeparatorChar)
+                imgLogo = Image.FromFile((Application.StartupPath & "\Logo\Logo_R.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
                 picRightLogo.BackgroundImage = imgLogo
                 picRightLogo.BackgroundImageLayout = ImageLayout.Stretch
                 picRightLogo.SizeMode = PictureBoxSizeMode.StretchImage
             End If
             If File.Exists(Application.StartupPath & "\Logo\Logo_L.jpg") Then
-                imgLogo = Image.FromFile(Application.StartupPath & "\Logo\Logo_L.jpg")
+                imgLogo = Image.FromFile((Application.StartupPath & "\Logo\Logo_L.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
                 picLeftLogo.BackgroundImage = imgLogo
                 picLeftLogo.BackgroundImageLayout = ImageLayout.Stretch
                 picLeftLogo.SizeMode = PictureBoxSizeMode.StretchImage

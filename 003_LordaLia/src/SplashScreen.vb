@@ -101,7 +101,7 @@ Public NotInheritable Class SplashScreen
         ' The image is optional, and without it the form keeps a plain background. Image.FromFile
         ' keeps the file open while the image is in use.
         If File.Exists(Application.StartupPath + "\Images\SplashScreen.jpg") Then
-            Me.BackgroundImage = Image.FromFile(Application.StartupPath + "\Images\SplashScreen.jpg")
+            Me.BackgroundImage = Image.FromFile((Application.StartupPath + "\Images\SplashScreen.jpg").Replace("\", IO.Path.DirectorySeparatorChar))
         End If
 
     End Sub
