@@ -264,7 +264,7 @@ Public Class Application_Setup
         Dim strShortFileName As String
         Dim strStartApplicationpath As String = System.Windows.Forms.Application.ExecutablePath
         Dim strApplicationPath As String
-        strApplicationPath = strStartApplicationpath.Substring(0, strStartApplicationpath.LastIndexOf("\"))
+        strApplicationPath = strStartApplicationpath.Substring(0, strStartApplicationpath.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
         With ofd
             .ShowDialog()
@@ -299,7 +299,7 @@ Public Class Application_Setup
         Dim strShortFileName As String
         Dim strStartApplicationpath As String = System.Windows.Forms.Application.ExecutablePath
         Dim strApplicationPath As String
-        strApplicationPath = strStartApplicationpath.Substring(0, strStartApplicationpath.LastIndexOf("\"))
+        strApplicationPath = strStartApplicationpath.Substring(0, strStartApplicationpath.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
         With ofd
             .ShowDialog()

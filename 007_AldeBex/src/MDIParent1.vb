@@ -49,9 +49,11 @@ Public Class MDIParent1
     End Sub
 
     ''' <summary>
-    ''' End stops the whole process at once, so closing this window ends the application.
+    ''' End stops the whole process at once, so closing this window ends the application; Log Out
+    ''' (intLogOut = 1) closes it only, and the login shows again.
     ''' </summary>
     Private Sub MDIParent1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If intLogOut = 1 Then Exit Sub
         End
     End Sub
     Private Sub MDIParent1_Load(sender As Object, e As EventArgs) Handles Me.Load

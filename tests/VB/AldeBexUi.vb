@@ -1,43 +1,66 @@
+Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Drives 007's own forms in the test host: Prepare copies bin/Data etc. beside the test host and
-''' resets the session; Answer starts a timer on the test's thread that answers each message box the
-''' code shows (Yes / OK) and records its text in Messages.
+''' Drives 007's own forms in the test host. Prepare copies bin/Data etc. beside the test host, points
+''' both modDeclaration copies at a fresh copy of Config_DB.db and starts a timer on the test's thread
+''' that answers each message box the code shows (Yes / OK, recording its text in Messages) and hands
+''' an open Search_Form to OnSearch.
 ''' </summary>
 Public Module AldeBexUi
     Public Messages As New List(Of String)
+    Public OnSearch As Action(Of AldeBex.Search_Form)
     Private WithEvents tmrAnswer As Timer
 
     Public Sub Prepare()
         TestHome.Prepare()
+        Dim strDir As String = Path.Combine(Path.GetTempPath(), "AldeBexTests_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(strDir)
+        File.Copy(Path.Combine(Application.StartupPath, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
+        ZalnoLix.modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
+        AldeBex.modDeclaration.strDBPath = ZalnoLix.modDeclaration.strDBPath
         Messages.Clear()
+        OnSearch = Nothing
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
     End Sub
 
-    ''' <summary>Logs in through LoginForm as the seeded user, which opens MDIParent1.</summary>
-    Public Function Login(Optional ByVal strLogin As String = "admin", Optional ByVal strPassword As String = "admin") As LoginFormResult
-        Prepare()
+    ''' <summary>Logs in through LoginForm, which opens MDIParent1.</summary>
+    Public Function Login(Optional ByVal strLogin As String = "admin", Optional ByVal strPassword As String = "admin") As AldeBex.MDIParent1
         Dim frmLogin As New AldeBex.LoginForm
         frmLogin.Show()
         frmLogin.txtLoginName.Text = strLogin
         frmLogin.txtPassword.Text = strPassword
         frmLogin.cmdLogin.PerformClick()
-        Application.DoEvents()
-        Return New LoginFormResult With {.frmLogin = frmLogin}
+        Pump()
+        Return AldeBex.My.MyProject.Forms.MDIParent1
     End Function
 
-    Public Class LoginFormResult
-        Public frmLogin As AldeBex.LoginForm
-    End Class
-
-    ''' <summary>Opens a menu entry of MDIParent1 by its command, as a click on it does.</summary>
+    ''' <summary>Opens a menu entry of MDIParent1 by its command with all rights, as a click on it does.</summary>
     Public Function OpenMenu(ByVal strCommand As String) As Form
         Dim frmMain As AldeBex.MDIParent1 = AldeBex.My.MyProject.Forms.MDIParent1
-        Dim objItem As New ToolStripMenuItem(strCommand) With {.Tag = strCommand & "@1111"}
-        frmMain.SelectedChildMenu_OnClick(objItem, EventArgs.Empty)
-        Application.DoEvents()
+        frmMain.SelectedChildMenu_OnClick(New ToolStripMenuItem(strCommand) With {.Tag = strCommand & "@1111"}, EventArgs.Empty)
+        Pump()
         Return frmMain.ActiveMdiChild
+    End Function
+
+    ''' <summary>The Settings entry of MDIParent1's menu (Change Password, About Us, Log Out, Exit).</summary>
+    Public Function SettingsItem(ByVal strText As String) As ToolStripItem
+        Dim frmMain As AldeBex.MDIParent1 = AldeBex.My.MyProject.Forms.MDIParent1
+        Return frmMain.MenuStrip1.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripItem)).First(Function(i) i.Text = strText)
+    End Function
+
+    Public Function ToolBar(ByVal frmForm As Form) As AldeBex.ucToolBar
+        Return frmForm.Controls.OfType(Of AldeBex.ucToolBar).First
+    End Function
+
+    ''' <summary>Double-clicks the Search_Form row whose cells hold strText, as the user picks a record.</summary>
+    Public Sub PickRow(ByVal frmSearch As AldeBex.Search_Form, ByVal strText As String)
+        Dim intRow As Integer = frmSearch.grdSearch.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) c.Value & "" = strText)).Index
+        frmSearch.GetType.GetMethod("grdSearch_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmSearch, {frmSearch.grdSearch, New DataGridViewCellEventArgs(1, intRow)})
+    End Sub
+
+    Public Function Query(ByVal strQuery As String) As DataTable
+        Return ZalnoLix.modSQLite.GetSQLiteDataTable(strQuery, "Config_DB.db", False)
     End Function
 
     Public Sub Pump(Optional ByVal intMilliseconds As Integer = 300)
@@ -50,12 +73,19 @@ Public Module AldeBexUi
 
     Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
-            If Not frmOpen.GetType.Name.Contains("MessageBox") Then Continue For
-            Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")
-            Dim cmdButtons() As Button = frmOpen.GetType.GetField("buttons", objFlags).GetValue(frmOpen)
-            Dim cmdAnswer As Button = cmdButtons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (b.DialogResult = DialogResult.Yes Or b.DialogResult = DialogResult.OK))
-            If cmdAnswer IsNot Nothing Then cmdAnswer.PerformClick() Else frmOpen.Close()
+            If TypeOf frmOpen Is AldeBex.Search_Form AndAlso OnSearch IsNot Nothing AndAlso frmOpen.Visible Then
+                Dim frmSearch As AldeBex.Search_Form = frmOpen
+                If frmSearch.grdSearch.Rows.Count = 0 Then Continue For
+                Dim objAction = OnSearch
+                OnSearch = Nothing
+                objAction(frmSearch)
+            ElseIf frmOpen.GetType.Name.Contains("MessageBox") Then
+                Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")
+                Dim cmdButtons() As Button = frmOpen.GetType.GetField("buttons", objFlags).GetValue(frmOpen)
+                Dim cmdAnswer As Button = cmdButtons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (b.DialogResult = DialogResult.Yes Or b.DialogResult = DialogResult.OK))
+                If cmdAnswer IsNot Nothing Then cmdAnswer.PerformClick() Else frmOpen.Close()
+            End If
         Next
     End Sub
 End Module
