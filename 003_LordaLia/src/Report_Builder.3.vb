@@ -354,6 +354,8 @@ Partial Public Class Report_Builder
                     'Controls are visible by default at this stage, therefore only do hard work to hide
                     If MyTempDataTable.Rows(0)("ControlVisibleText") = "Y" Then
                         pnlTableControlPanel.Visible = True
+                        ' A scrolling table sizes a zero percent row to its contents on Windows; here it must say so.
+                        tblControls.RowStyles(tblControls.GetRow(pnlTableControlPanel)).SizeType = SizeType.AutoSize
 
                     ElseIf MyTempDataTable.Rows(0)("ControlVisibleText") = "N" And MyDataTable.Rows(i)("ControlCode") <> "TD" And MyDataTable.Rows(i)("ControlCode") <> "ET" Then
                         pnlTableControlPanel.Visible = False
@@ -370,6 +372,7 @@ Partial Public Class Report_Builder
                 Else
                     If MyDataTable.Rows(i)("ControlVisible") = "Y" Then
                         pnlTableControlPanel.Visible = True
+                        tblControls.RowStyles(tblControls.GetRow(pnlTableControlPanel)).SizeType = SizeType.AutoSize
 
                     Else
                         pnlTableControlPanel.Visible = False
