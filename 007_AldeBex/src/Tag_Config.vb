@@ -320,7 +320,7 @@ Public Class Tag_Config
             Col.HeaderText = "SourceId"
             Col.DataPropertyName = "SourceId"
             Col.Name = "SourceId"
-            Col.Width = 0
+            Col.Width = Col.MinimumWidth ' hidden; Mono refuses a width below MinimumWidth
             Col.Visible = False
             grdReportsTags.Columns.Add(Col)
             '
@@ -405,10 +405,8 @@ Public Class Tag_Config
         Try
             blnSelected = False
             strTagAdditionError = String.Empty
-            For Each treeNode As TreeNode In trvSource.Nodes
-                blnSelected = False
-                LoopRecursiveTree(treeNode)
-            Next
+            blnSelected = False
+            LoopRecursiveTree(trvSource.Nodes)
             If strTagAdditionError = String.Empty Then
                 MsgBox("TAGS ADDED SUCESSFULLY", MsgBoxStyle.Information)
             Else
@@ -420,11 +418,11 @@ Public Class Tag_Config
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
-    Private Sub LoopRecursiveTree(treeNode As TreeNode)
-        Debug.WriteLine(treeNode.Text)
-        For Each TnChild As TreeNode In treeNode.Nodes
+    Private Sub LoopRecursiveTree(colNodes As TreeNodeCollection)
+        ' From the tree's own nodes, so that tags an OPC server lists at its root are added too.
+        For Each TnChild As TreeNode In colNodes
             If TnChild.GetNodeCount(True) > 0 Then
-                LoopRecursiveTree(TnChild)
+                LoopRecursiveTree(TnChild.Nodes)
             Else
                 If txtSourceType.Text = "OPC HDA" Then
                     strTagName = TnChild.Text
