@@ -139,7 +139,7 @@ Public Class Tag_Config_Manage
 
             txtRecordId.Text = InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True)
 
-            If Val(txtRecordId.Text) > 1 Then
+            If Val(txtRecordId.Text) > 0 Then
                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Manage Tag", "", "NEW RECORD SAVED SUCESSFULLY", String.Empty)
                 MsgBox("NEW RECORD ADDED SUCESSFULLY", MsgBoxStyle.Information)
             End If
