@@ -413,9 +413,7 @@ Partial Public Class Tag_Import
                      ' index is treated as an import and reports its result.
                      If cmbAction.SelectedIndex = 0 Then
                          Try
-                             ' The path is built as folder\subfolder\file with literal
-                             ' backslashes, so strDestinationFilePath must not end with one.
-                             Process.Start(strDestinationFilePath & "\" & strDestiantioFileName & "\" & FileName)
+                             Process.Start(IO.Path.Combine(strDestinationFilePath, strDestiantioFileName))
                          Catch ex As Exception
                              MsgBox("CANNOT START EXCEL" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.Message, MsgBoxStyle.Critical)
                          End Try

@@ -96,7 +96,7 @@ Partial Public Class Tag_Import
                 strQuery &= " (ControlType='" & 342 & "' Or ControlType='" & 1 & "' Or ControlType='" & 2 & "'
                         Or ControlType='" & 20 & "')"
             Else
-                strQuery &= " And (ControlType='" & 366 & "' Or ControlType='" & 365 & "' Or ControlType='" & 364 & "'
+                strQuery &= " (ControlType='" & 366 & "' Or ControlType='" & 365 & "' Or ControlType='" & 364 & "'
                         Or ControlType='" & 367 & "' Or ControlType='" & 371 & "')"
             End If
 

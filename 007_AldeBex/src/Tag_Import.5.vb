@@ -47,10 +47,10 @@ Partial Public Class Tag_Import
             MyTagDataTable.Columns.Add("Axis_Y_S_Lower_Limt", GetType(Double))
             MyTagDataTable.Columns.Add("Axis_X_Title", GetType(String))
             MyTagDataTable.Columns.Add("Axis_X_TagPath", GetType(String))
-            MyTagDataTable.Columns.Add("Upper_Safety_Limit", GetType(Double))
             MyTagDataTable.Columns.Add("Upper_Safety_Limit_Title", GetType(String))
-            MyTagDataTable.Columns.Add("Lower_Safety_Limit", GetType(Double))
+            MyTagDataTable.Columns.Add("Upper_Safety_Limit", GetType(Double))
             MyTagDataTable.Columns.Add("Lower_Safety_Limit_Title", GetType(String))
+            MyTagDataTable.Columns.Add("Lower_Safety_Limit", GetType(Double))
             MyTagDataTable.Columns.Add("Display_Legends", GetType(Int16))
             MyTagDataTable.Columns.Add("LegendFont", GetType(String))
             MyTagDataTable.Columns.Add("Legend_Display_Position", GetType(Int16))
@@ -123,7 +123,7 @@ Partial Public Class Tag_Import
                          vbCrLf & "                        INNER JOIN Reports_Tables RT On RT.TableId=RTC.TableId" &
                          vbCrLf & "                        LEFT OUTER JOIN Reports_Tables_Cells_Controls_Tags RTCCT" &
                          vbCrLf & "                        ON RTCCT.ControlId=RTCC.ControlId" &
-                         vbCrLf & "                        LEFT OUTER JOIN Tag_Configuration TC On TC.TagConfigId=RTCCT.Axsis_TagConfigId" &
+                         vbCrLf & "                        LEFT OUTER JOIN Tag_Configuration TC On TC.TagConfigId=RTCCT.TagConfigId" &
                          vbCrLf & "                        WHERE RT.ReportId=" & CLng(Val(strSource_Report_Id)) & " AND ReportSection='DS'" &
                          vbCrLf & "                        AND (ControlType='" & Control_Type.Graph & "')"
 

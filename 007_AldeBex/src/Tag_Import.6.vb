@@ -80,7 +80,7 @@ Partial Public Class Tag_Import
     Private Sub Import_Tag_Configuration()
         Dim myRowIndex As Integer
         'get data from excel
-        MyExcelDataTable = objNPOI_Excel.GetDataTableFromExcel(txtExcelFilePath.Text, "SourceId")
+        MyExcelDataTable = objNPOI_Excel.GetDataTableFromExcel(strExcelFilePath, "SourceId")
         If (MyExcelDataTable Is Nothing) Then
             MsgBox(objNPOI_Excel.strExcelError, MsgBoxStyle.Information)
             Exit Sub
@@ -223,7 +223,7 @@ Partial Public Class Tag_Import
                 Else
                     'check if already exist 
                     strQuery = "Select TagConfigID From Tag_Configuration Where TagConfigID = " & CLng(MyExcelDataTable.Rows(myRowIndex).Item(0))
-                    MyTempDataTable = GetSQLDataTable(strQuery, strConfigDBName, False, Nothing)
+                    MyTempDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, False, Nothing)
                     If (Not MyTempDataTable Is Nothing AndAlso
                        MyTempDataTable.Rows.Count = 0) Then
                         MyExcelDataTable.Rows(myRowIndex).Item("ImportError") = "Invalid Tag Config Id"

@@ -17,7 +17,7 @@ Partial Public Class Tag_Import
     Inherits System.Windows.Forms.Form
 
     Private Sub Import_Tag_Mapping()
-        MyExcelDataTable = objNPOI_Excel.GetDataTableFromExcel(txtExcelFilePath.Text, 
+        MyExcelDataTable = objNPOI_Excel.GetDataTableFromExcel(strExcelFilePath, 
                                                                              "Tag_Mapping")
         If MyExcelDataTable Is Nothing Then
             MsgBox(objNPOI_Excel.strExcelError, MsgBoxStyle.Information)
@@ -71,6 +71,9 @@ Partial Public Class Tag_Import
                 If MyTempDataTable.Rows.Count = 0 Then
                     Continue For
                 End If
+                ' The control's table and column, which the header text below is looked up by.
+                lngTableId = MyTempDataTable.Rows(0)("TableId") : intColNo = MyTempDataTable.Rows(0)("ColumnNo") : strTableType = MyTempDataTable.Rows(0)("TableType") & ""
+                intSummaryTableRows = Val(MyTempDataTable.Rows(0)("SummaryTableRows") & "") : strSummarySectionDisplay = MyTempDataTable.Rows(0)("SummarySectionDisplay") & ""
                 lngControlTagId = 0
                 lngControlTagId = Validate_ControlTagId(intRowNo, 1)
                 If lngControlTagId = -1 Then
@@ -232,7 +235,7 @@ Partial Public Class Tag_Import
                 End If
                 Try
                     MyTempDataTable1 = MyReportTableHeaderDataTable.Select _
-        ("ColumnNo=" & intColNo & " AND RowNo=" & intDataFilterRowNo & " And (UnitId=" _
+        ("TableId=" & lngTableId & " AND ColumnNo=" & intColNo & " AND RowNo=" & intDataFilterRowNo & " And (UnitId=" _
          & MyExcelDataTable.Rows(intRowNo)(2).ToString.Trim & " or UnitId IS NULL)" _
          & " And (ProductId=" & MyExcelDataTable.Rows(intRowNo)(4).ToString.Trim &
          " or ProductId=0)", "ControlTagId DESC").CopyToDataTable
@@ -249,7 +252,7 @@ Partial Public Class Tag_Import
                 Catch ex As Exception
                     Try
                         MyTempDataTable1 = MyReportTableHeaderDataTable.Select _
-           ("ColumnNo=" & intColNo & " AND RowNo=" & intDataFilterRowNo & "",
+           ("TableId=" & lngTableId & " AND ColumnNo=" & intColNo & " AND RowNo=" & intDataFilterRowNo & "",
             "ControlTagId DESC").CopyToDataTable
                         lngHeaderControlId = MyTempDataTable1.Rows(0)("ControlId")
                         lngHeaderControlTagId = 0

@@ -110,7 +110,7 @@ Partial Public Class Tag_Import
                     'No Control Tag Exists so now Insert new row
                     strQuery = "Insert into Reports_Tables_Cells_Controls_Tags(ControlId,ReportId,UnitId,ProductId,GraphType,GraphTitle,Axis_Y_P_Limit_Display
                     ,Axis_Y_P_Title,Axis_Y_P_Upper_Limt,Axis_Y_P_Lower_Limt,Axis_Y_S_Limit_Display,
-                    Axis_Y_S_Title,Axis_Y_S_Upper_Limt,Axis_Y_S_Lower_Limt,Axis_X_Title,Axsis_TagConfigId,
+                    Axis_Y_S_Title,Axis_Y_S_Upper_Limt,Axis_Y_S_Lower_Limt,Axis_X_Title,TagConfigId,
                     Upper_Safety_Limit_Title,Upper_Safety_Limit,
                     Lower_Safety_Limit_Title,Lower_Safety_Limit,Display_Legends,
                     CreatedBy,ModifedBy,LegendFont,Legend_Display_Position,LegendTextColor,
@@ -220,7 +220,7 @@ Partial Public Class Tag_Import
                     'Axis_Y_ X Axis Label
                     strQuery &= ",Axis_X_Title='" & ReplaceStr1(MyExcelDataTable.Rows(i)(17)) & "'"
                     'TAG CONFIG ID
-                    strQuery &= ",Axsis_TagConfigId='" & IIf(lngTagConfigId = 0, DBNull.Value, lngTagConfigId) & "'"
+                    strQuery &= ",TagConfigId='" & IIf(lngTagConfigId = 0, DBNull.Value, lngTagConfigId) & "'"
                     'Upper Safety Limit Title
                     strQuery &= ",Upper_Safety_Limit_Title='" & ReplaceStr1(MyExcelDataTable.Rows(i)(19)) & "'"
                     'Upper_Safety_Limit

@@ -8,9 +8,9 @@ Partial Public Class Tag_Import
     Inherits System.Windows.Forms.Form
 
     Private Sub Import_Summary_Section_List()
-        If MyExcelDataTable.Columns.Count <> 16 Then
+        If MyExcelDataTable.Columns.Count <> 17 Then
             If Not MyExcelDataTable Is Nothing Then MyExcelDataTable.Dispose()
-            strExcelImportError = "INVALID FILE FORMAT SHEET SHOULD HAVE 16 COLUMNS"
+            strExcelImportError = "INVALID FILE FORMAT SHEET SHOULD HAVE 17 COLUMNS"
             Exit Sub
         End If
 
@@ -35,49 +35,49 @@ Partial Public Class Tag_Import
                 End If
                 'Check for Valid Tag Resolution
                 If Not MyTempDataTable Is Nothing Then MyTempDataTable.Dispose()
-                MyExcelDataTable.Rows(i).Item(8) = Validate_Number_Column(MyExcelDataTable.Rows(i).Item(8).ToString.Trim, "Tag Resolution", i, 0)
-                If MyExcelDataTable.Rows(i).Item(8).ToString = "-1" Then
+                MyExcelDataTable.Rows(i).Item(10) = Validate_Number_Column(MyExcelDataTable.Rows(i).Item(10).ToString.Trim, "Tag Resolution", i, 0)
+                If MyExcelDataTable.Rows(i).Item(10).ToString = "-1" Then
                     Continue For
                 End If
-                If MyExcelDataTable.Rows(i).Item(8) & "" <> "0" And MyExcelDataTable.Rows(i).Item(8) & "" <> "1" And MyExcelDataTable.Rows(i).Item(8) & "" <> "2" And MyExcelDataTable.Rows(i).Item(8) & "" <> "3" Then
+                If MyExcelDataTable.Rows(i).Item(10) & "" <> "0" And MyExcelDataTable.Rows(i).Item(10) & "" <> "1" And MyExcelDataTable.Rows(i).Item(10) & "" <> "2" And MyExcelDataTable.Rows(i).Item(10) & "" <> "3" Then
                     MyExcelDataTable.Rows(i).Item("ImportError") = "Invalid Value for Tag Resolution"
                     MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                     Continue For
                 End If
                 'Check for Valid Font
-                If MyExcelDataTable.Rows(i).Item(9).ToString & "" <> String.Empty Then
-                    If Not CheckFonts(MyExcelDataTable.Rows(i).Item(9).ToString) Then
+                If MyExcelDataTable.Rows(i).Item(11).ToString & "" <> String.Empty Then
+                    If Not CheckFonts(MyExcelDataTable.Rows(i).Item(11).ToString) Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Font Data is not Proper"
                         MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                         Continue For
                     End If
                 Else
-                    MyExcelDataTable.Rows(i).Item(9) = "Arial, 9.75pt"
+                    MyExcelDataTable.Rows(i).Item(11) = "Arial, 9.75pt"
                 End If
                 'Check for Valid Color
-                If MyExcelDataTable.Rows(i).Item(10).ToString & "" <> String.Empty Then
-                    If Not CheckColor(MyExcelDataTable.Rows(i).Item(10).ToString) Then
+                If MyExcelDataTable.Rows(i).Item(12).ToString & "" <> String.Empty Then
+                    If Not CheckColor(MyExcelDataTable.Rows(i).Item(12).ToString) Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Color Data is not Proper"
                         MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                         Continue For
                     End If
                 Else
-                    MyExcelDataTable.Rows(i).Item(10) = "Black"
+                    MyExcelDataTable.Rows(i).Item(12) = "Black"
                 End If
                 'Check for Formula Fields
-                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(11).ToString, "T")
+                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(13).ToString, "T")
                 If strTempString <> String.Empty Then
                     MyExcelDataTable.Rows(i).Item("ImportError") = strTempString
                     MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                     Continue For
                 End If
-                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(12).ToString, "F")
+                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(14).ToString, "F")
                 If strTempString <> String.Empty Then
                     MyExcelDataTable.Rows(i).Item("ImportError") = strTempString
                     MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                     Continue For
                 End If
-                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(13).ToString, "C")
+                strTempString = ValidateFormulaField(MyExcelDataTable.Rows(i).Item(15).ToString, "C")
                 If strTempString <> String.Empty Then
                     MyExcelDataTable.Rows(i).Item("ImportError") = strTempString
                     MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
@@ -90,11 +90,11 @@ Partial Public Class Tag_Import
                     strQuery &= " VALUES ('" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(0) & "") & "'"
                     strQuery &= ",'" & strSource_Report_Id & "'"
                     strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(2) & "") & "'"
-                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(9)) & "'"
-                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(10) & "") & "'"
                     strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(11)) & "'"
-                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(12)) & "'"
+                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(12) & "") & "'"
                     strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(13)) & "'"
+                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(14)) & "'"
+                    strQuery &= ",'" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(15)) & "'"
                     strQuery &= ",'" & ReplaceStr1(strLoginName & "") & "','" & ReplaceStr1(strLoginName & "") & "')"
                     If InsertSQLLiteRecordQuery(strQuery, strConfigDBName, False) = 0 Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Error Saving Record"
@@ -104,11 +104,11 @@ Partial Public Class Tag_Import
                 Else
                     If Not MyTempDataTable Is Nothing Then MyTempDataTable.Dispose()
                     strQuery = "Update Reports_Tables_Cells_Controls_Tags Set "
-                    strQuery &= " ControlFonts='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(9)) & "'"
-                    strQuery &= ",ControlColor='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(10) & "") & "'"
-                    strQuery &= ",ReplaceTextCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(11)) & "'"
-                    strQuery &= ",ReplaceFontCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(12)) & "'"
-                    strQuery &= ",ReplaceColorCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(13)) & "'"
+                    strQuery &= " ControlFonts='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(11)) & "'"
+                    strQuery &= ",ControlColor='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(12) & "") & "'"
+                    strQuery &= ",ReplaceTextCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(13)) & "'"
+                    strQuery &= ",ReplaceFontCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(14)) & "'"
+                    strQuery &= ",ReplaceColorCondition='" & ReplaceStr1(MyExcelDataTable.Rows(i).Item(15)) & "'"
                     strQuery &= " ,ModifedDate = '" & AldeBex_Functions.modGeneralFunctions.TranslateDateTime(Now.ToString()) & "',ModifedBy = '" & ReplaceStr1(strLoginName) & "' Where ControlTagId = " & lngControlTagId & ""
                     If UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, False) = 0 Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Error Updating Record"

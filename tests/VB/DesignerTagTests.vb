@@ -90,4 +90,52 @@ Public Class DesignerTagTests
         Assert.Equal(0, AldeBexUi.Query("Select * From Tag_Grouping").Rows.Count)
         frmGroup.Close()
     End Sub
+
+    ''' <summary>Runs Tag_Import's Process button for one action and waits for its worker.</summary>
+    Private Shared Sub Process(ByVal frmImport As AldeBex.Tag_Import, ByVal intAction As Integer, ByVal strType As String, ByVal strSourceText As String, ByVal strPath As String)
+        frmImport.cmbAction.SelectedIndex = intAction
+        frmImport.cmbActionType.SelectedValue = strType
+        frmImport.cmbSource.SelectedIndex = frmImport.cmbSource.FindStringExact(strSourceText)
+        frmImport.txtExcelFilePath.Text = strPath
+        frmImport.cmdProcessFile.PerformClick()
+        AldeBexUi.Pump(500)
+        Dim dtEnd As Date = Now.AddSeconds(30)
+        Do Until frmImport.cmdProcessFile.Enabled OrElse Now > dtEnd
+            AldeBexUi.Pump(100)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub TagImport_ExportsTheTagListAndImportsItBackWithTheBadRowInTheErrorGrid()
+        AldeBexUi.Prepare()
+        AldeBexUi.Query("Insert Into Tag_Configuration (SourceId, SourceType, TagGroup, TagName, TagPath) Values (1, 'OPC HDA', 'DL', 'Temperature', 'TT101')")
+        AldeBexUi.Login()
+        Dim frmImport As AldeBex.Tag_Import = AldeBexUi.OpenMenu("Tag_Import")
+        Dim strDir As String = Path.GetDirectoryName(ZalnoLix.modDeclaration.strDBPath)
+        Process(frmImport, 0, "TCD", "Process Data", strDir)
+        Dim strFile As String = Path.Combine(strDir, "Process Data_TCD_1.xlsx")
+        Dim objBook As NPOI.XSSF.UserModel.XSSFWorkbook
+        Using objStream As New FileStream(strFile, FileMode.Open)
+            objBook = New NPOI.XSSF.UserModel.XSSFWorkbook(objStream)
+        End Using
+        Dim objSheet = objBook.GetSheet("SourceId")
+        Assert.Equal("TT101", objSheet.GetRow(1).GetCell(3).StringCellValue)
+        objSheet.GetRow(1).GetCell(2).SetCellValue("Reactor temperature")
+        For Each strRow As String() In {New String() {"0", "DL", "Pressure", "PT102", "", "0"}, New String() {"0", "DL", "No path", "", "", "0"}}
+            Dim objRow = objSheet.CreateRow(objSheet.LastRowNum + 1)
+            For intCell As Integer = 0 To 5
+                objRow.CreateCell(intCell).SetCellValue(strRow(intCell))
+            Next
+        Next
+        Using objStream As New FileStream(strFile, FileMode.Create)
+            objBook.Write(objStream)
+        End Using
+
+        Process(frmImport, 1, "TC", "Process Data", strFile)
+        Assert.Equal("Reactor temperature", AldeBexUi.Query("Select TagName From Tag_Configuration Where TagPath='TT101'").Rows(0)(0))
+        Assert.Equal(1, AldeBexUi.Query("Select * From Tag_Configuration Where TagPath='PT102' And SourceId=1").Rows.Count)
+        Dim dtErrors As DataTable = frmImport.grdErrorGrid.DataSource
+        Assert.Equal("Tag Path cannot be blank", dtErrors.Rows.Cast(Of DataRow).Single()("ImportError"))
+        frmImport.Close()
+    End Sub
 End Class
