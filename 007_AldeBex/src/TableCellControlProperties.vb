@@ -589,7 +589,7 @@ Public Class TableCellControlProperties
                 Me.strQuery = Me.strQuery & ",ControlFormat = '" & ReplaceStr1(objCellControlProperties.DateFormat) & "'"
                 Me.strQuery = Me.strQuery & ",ModifedBy = '" & strLoginName & "'"
                 ' Only tag rows with no UnitId are changed.
-                Me.strQuery = Me.strQuery & " WHERE ControlTagId=" & Me.ControlId & " AND UnitId IS NULL"
+                Me.strQuery = Me.strQuery & " WHERE ControlId=" & Me.ControlId & " AND UnitId IS NULL"
                 UpdateSQLLiteTabelQuery(Me.strQuery, strConfigDBName, True)
 
             End If
@@ -660,7 +660,7 @@ Public Class TableCellControlProperties
         Dim ChangeValue_ColumnNo As Integer = 0
 
         Dim Title_BgColor As Color = Color.White
-        Dim Title_Border As Cell_Border = 5
+        Dim Title_Border As Cell_Border = Cell_Border.BOX
         Dim Ttitle_Alignment As ContentAlignment = ContentAlignment.MiddleLeft
         Dim Title_Fonts As Font = New Font("Arial", 10, FontStyle.Regular)
         Dim Title_Color As Color = Color.Black
@@ -705,7 +705,7 @@ Public Class TableCellControlProperties
                     If MyDataTable.Rows(0).Item("TitleBorder") & "" <> String.Empty Then
                         Me.Title_Border = GetEnumCellBorder(MyDataTable.Rows(0).Item("TitleBorder"))
                     Else
-                        Me.Title_Border = 5
+                        Me.Title_Border = Cell_Border.BOX
                     End If
 
                     If MyDataTable.Rows(0).Item("TitleColor") & "" <> String.Empty Then
@@ -1009,7 +1009,7 @@ Public Class TableCellControlProperties
         Dim lngRecordId As Long
         Dim Fore_Color As Color = Color.Black
         Dim Text_Fonts As Font = New Font("Arial", 10, FontStyle.Regular)
-        Dim MyCellBorder As Cell_Border = 5
+        Dim MyCellBorder As Cell_Border = Cell_Border.BOX
         Dim Date_Time As String = "dd/MM/yyyy HH:mm:ss"
         Dim strFormulaField() As String
         Dim Text_String As String = String.Empty
@@ -1040,10 +1040,8 @@ Public Class TableCellControlProperties
                     Me.Text_Fonts = TryCast(CType(Me.cvt, Object).ConvertFromString(MyDataTable.Rows(0).Item("ControlFonts").ToString), Font)
                     Me.Text = MyDataTable.Rows(0).Item("ControlText") & ""
                     Me.Date_Time = MyDataTable.Rows(0).Item("ControlFormat") & ""
-                    ' ReplaceCondition holds up to three parts split on "|", in the order text,
-                    ' font, color. "a|b" sets the text and font formulas and leaves the color
-                    ' formula empty.
-                    Me.strFormulaField = (MyDataTable.Rows(0).Item("ReplaceCondition") & "").ToString.Split("|")
+                    ' The text, font and color formulas, as every writer stores them.
+                    Me.strFormulaField = {MyDataTable.Rows(0).Item("ReplaceTextCondition") & "", MyDataTable.Rows(0).Item("ReplaceFontCondition") & "", MyDataTable.Rows(0).Item("ReplaceColorCondition") & ""}
                     If strFormulaField.Length >= 1 Then
                         Text_Formula = strFormulaField(0)
                     End If

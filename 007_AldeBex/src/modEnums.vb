@@ -30,13 +30,13 @@ End Enum
 ''' a cell's controls and any other value sets them side by side.
 ''' </summary>
 Public Enum Page_Break
-    No = 0
-    Yes = 1
+    <System.ComponentModel.Description("0")> No = 0
+    <System.ComponentModel.Description("1")> Yes = 1
 End Enum
 
 Public Enum Table_Border
-    No = 0
-    Yes = 1
+    <System.ComponentModel.Description("0")> No = 0
+    <System.ComponentModel.Description("1")> Yes = 1
 End Enum
 
 Public Enum Table_Flow_Break

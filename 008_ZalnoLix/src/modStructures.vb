@@ -216,26 +216,28 @@ Public Module modStructures
         aggregate = Control_Type.TagId
     End Enum
 
-    ' iText's border bits.
+    ' iText's border bits. The descriptions are the codes stored in the Reports_* columns
+    ' (GetEnumDescription writes them; GetEnumCellBorder, GetEnumSummaryDisplay and
+    ' GetEnumTableWidthType read them back).
     Public Enum Cell_Border
-        NO_BORDER = 0
-        TOP_BORDER = 1
-        BOTTOM_BORDER = 2
-        LEFT_BORDER = 4
-        RIGHT_BORDER = 8
-        BOX = 15
+        <System.ComponentModel.Description("0")> NO_BORDER = 0
+        <System.ComponentModel.Description("1")> TOP_BORDER = 1
+        <System.ComponentModel.Description("2")> BOTTOM_BORDER = 2
+        <System.ComponentModel.Description("4")> LEFT_BORDER = 4
+        <System.ComponentModel.Description("8")> RIGHT_BORDER = 8
+        <System.ComponentModel.Description("15")> BOX = 15
     End Enum
 
     Public Enum Summary_Display
-        Top
-        Bottom
-        Bottom_Summary
-        Top_Summary
+        <System.ComponentModel.Description("T")> Top
+        <System.ComponentModel.Description("B")> Bottom
+        <System.ComponentModel.Description("BS")> Bottom_Summary
+        <System.ComponentModel.Description("TS")> Top_Summary
     End Enum
 
     Public Enum Table_Width_Type
-        Auto
-        User_Defined
+        <System.ComponentModel.Description("A")> Auto
+        <System.ComponentModel.Description("D")> User_Defined
     End Enum
 
 End Module
