@@ -143,7 +143,7 @@ Public Class Tag_Config
                         MyTagDatatable.Dispose()
                     End If
                 End If
-            ElseIf MySourceDataTable.Rows(0)("SourceType").ToString = "MS ACCESS" Then
+            ElseIf MySourceDataTable.Rows(0)("SourceType").ToString = "MS ACCESS" Or MySourceDataTable.Rows(0)("SourceType").ToString = "SQLite" Then
                 Call PopulateAccessTags(String.Empty)
             End If
         Catch ex As Exception
@@ -264,7 +264,12 @@ Public Class Tag_Config
         Else
             strQuery = "Select * from " & MySourceDataTable.Rows(0)("DataTable")
         End If
-        MyDataTable = GetAccessDataTable(strQuery, strSqlConnectionString)
+        If MySourceDataTable.Rows(0)("SourceType").ToString = "SQLite" Then
+            ' The engine's SQLite source: a database file whose table has one column per tag.
+            MyDataTable = GetSQLiteDataTable(strQuery, MySourceDataTable.Rows(0)("SourceDataBase") & "", False)
+        Else
+            MyDataTable = GetAccessDataTable(strQuery, strSqlConnectionString)
+        End If
         If Not MyDataTable Is Nothing Then
             If MyDataTable.Columns.Count > 0 Then
                 MyTagDatatable = New DataTable()

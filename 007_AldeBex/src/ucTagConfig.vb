@@ -421,7 +421,7 @@ Public Class ucTagConfig
         blnFormLoad = True
         dictionary = New Dictionary(Of String, String)
         For Each intValue As Integer In [Enum].GetValues(GetType(Control_Type))
-            dictionary.Add([Enum].GetName(GetType(Control_Type), intValue), intValue)
+            dictionary([Enum].GetName(GetType(Control_Type), intValue)) = intValue ' numbers with two names come twice
         Next
 
         cmbControlType.DisplayMember = "Key"

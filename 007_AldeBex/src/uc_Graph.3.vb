@@ -56,7 +56,7 @@ Partial Public Class uc_Graph
         ' Maps each Control_Type name to its numeric value, stored as text, so the combo shows
         ' names and returns the number as a string.
         For Each ii As Integer In [Enum].GetValues(GetType(modStructures.Control_Type))
-            dictionary.Add([Enum].GetName(GetType(modStructures.Control_Type), ii), ii)
+            dictionary([Enum].GetName(GetType(modStructures.Control_Type), ii)) = ii ' numbers with two names come twice
         Next
         cmbControlType.DisplayMember = "Key"
         cmbControlType.ValueMember = "Value"

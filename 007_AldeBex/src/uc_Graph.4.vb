@@ -53,9 +53,9 @@ Partial Public Class uc_Graph
     End Sub
 
     Private Sub cmbTag_Validated(sender As Object, e As EventArgs) Handles cmbTag.Validated
-        ' Falls back to the first item, so the tag list must hold at least one item or this
-        ' throws.
-        If cmbTag.SelectedIndex = -1 Then
+        ' Falls back to the first item. Mono validates every control of a closing form, so an
+        ' empty list (settings never opened) is passed over.
+        If cmbTag.SelectedIndex = -1 AndAlso cmbTag.Items.Count > 0 Then
             cmbTag.SelectedIndex = 0
         End If
     End Sub

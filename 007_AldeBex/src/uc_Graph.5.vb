@@ -165,9 +165,9 @@ Partial Public Class uc_Graph
         End If
     End Sub
     Private Sub cmbTagXAxis_Validated(sender As Object, e As EventArgs) Handles cmbTagXAxis.Validated
-        ' Leaving the box with nothing selected falls back to the first item, so the list must
-        ' hold at least one item.
-        If cmbTagXAxis.SelectedIndex = -1 Then cmbTagXAxis.SelectedIndex = 0
+        ' Leaving the box with nothing selected falls back to the first item; an empty list (Mono
+        ' validates every control of a closing form) is passed over.
+        If cmbTagXAxis.SelectedIndex = -1 AndAlso cmbTagXAxis.Items.Count > 0 Then cmbTagXAxis.SelectedIndex = 0
     End Sub
 
     Private Sub optDisplay_Legends_Yes_CheckedChanged(sender As Object, e As EventArgs) Handles optDisplay_Legends_No.CheckedChanged, optDisplay_Legends_Yes.CheckedChanged

@@ -96,7 +96,7 @@ CREATE TABLE Reports (ReportId INTEGER PRIMARY KEY AUTOINCREMENT, ReportName TEX
   CreatedBy TEXT, ModifedBy TEXT, ModifedDate TEXT DEFAULT CURRENT_TIMESTAMP);
 CREATE TABLE Reports_Tables (TableId INTEGER PRIMARY KEY AUTOINCREMENT, ReportId INTEGER, TableNo INTEGER,
   TableType TEXT, ReportSection TEXT, TableSrNo INTEGER DEFAULT 0, TableRows INTEGER DEFAULT 0, TableCols INTEGER DEFAULT 0,
-  SummaryTableRows INTEGER DEFAULT 0, TableTitle TEXT, TableBorder INTEGER DEFAULT 0, TablePadding TEXT, TableAlignment TEXT,
+  SummaryTableRows INTEGER DEFAULT 0, TableTitle TEXT, TableBorder INTEGER DEFAULT 0, TablePadding TEXT DEFAULT '2', TableAlignment INTEGER DEFAULT 1,
   PageBreakAfter INTEGER DEFAULT 0, SpacingBefore INTEGER DEFAULT 5, SpacingAfter INTEGER DEFAULT 0,
   TitleBgColor TEXT, TitleBorder TEXT, TitleColor TEXT, TitleFonts TEXT, TtitleAlignment TEXT,
   SummarySectionDisplay TEXT, TableFlowBreak INTEGER DEFAULT 0, SplitColRowsCount INTEGER DEFAULT 25,
@@ -128,7 +128,7 @@ CREATE TABLE Reports_Tables_Cells_Controls (ControlId INTEGER PRIMARY KEY AUTOIN
 CREATE TABLE Reports_Tables_Cells_Controls_Tags (ControlTagId INTEGER PRIMARY KEY AUTOINCREMENT, ControlId INTEGER,
   ReportId INTEGER, UnitId INTEGER, ProductId INTEGER, TagConfigId INTEGER, TagType TEXT,
   ControlText TEXT, ControlColor TEXT, ControlFonts TEXT, ControlFormat TEXT, ControlVisibility INTEGER DEFAULT 1,
-  ControlDataPosition TEXT, DataPosition_Condition TEXT,
+  ControlDataPosition TEXT DEFAULT '0', DataPosition_Condition TEXT,
   ReplaceTextCondition TEXT, ReplaceFontCondition TEXT, ReplaceColorCondition TEXT,
   TagValueSeparator TEXT, TagValuePosition TEXT,
   GraphType TEXT, GraphTitle TEXT, Display_Legends TEXT, LegendFont TEXT, Legend_Display_Position TEXT,

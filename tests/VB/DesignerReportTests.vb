@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports ZalnoLix.modStructures
+
+''' <summary>The report designer (Report_Config and its overlays) from the menu.</summary>
+<Collection("AldeBex")>
+Public Class DesignerReportTests
+
+    ''' <summary>
+    ''' A plant database with one column per tag as the engine's SQLite source (no 007 screen writes one);
+    ''' its two tags ticked and added in Tag_Config. Leaves the user logged in.
+    ''' </summary>
+    Private Shared Sub PrepareTags()
+        AldeBexUi.Prepare()
+        Dim strSource As String = ZalnoLix.modDeclaration.strDBPath & "Plant.db"
+        File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", strSource)
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
+            "INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5, 1.25), ('2024-01-05 10:01:00', 22.75, 1.5)", strSource, False)
+        AldeBexUi.Query("INSERT INTO Source_Config (SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES ('SQLite', 'Plant', '" & strSource & "', 'ProcessLog', 'LogDateTime')")
+        AldeBexUi.Login()
+        Dim frmTags As AldeBex.Tag_Config = AldeBexUi.OpenMenu("Tag_Config")
+        AldeBexUi.Pump(1500)
+        frmTags.cmbSourceType.SelectedIndex = frmTags.cmbSourceType.FindStringExact("Plant")
+        frmTags.cmbReportType.SelectedValue = "DL"
+        frmTags.cmdPopulateTags.PerformClick()
+        AldeBexUi.Pump()
+        For Each tnTag As TreeNode In frmTags.trvSource.Nodes(0).Nodes
+            tnTag.Checked = tnTag.Text <> "LogDateTime"
+        Next
+        frmTags.cmdAddTags.PerformClick()
+        AldeBexUi.Pump()
+        frmTags.Close()
+    End Sub
+
+    Private Shared Function OpenDesigner() As AldeBex.Report_Config
+        Dim frmConfig As AldeBex.Report_Config = AldeBexUi.OpenMenu("ReportConfig")
+        AldeBexUi.Pump(1500)
+        Return frmConfig
+    End Function
+
+    ''' <summary>A data table: the header row holds two labels, the data row the two tags.</summary>
+    Private Shared Function DesignPlantLog(ByVal frmConfig As AldeBex.Report_Config) As Long
+        Dim lngReportId As Long = DesignerDesign.NewReport(frmConfig, "DL", "Plant Log")
+        Dim tblData As TableLayoutPanel = DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdDataTable, "2", "1")
+        DesignerDesign.AddControl(frmConfig, tblData, 0, 0, Control_Type.TextLabel, "Temperature")
+        DesignerDesign.AddControl(frmConfig, tblData, 0, 1, Control_Type.TextLabel, "Pressure")
+        DesignerDesign.SetTag(frmConfig, DesignerDesign.AddControl(frmConfig, tblData, 1, 0, Control_Type.TagId, ""), "TT101")
+        DesignerDesign.SetTag(frmConfig, DesignerDesign.AddControl(frmConfig, tblData, 1, 1, Control_Type.TagId, ""), "PT102")
+        Return lngReportId
+    End Function
+
+    <Fact>
+    Public Sub ReportConfig_DesignedDataTableIsTheReportTheEngineRenders()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        Dim lngReportId As Long = DesignPlantLog(frmConfig)
+
+        Dim objReader As New iTextSharp.text.pdf.PdfReader(DesignerRender.Render(lngReportId, "2024-01-05 10:00:00", "2024-01-05 10:01:00", "PDF"))
+        Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
+        For Each strText As String In {"Temperature", "Pressure", "21.50", "22.75", "1.25", "1.50"}
+            Assert.Contains("(" & strText & ")", strPage)
+        Next
+        frmConfig.Close()
+    End Sub
+End Class
