@@ -51,7 +51,8 @@ Partial Public Class Report_Builder
                 ' The selected item is not used here: all rows with a non-empty TagValue are
                 ' taken, and the first and last rows give the start and end. CopyToDataTable
                 ' throws when nothing matches, and the catch then leaves both times unchanged.
-                MyDataTable = (From row In MyTagDataTable.Select("TagValue<>''") Select row).CopyToDataTable
+                ' Sorted by time: Mono's Select does not keep the rows in the order they were added.
+                MyDataTable = (From row In MyTagDataTable.Select("TagValue<>''", "LogDateTime") Select row).CopyToDataTable
                 dtpST.Text = TranslateDateTime(MyDataTable.Rows(0).Item("LogDateTime"))
                 dtpET.Text = TranslateDateTime(MyDataTable.Rows(MyDataTable.Rows.Count - 1).Item("LogDateTime"))
             Catch ex As Exception

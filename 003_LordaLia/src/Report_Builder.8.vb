@@ -322,7 +322,7 @@ Partial Public Class Report_Builder
                                 ' For example, a From date 10 days back gives 10, the range
                                 ' becomes the last 7 days, the message shows, and the sub exits.
                                 lngDiffCount = DateDiff(
-                    DateInterval.Day, Convert.ToDateTime(dtpFD.Text), Convert.ToDateTime(DateTime.Now))
+                    DateInterval.Day, dtpFD.Value, Convert.ToDateTime(DateTime.Now))
                                 If lngDiffCount > 7 Then
                                     dtpFD.Value = Convert.ToDateTime(DateAdd(DateInterval.Day, -6, Convert.ToDateTime(DateTime.Now)))
                                     dtpTD.Value = Convert.ToDateTime(DateTime.Now)
