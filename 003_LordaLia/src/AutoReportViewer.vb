@@ -93,6 +93,7 @@ Public Class AutoReportViewer
     End Sub
     Private Sub btnView_Click(sender As System.Object, e As System.EventArgs) Handles btnView.Click
         chekHeader.Checked = False
+        RemoveCheckBoxColumn()
         dgvFileDtl.DataSource = Nothing
         If tvFilePath.SelectedNode Is Nothing Then
             MsgBox("PLEASE SELECT THE FILE TO VIEW", MsgBoxStyle.Information, "Information")
@@ -182,10 +183,14 @@ Public Class AutoReportViewer
 
     ''' <summary>
     ''' The delete check box column goes after FileName and FilePath, so their indices stay 0 and 1;
-    ''' the header check box over it ticks every row. Delete shows with it.
+    ''' the header check box over it ticks every row. Delete shows with it. It is removed before the
+    ''' grid is bound again, else the new FileName and FilePath columns come after it.
     ''' </summary>
-    Private Sub AddCheckBoxColumn()
+    Private Sub RemoveCheckBoxColumn()
         If dgvFileDtl.Columns.Contains("checkBoxColumn") Then dgvFileDtl.Columns.Remove("checkBoxColumn")
+    End Sub
+
+    Private Sub AddCheckBoxColumn()
         Dim checkBoxColumn As New DataGridViewCheckBoxColumn With {.Name = "checkBoxColumn", .HeaderText = String.Empty, .Width = 30}
         dgvFileDtl.Columns.Add(checkBoxColumn)
         Dim rect As Rectangle = dgvFileDtl.GetCellDisplayRectangle(checkBoxColumn.Index, -1, True)
@@ -312,6 +317,7 @@ Public Class AutoReportViewer
 
     Private Sub btnSearch_Click_1(sender As System.Object, e As System.EventArgs) Handles btnSearch.Click
         Dim rwDVIndex As Integer = 0
+        RemoveCheckBoxColumn()
         Try
             ' tmpTbl is set by any View click. The Else branch therefore runs only before the
             ' first View, and it searches StartupPath\Reports recursively instead of the
