@@ -367,7 +367,7 @@ Public Class Restore_DataBase
         cmbSourceType.ValueMember = "Key"
         ' Binding and selecting index 0 raise SelectedIndexChanged, which loads the first source's
         ' settings into the panel.
-        cmbSourceType.DataSource = New BindingSource(ComboSource, Nothing)
+        cmbSourceType.DataSource = New BindingSource(ComboSource.ToList(), Nothing)
         If cmbSourceType.Items.Count > 0 Then cmbSourceType.SelectedIndex = 0
 
         If Not MyDataTable Is Nothing Then MyDataTable.Dispose()
