@@ -164,7 +164,7 @@ Public Class AutoReportViewer
             ' Column 0 is FileName and column 1 is FilePath. The double-click handler reads the
             ' path from Cells(1), so the column order must stay.
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = 0
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
         End If
 
@@ -182,7 +182,7 @@ Public Class AutoReportViewer
 
     ''' <summary>
     ''' The delete check box column goes after FileName and FilePath, so their indices stay 0 and 1;
-    ''' the header check box over it ticks every row.
+    ''' the header check box over it ticks every row; the Delete button shows with it.
     ''' </summary>
     Private Sub AddCheckBoxColumn()
         If dgvFileDtl.Columns.Contains("checkBoxColumn") Then dgvFileDtl.Columns.Remove("checkBoxColumn")
@@ -192,6 +192,7 @@ Public Class AutoReportViewer
         chekHeader.Size = New Size(15, 15)
         chekHeader.Location = New Point(rect.X + (rect.Width - 15) \ 2, rect.Y + (rect.Height - 15) \ 2)
         If Not dgvFileDtl.Controls.Contains(chekHeader) Then dgvFileDtl.Controls.Add(chekHeader)
+        btnDelete.Visible = True
     End Sub
 
 
@@ -297,7 +298,8 @@ Public Class AutoReportViewer
                 If System.IO.File.Exists(fileInfo) Then
                     IO.File.Delete(fileInfo)
 
-                    dgvFileDtl.Rows.RemoveAt(DvRow)
+                    ' Removed through its data row: Mono's RemoveAt on a bound grid drops the last grid row and keeps the data.
+                    CType(rws.DataBoundItem, DataRowView).Delete()
                 End If
             End If
         Next
@@ -357,7 +359,7 @@ Public Class AutoReportViewer
 
             AddCheckBoxColumn()
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = 0
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
         Catch ex As Exception
             MsgBox("No Record Found", MsgBoxStyle.OkOnly)
