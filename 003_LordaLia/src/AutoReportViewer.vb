@@ -164,7 +164,7 @@ Public Class AutoReportViewer
             ' Column 0 is FileName and column 1 is FilePath. The double-click handler reads the
             ' path from Cells(1), so the column order must stay.
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = dgvFileDtl.Columns(1).MinimumWidth
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
             AddCheckBoxColumn()
         End If
@@ -183,8 +183,8 @@ Public Class AutoReportViewer
 
     ''' <summary>
     ''' The delete check box column goes after FileName and FilePath, so their indices stay 0 and 1;
-    ''' the header check box over it ticks every row. Delete shows with it. It is removed before the
-    ''' grid is bound again, else the new FileName and FilePath columns come after it.
+    ''' the header check box over it ticks every row; the Delete button shows with it. It is removed
+    ''' before the grid is bound again, else the new FileName and FilePath columns come after it.
     ''' </summary>
     Private Sub RemoveCheckBoxColumn()
         If dgvFileDtl.Columns.Contains("checkBoxColumn") Then dgvFileDtl.Columns.Remove("checkBoxColumn")
@@ -303,7 +303,8 @@ Public Class AutoReportViewer
                 If System.IO.File.Exists(fileInfo) Then
                     IO.File.Delete(fileInfo)
 
-                    dgvFileDtl.Rows.RemoveAt(DvRow)
+                    ' Removed through its data row: Mono's RemoveAt on a bound grid drops the last grid row and keeps the data.
+                    CType(rws.DataBoundItem, DataRowView).Delete()
                 End If
             End If
         Next
@@ -363,7 +364,7 @@ Public Class AutoReportViewer
 
 
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = dgvFileDtl.Columns(1).MinimumWidth
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
             AddCheckBoxColumn()
         Catch ex As Exception
