@@ -1,0 +1,208 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+
+''' <summary>
+''' LordaLia from its start (SplashScreen opening the tool its type names) through Report_Builder and
+''' Report_Viewer, and Schedular.exe as the task runs it, on a copy of Config_DB holding what 007 writes for
+''' a report: a unit, a Data Log and a Batch report whose DS table shows two tags of an OPC HDA source
+''' (the stand-in serving ProcessData.csv). Message boxes are answered by AldeBexUi.
+''' </summary>
+Public Class LordaLiaTests
+
+    Private Const strConfig As String = "INSERT INTO Source_Config (SourceId, SourceType, SourceAlias, SourceServer, TimeOffset, PollSimilarDB, SplitDataLimit, BadQuality) VALUES (901, 'OPC HDA', 'Plant', 'opchda://localhost/ProcessData', 0, 1, 0, 0);
+        INSERT INTO Units (UnitId, UnitSrno, UnitName, UnitCode, UnitDesc, GroupLevel) VALUES (901, 1, 'Line 1', 'L1', 'Line 1', 0);
+        INSERT INTO Tag_Configuration (TagConfigId, SourceId, SourceType, TagName, TagPath, TagId) VALUES (901, 901, 'OPC HDA', 'TT101', 'TT101', 'TT101'), (902, 901, 'OPC HDA', 'PT102', 'PT102', 'PT102'), (903, 901, 'OPC HDA', 'BATCH_NO', 'BATCH_NO', 'BATCH_NO');
+        INSERT INTO Reports (ReportId, ReportName, ReportAlias, ReportCode, ReportType, ReportStatus, ReportSrNo, UnitId, PageMarigns, PageSize, ReportOutput) VALUES (901, 'Plant Log', 'Plant Log', 'PL-1', 'DL', 0, 1, 'All', '20,20,20,20', 'A4', '{0}'), (902, 'Batch Log', 'Batch Log', 'BL-1', 'BH', 0, 2, 'All', '20,20,20,20', 'A4', 'PDF');
+        INSERT INTO Reports_Tables (TableId, ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (901, 901, 1, 'DAT', 'DS', 1, 2, 2, '2', 1, ''), (902, 902, 1, 'DAT', 'DS', 1, 2, 2, '2', 1, '');
+        INSERT INTO Reports_Tables_Cells (CellId, TableId, ReportId, RowNo, RowSpan, ColumnNo, ColSpan, CellBgColor, CellBorder, CellAlignment, CellWidth, CellHeight, CellPadding, ControlAlignment, CellRotation) VALUES
+         (901,901,901,0,0,0,0,'White',15,32,40,0,'2,2,2,2',32,0), (902,901,901,0,0,1,0,'White',15,32,40,0,'2,2,2,2',32,0), (903,901,901,1,0,0,0,'White',15,32,40,0,'2,2,2,2',32,0), (904,901,901,1,0,1,0,'White',15,32,40,0,'2,2,2,2',32,0),
+         (905,902,902,1,0,0,0,'White',15,32,40,0,'2,2,2,2',32,0), (906,902,902,1,0,1,0,'White',15,32,40,0,'2,2,2,2',32,0);
+        INSERT INTO Reports_Tables_Cells_Controls (ControlId, CellId, ReportId, ControlType) VALUES (901,901,901,380), (902,902,901,380), (903,903,901,342), (904,904,901,342), (905,905,902,342), (906,906,902,20);
+        INSERT INTO Reports_Tables_Cells_Controls_Tags (ControlId, ReportId, TagConfigId, TagType, ControlText, ControlColor, ControlFonts, ControlFormat, ControlDataPosition, ReplaceTextCondition, ReplaceFontCondition, ReplaceColorCondition) VALUES
+         (901,901,NULL,'N','Temperature','#000000','Arial, 9pt','2','0','','',''), (902,901,NULL,'N','Pressure','#000000','Arial, 9pt','2','0','','',''), (903,901,901,'N','','#000000','Arial, 9pt','2','0','','',''), (904,901,902,'N','','#000000','Arial, 9pt','2','0','','',''),
+         (905,902,901,'N','','#000000','Arial, 9pt','2','0','','',''), (906,902,903,'N','','#000000','Arial, 9pt','0','0','','','');
+        UPDATE Reports_Screen_Lookup SET ControlType='TD' WHERE ControlCode='BHN';
+        UPDATE ApplicationSetup SET FilePath='{1}';"
+
+    ''' <summary>Config_DB copy with the reports, and process data for 2024-01-05 10:00-10:10 (batch B001 then B002).</summary>
+    Private Shared Function DefineReports(ByVal strOutput As String) As String
+        AldeBexUi.Prepare()
+        Dim strReports As String = Path.Combine(Path.GetTempPath(), "LordaLiaReports_" & Guid.NewGuid.ToString("N"))
+        Dim lstData As New List(Of String) From {"TagName,TimeStamp,Value,Quality"}
+        For intMinute As Integer = 0 To 10
+            Dim strTime As String = New Date(2024, 1, 5, 10, intMinute, 0).ToString("yyyy-MM-dd HH:mm:ss")
+            lstData.Add("TT101," & strTime & "," & (20 + intMinute / 4).ToString(Globalization.CultureInfo.InvariantCulture) & ",Good")
+            lstData.Add("PT102," & strTime & ",1.5,Good")
+            lstData.Add("BATCH_NO," & strTime & "," & IIf(intMinute < 5, "B001", "B002") & ",Good")
+        Next
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), lstData)
+        Assert.Equal(1, ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery(String.Format(strConfig, strOutput, strReports), "Config_DB.db", False))
+        Return strReports
+    End Function
+
+    Private Shared Function WaitFor(ByVal blnDone As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60) As Boolean
+        Dim dtEnd As Date = Now.AddSeconds(intSeconds)
+        Do Until blnDone() OrElse Now > dtEnd
+            AldeBexUi.Pump(100)
+        Loop
+        Return blnDone()
+    End Function
+
+    ''' <summary>SplashScreen connects, loads the setup and opens Report_Builder (type 8: as 0, without ending other instances).</summary>
+    Private Shared Function StartReportBuilder() As LordaLia.Report_Builder
+        LordaLia.modFunctions.intApplicationType = 8
+        Dim frmSplash As New LordaLia.SplashScreen
+        frmSplash.Show()
+        Assert.True(WaitFor(Function() Application.OpenForms.OfType(Of LordaLia.Report_Builder).Any(Function(f) f.Visible)))
+        frmSplash.Dispose()
+        Dim frmBuilder As LordaLia.Report_Builder = Application.OpenForms.OfType(Of LordaLia.Report_Builder).First
+        AldeBexUi.Pump()
+        Return frmBuilder
+    End Function
+
+    Private Shared Sub CloseForms()
+        For Each frmOpen As Form In Application.OpenForms.OfType(Of Form).ToList
+            If frmOpen.GetType.Assembly Is GetType(LordaLia.Report_Builder).Assembly Then frmOpen.Dispose()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ReportBuilder_MakesTheDataLogReportFromItsButtonsAndSavesIt()
+        Dim strReports As String = DefineReports("PDF")
+        Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
+        Try
+            frmBuilder.cmdDataLogReport.PerformClick()
+            Assert.Equal("Line 1", frmBuilder.cmbU.Text)
+            Assert.Equal("Plant Log", frmBuilder.cmbRN.Text)
+            frmBuilder.dtpFD.Value = New Date(2024, 1, 5, 10, 0, 0)
+            frmBuilder.dtpTD.Value = New Date(2024, 1, 5, 10, 10, 0)
+            frmBuilder.btnReport.PerformClick()
+
+            Dim frmViewer As LordaLia.Report_Viewer = Application.OpenForms.OfType(Of LordaLia.Report_Viewer).First
+            Assert.True(WaitFor(Function() frmViewer.cmdSave.Enabled), String.Join("|", AldeBexUi.Messages))
+            Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(ZalnoLix.modDeclaration.pdfPath).GetPageContent(1))
+            For Each strText As String In {"(Temperature)", "(20.00)", "(21.25)", "(1.50)", "DEMO APP"}
+                Assert.Contains(strText, strPage)
+            Next
+            Dim strSaved As String = frmViewer.SaveReport()
+            Assert.Equal(Path.Combine(strReports, "Data_Log", "Line_1", "2024", MonthName(1), "Plant_Log_Line_1_05012024_1000_05012024_1010.pdf"), strSaved.Replace("\", Path.DirectorySeparatorChar))
+            Assert.True(File.Exists(strSaved))
+        Finally
+            CloseForms()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReportBuilder_RefusesAnXlsReportOlderThanSevenDaysUnlicensed()
+        DefineReports("XLS")
+        Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
+        Try
+            frmBuilder.cmdDataLogReport.PerformClick()
+            frmBuilder.dtpFD.Value = Now.AddDays(-10)
+            frmBuilder.btnReport.PerformClick()
+            Assert.Contains("CAN NOT ALLOW TO SEE REPORT BEFORE 7 DAYS", String.Join("|", AldeBexUi.Messages))
+            Assert.Empty(Application.OpenForms.OfType(Of LordaLia.Report_Viewer))
+        Finally
+            CloseForms()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReportBuilder_FindsTheBatchesOfTheOpcHdaSourceAndTheirTimes()
+        DefineReports("PDF")
+        Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
+        Try
+            frmBuilder.cmdBatchReport.PerformClick()
+            frmBuilder.dtpFD.Value = New Date(2024, 1, 5, 10, 0, 0)
+            frmBuilder.dtpTD.Value = New Date(2024, 1, 5, 10, 10, 0)
+            frmBuilder.cmdSearchBatch.PerformClick()
+            Assert.Equal({"B001", "B002"}, frmBuilder.cmbBHN.Items.Cast(Of Object).Skip(1).Select(Function(i) CStr(i.Text)).ToArray)
+            frmBuilder.cmbBHN.SelectedIndex = 2
+            Assert.Equal("2024-01-05 10:00:00", frmBuilder.dtpST.Text)
+            Assert.Equal("2024-01-05 10:09:00", frmBuilder.dtpET.Text)
+        Finally
+            CloseForms()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Schedular.exe (the task's action) in a home of its own: a daily schedule last run two days ago writes
+    ''' one report a day into its folder tree, mails each to the SMTP server and moves LastScheduleExecDate.
+    ''' </summary>
+    <Fact>
+    Public Sub Schedular_WritesAndMailsEachMissedDayAndMovesTheLastRun()
+        DefineReports("PDF")
+        Dim strHome As String = Path.Combine(Path.GetTempPath(), "Schedular_" & Guid.NewGuid.ToString("N"))
+        For Each strFolder As String In {"Data", "Logo"}
+            Directory.CreateDirectory(Path.Combine(strHome, strFolder))
+            For Each strFile As String In Directory.GetFiles(Path.Combine(Application.StartupPath, strFolder))
+                File.Copy(strFile, Path.Combine(strHome, strFolder, Path.GetFileName(strFile)))
+            Next
+        Next
+        File.Copy(Path.Combine(ZalnoLix.modDeclaration.strDBPath, "Config_DB.db"), Path.Combine(strHome, "Data", "Config_DB.db"), True)
+        For Each strFile As String In {"Schedular.exe", "Schedular.exe.config"}
+            File.Copy(Path.Combine(TestHome.RepoBin, strFile), Path.Combine(strHome, strFile))
+        Next
+        Dim dtRun As Date = Now.Date.AddDays(-2)
+        File.WriteAllLines(Path.Combine(strHome, "ProcessData.csv"), {"TT101," & dtRun.AddHours(7).ToString("yyyy-MM-dd HH:mm:ss") & ",21.5,Good", "PT102," & dtRun.AddHours(7).ToString("yyyy-MM-dd HH:mm:ss") & ",1.5,Good"})
+        Dim objSmtp As New TcpListener(IPAddress.Loopback, 0)
+        objSmtp.Start()
+        Dim strDB As String = Path.Combine(strHome, "Data", "Config_DB.db")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("DELETE FROM SMTP_Config; INSERT INTO SMTP_Config (SMTPEmail, SMTPAddress, SMTPPort, SMTPAuthentication, SMTPSSL) VALUES ('reports@plant.local', '127.0.0.1', " & CType(objSmtp.LocalEndpoint, IPEndPoint).Port & ", 0, 0);
+            INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, EmailAddress, EmailSubject, LastScheduleExecDate, CreateDate)
+            VALUES (901, 'Daily Plant Log', 'DL', '901', 'D', '" & dtRun.ToString("yyyy-MM-dd") & " 06:00:00', 1, '" & Path.Combine(strHome, "Reports") & "', '1', 'ops@plant.local', 'Daily plant log', '" & dtRun.ToString("yyyy-MM-dd") & " 06:00:00', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", strDB, False)
+
+        Dim lstMails As New List(Of String)
+        Dim objSink As New Threading.Thread(Sub() ReceiveMails(objSmtp, lstMails)) With {.IsBackground = True}
+        objSink.Start()
+        Dim objStart As New ProcessStartInfo("mono", "Schedular.exe 901") With {.WorkingDirectory = strHome, .UseShellExecute = False}
+        objStart.EnvironmentVariables("MONO_PATH") = TestHome.RepoBin
+        objStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        Using objRun As Process = Process.Start(objStart)
+            Assert.True(objRun.WaitForExit(180000))
+        End Using
+        objSmtp.Stop()
+
+        Dim strFiles() As String = Directory.GetFiles(Path.Combine(strHome, "Reports"), "*.pdf", SearchOption.AllDirectories).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray
+        Assert.Equal({"Plant_Log_" & dtRun.ToString("ddMMyyyy") & "_0600_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600.pdf", "Plant_Log_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600_" & Now.ToString("ddMMyyyy") & "_0600.pdf"}, strFiles)
+        Assert.Equal(2, lstMails.Count)
+        Assert.Contains("Subject: Daily plant log", lstMails(0))
+        Assert.Contains(strFiles(0), lstMails(0))
+        Assert.Equal(Now.Date.AddHours(6), CDate(ZalnoLix.modSQLite.GetSQLiteDataTable("SELECT LastScheduleExecDate FROM Reports_Schedule WHERE ScheduleId=901", strDB, False).Rows(0)(0)))
+    End Sub
+
+    ''' <summary>The least of an SMTP server: each message's text is kept.</summary>
+    Private Shared Sub ReceiveMails(ByVal objSmtp As TcpListener, ByVal lstMails As List(Of String))
+        Try
+            Do
+                Using objClient As TcpClient = objSmtp.AcceptTcpClient(), objStream As NetworkStream = objClient.GetStream()
+                    Dim objReader As New StreamReader(objStream), objWriter As New StreamWriter(objStream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    objWriter.WriteLine("220 sink")
+                    Dim strLine As String = objReader.ReadLine()
+                    Do While strLine IsNot Nothing AndAlso Not strLine.StartsWith("QUIT")
+                        If strLine.StartsWith("DATA") Then
+                            objWriter.WriteLine("354 go")
+                            Dim objMail As New Text.StringBuilder
+                            strLine = objReader.ReadLine()
+                            Do Until strLine = "."
+                                objMail.AppendLine(strLine)
+                                strLine = objReader.ReadLine()
+                            Loop
+                            SyncLock lstMails
+                                lstMails.Add(objMail.ToString)
+                            End SyncLock
+                        End If
+                        objWriter.WriteLine("250 ok")
+                        strLine = objReader.ReadLine()
+                    Loop
+                    If strLine IsNot Nothing Then objWriter.WriteLine("221 bye")
+                End Using
+            Loop
+        Catch ex As SocketException
+        Catch ex As ObjectDisposedException
+        End Try
+    End Sub
+
+End Class
