@@ -128,6 +128,39 @@ Public Class LordaLiaTests
     End Sub
 
     ''' <summary>
+    ''' With e-signature on, the viewer hosts ucESignature: the sign-in stand-in (Accounts.txt) refuses a
+    ''' wrong password, and a right one in the configured group sends the E_Signature_Log row to the log SQL Server.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportViewer_ESignsThroughTheSignInIntoTheLogDatabase()
+        DefineReports("PDF")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE ApplicationSetup SET ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "', ESignatureLevel=1, EsignatureGroup1='Supervisors', ValidateGroupLocal='N', SourceAuthentication='S', SourceServer='127.0.0.1,1', SourceDataBase='Logs', SourceUserName='sa'", "Config_DB.db", False)
+        File.WriteAllText(Path.Combine(Application.StartupPath, "Accounts.txt"), "operator,secret,Operator One,Supervisors")
+        Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
+        Try
+            frmBuilder.cmdDataLogReport.PerformClick()
+            frmBuilder.btnReport.PerformClick()
+            Dim frmViewer As LordaLia.Report_Viewer = Application.OpenForms.OfType(Of LordaLia.Report_Viewer).First
+            Assert.True(WaitFor(Function() frmViewer.cmdESignature.Enabled))
+            frmViewer.cmdESignature.PerformClick()
+            Dim ucSign As LordaLia.ucESignature = LordaLia.modFunctions.frmESignature
+            Assert.True(WaitFor(Function() ucSign.cmbDomainName.Items.Count > 0 And Not ucSign.Timer1.Enabled))
+            ucSign.txtUserName.Text = "operator"
+            ucSign.txtComment.Text = "Checked"
+            ucSign.txtUserPassword.Text = "wrong"
+            ucSign.cmdValidateUser.PerformClick()
+            Assert.Contains("INVALID USER PASSWORD", AldeBexUi.Messages)
+            ucSign.txtUserPassword.Text = "secret"
+            ucSign.cmdValidateUser.PerformClick()
+            Assert.StartsWith("Data Source=127.0.0.1,1;Initial Catalog=Logs", ZalnoLix.modDeclaration.strSQlConnectionString)
+            Assert.NotEmpty(ZalnoLix.modDeclaration.strSQlError)
+        Finally
+            File.Delete(Path.Combine(Application.StartupPath, "Accounts.txt"))
+            CloseForms()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Schedular.exe (the task's action) in a home of its own: a daily schedule last run two days ago writes
     ''' one report a day into its folder tree, mails each to the SMTP server and moves LastScheduleExecDate.
     ''' </summary>
