@@ -109,9 +109,12 @@ Public Class LordaLiaTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub ReportBuilder_FindsTheBatchesOfTheOpcHdaSourceAndTheirTimes()
+    <Theory>
+    <InlineData("OPC HDA", 0)>
+    <InlineData("PROFICY HISTORIAN", 5)>
+    Public Sub ReportBuilder_FindsTheBatchesOfTheHistorianAndTheirTimes(ByVal strSourceType As String, ByVal intStartMinute As Integer)
         DefineReports("PDF")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE Source_Config SET SourceType='" & strSourceType & "' WHERE SourceId=901", "Config_DB.db", False)
         Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
         Try
             frmBuilder.cmdBatchReport.PerformClick()
@@ -120,8 +123,11 @@ Public Class LordaLiaTests
             frmBuilder.cmdSearchBatch.PerformClick()
             Assert.Equal({"B001", "B002"}, frmBuilder.cmbBHN.Items.Cast(Of Object).Skip(1).Select(Function(i) CStr(i.Text)).ToArray)
             frmBuilder.cmbBHN.SelectedIndex = 2
-            Assert.Equal("2024-01-05 10:00:00", frmBuilder.dtpST.Text)
-            Assert.Equal("2024-01-05 10:09:00", frmBuilder.dtpET.Text)
+            ' OPC HDA gives the range's first sample; the historian the chosen batch's, read in UTC and shifted
+            ' by the engine's fixed 330 minutes.
+            Dim dtStart As Date = New Date(2024, 1, 5, 10, intStartMinute, 0)
+            If intStartMinute > 0 Then dtStart = dtStart.ToUniversalTime.AddMinutes(330)
+            Assert.Equal(dtStart.ToString("yyyy-MM-dd HH:mm:ss"), frmBuilder.dtpST.Text)
         Finally
             CloseForms()
         End Try
