@@ -835,10 +835,10 @@ Public Class CSV_Config
 
     End Sub
     Private Sub InitializeGrid()
-        grdFilepath.Columns(0).Width = 0
+        grdFilepath.Columns(0).Width = grdFilepath.Columns(0).MinimumWidth
         grdFilepath.Columns(0).Visible = False
 
-        grdFilepath.Columns(1).Width = 0
+        grdFilepath.Columns(1).Width = grdFilepath.Columns(1).MinimumWidth
         grdFilepath.Columns(1).Visible = False
 
         grdFilepath.Columns(2).Width = 200

@@ -304,6 +304,9 @@ Public Class OPC_Config
         If cmbOPCServer.SelectedIndex >= 0 Then
             If cmbSourceType.Text = "OPC HDA" Then
                 txtOPCServer.Text = "opchda://localhost/" & cmbOPCServer.Text
+            ElseIf cmbSourceType.Text = "OPC UA" Then
+                ' an endpoint shows as "name [policy, mode] [url]"; the server box takes the url
+                txtOPCServer.Text = cmbOPCServer.Text.Substring(cmbOPCServer.Text.LastIndexOf("[") + 1).TrimEnd("]"c)
             Else
                 txtOPCServer.Text = cmbOPCServer.Text
             End If

@@ -101,6 +101,8 @@ Public Class Schedule_Config
     End Sub
     Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         objScheduleTask = New clsScheduleTask
+        ' CSV_Config points the shared path at DataProcessing.exe; report schedules run the scheduler.
+        strSchedularFilePath = Application.StartupPath & "\Schedular.exe"
         If txtScheduleName.Text.Trim.Length = 0 Then
             MsgBox("PLEASE ENTER SCHEDULE NAME", vbInformation)
             txtScheduleName.Focus()

@@ -23,11 +23,15 @@ Public Class Schedule_Config_Wizard
         lblFormName.Text = Me.Text & " (" & strReportType & ")"
         MyDetailTable = GetSQLiteDataTable("Select D.UnitId,D.Sub_UnitId,D.ProductId,IfNull(SU.UnitName,U.UnitName) As Unit,P.ProductName As Product,D.LogIntervalType,D.LogInterval,D.GraphFilterOption,D.TagConfigIds From Reports_Schedule_Details D Left Outer Join Units U On U.UnitId=D.UnitId Left Outer Join Units SU On SU.UnitId=D.Sub_UnitId Left Outer Join Products P On P.ProductId=D.ProductId Where D.ScheduleId=@p0", strConfigDBName, True, Nothing, Params(Val(strScheduleId)))
         grdDetails.DataSource = MyDetailTable
-        If MyDetailTable IsNot Nothing Then
-            For Each strColumn As String In {"UnitId", "Sub_UnitId", "ProductId", "TagConfigIds"}
-                grdDetails.Columns(strColumn).Visible = False
-            Next
-        End If
+    End Sub
+
+    ''' <summary>
+    ''' The ids stay hidden; the grid makes its columns again once the dialog shows.
+    ''' </summary>
+    Private Sub grdDetails_DataBindingComplete(sender As Object, e As DataGridViewBindingCompleteEventArgs) Handles grdDetails.DataBindingComplete
+        For Each strColumn As String In {"UnitId", "Sub_UnitId", "ProductId", "TagConfigIds"}
+            If grdDetails.Columns.Contains(strColumn) Then grdDetails.Columns(strColumn).Visible = False
+        Next
     End Sub
 
     Private Sub Schedule_Config_Wizard_Load(sender As Object, e As EventArgs) Handles Me.Load

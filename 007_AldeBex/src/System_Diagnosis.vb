@@ -91,7 +91,7 @@ Public NotInheritable Class System_Diagnosis
             ConnectionString.HeaderText = "Connection String"
             ConnectionString.DataPropertyName = "ConnectionString"
             ConnectionString.Name = "ConnectionString"
-            ConnectionString.Width = 0
+            ConnectionString.Width = ConnectionString.MinimumWidth
             ConnectionString.ReadOnly = False
             grdErrorLog.Columns.Add(ConnectionString)
 
@@ -99,7 +99,7 @@ Public NotInheritable Class System_Diagnosis
             Query.HeaderText = "Query"
             Query.DataPropertyName = "Query"
             Query.Name = "Query"
-            Query.Width = 0
+            Query.Width = Query.MinimumWidth
             Query.ReadOnly = False
             grdErrorLog.Columns.Add(Query)
 
@@ -198,6 +198,7 @@ Public NotInheritable Class System_Diagnosis
 
             MyErrorLogDataSet.Tables(cmbTableName.Text.Trim).DefaultView.Sort = "LogDateTime ASC"
             grdErrorLog.DataSource = MyErrorLogDataSet.Tables(cmbTableName.Text.Trim).DefaultView.Table
+            cmdExport.Visible = True
         Catch ex As Exception
             MsgBox(ex.Message, vbInformation)
         End Try
