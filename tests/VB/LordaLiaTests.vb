@@ -134,6 +134,41 @@ Public Class LordaLiaTests
     End Sub
 
     ''' <summary>
+    ''' The RMG interval editor of Report_Builder: the states the batch's state tag took (read through the
+    ''' historian user API stand-in) are listed with their names from ATS_LogInterval and their intervals,
+    ''' and an edited interval is written into the report's RMG custom function parameter.
+    ''' </summary>
+    <Fact>
+    Public Sub RmgIntervalEditor_ListsTheBatchStatesAndSavesAnEditedInterval()
+        AldeBexUi.Prepare()
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"RMG_STATE,2024-01-05 10:00:00,3,Good", "RMG_STATE,2024-01-05 10:04:00,5,Good", "RMG_STATE,2024-01-05 10:08:00,5,Good"})
+        Dim dsProcess As New DataSet
+        dsProcess.Tables.Add("Process").Columns.AddRange({New DataColumn("ProcessValue"), New DataColumn("ProcessText"), New DataColumn("ContinuousProcess")})
+        dsProcess.Tables(0).Rows.Add("3", "DRY MIXING", "Y")
+        dsProcess.Tables(0).Rows.Add("5", "WET MIXING", "Y")
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "ATS_LogInterval"))
+        dsProcess.WriteXml(Path.Combine(Application.StartupPath, "ATS_LogInterval", "RMG_Process_P1.xml"), XmlWriteMode.WriteSchema)
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable = New DataTable
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable.Columns.AddRange({New DataColumn("TagConfigId", GetType(Long)), New DataColumn("TagPath"), New DataColumn("SourceServer"), New DataColumn("SourceUserName"), New DataColumn("SourcePassword"), New DataColumn("SourceAuthentication"), New DataColumn("CustomFunction"), New DataColumn("CustomFunction_Parameter")})
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable.Rows.Add(905, "RMG_STATE", "localhost", "", "", "R", "Quadano_Process_RMG", "905@3#30,5#60@7")
+
+        Dim ucRMG As New LordaLia.Solbebex_Log_Interval_RMG With {.strCustomparameter = "905@3#30,5#60@7", .strBatchStartDateTime = "2024-01-05 10:00:00", .strBatchEndDateTime = "2024-01-05 10:10:00", .strProductCode = "P1"}
+        Dim frmHost As New Form
+        frmHost.Controls.Add(ucRMG)
+        frmHost.Show()
+        Try
+            ucRMG.CustomFunctionprameter()
+            Assert.True(WaitFor(Function() ucRMG.grdCustomParameter.Rows.Count = 2), String.Join("|", AldeBexUi.Messages))
+            Assert.Equal({"DRY MIXING 30", "WET MIXING 60"}, ucRMG.grdCustomParameter.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(2).Value).ToArray)
+            ucRMG.grdCustomParameter.Rows(1).Cells(2).Value = "90"
+            ucRMG.btnUpdate.PerformClick()
+            Assert.Equal("905@3#30,5#90@7", ZalnoLix.modDeclaration.Reports_Tag_DataTable.Rows(0)("CustomFunction_Parameter"))
+        Finally
+            frmHost.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' With e-signature on, the viewer hosts ucESignature: the sign-in stand-in (Accounts.txt) refuses a
     ''' wrong password, and a right one in the configured group sends the E_Signature_Log row to the log SQL Server.
     ''' </summary>
