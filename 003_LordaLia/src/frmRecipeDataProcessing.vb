@@ -10,7 +10,7 @@ Public NotInheritable Class frmRecipeDataProcessing
         End If
         Try
             Dim objProcess As New System.Diagnostics.ProcessStartInfo
-            objProcess.FileName = Application.StartupPath + "\" + "ActuateControl_Norsabex_AC002_1076.exe"
+            objProcess.FileName = IO.Path.Combine(Application.StartupPath, "ActuateControl_Norsabex_AC002_1076.exe")
             objProcess.Arguments = "1" + "|" + txtBachNo.Text.Trim + "|" + TranslateDateTime(dtpStartTime.Value) + "|" + TranslateDateTime(dtpEndTime.Value)
             ' Spaces, including any in the batch number or translated times, become '#' so the
             ' whole pipe-joined string stays one argument.

@@ -48,4 +48,27 @@ Public Class LordaLiaToolsTests
         frmViewer.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub RecipeDataProcessing_StartsTheActuateControlToolWithTheBatch()
+        AldeBexUi.Prepare()
+        ' A script in the tool's place records the argument it is started with.
+        Dim strTool As String = Path.Combine(Application.StartupPath, "ActuateControl_Norsabex_AC002_1076.exe")
+        Dim strArgs As String = Path.Combine(Root("Recipe"), "args.txt")
+        File.WriteAllText(strTool, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & strArgs & "'" & vbLf)
+        Process.Start("chmod", "+x """ & strTool & """").WaitForExit()
+
+        Dim frmRecipe As New LordaLia.frmRecipeDataProcessing
+        frmRecipe.Show()
+        frmRecipe.dtpStartTime.Value = New Date(2024, 1, 5, 10, 0, 0)
+        frmRecipe.dtpEndTime.Value = New Date(2024, 1, 5, 11, 30, 0)
+        frmRecipe.txtBachNo.Text = "B 12"
+        frmRecipe.btnProcessData.PerformClick()
+        For intWait As Integer = 1 To 50
+            If File.Exists(strArgs) Then Exit For
+            AldeBexUi.Pump(100)
+        Next
+        Assert.Equal("1|B#12|2024-01-05#10:00:00|2024-01-05#11:30:00", File.ReadAllText(strArgs).Trim)
+        File.Delete(strTool)
+    End Sub
+
 End Class
