@@ -72,6 +72,21 @@ Public Class LordaLiaToolsTests
     End Function
 
     <Fact>
+    Public Sub ReportSchedule_BacksUpTheSourceDatabaseOnItsSqlServer()
+        AldeBexUi.Prepare()
+        Using objServer As New SqlServerPort
+            SqlSource(35, "SQL", objServer)
+            Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, LastScheduleExecDate) " &
+                "VALUES (4, 'Nightly Backup', 'DB', '35', 'D', '2024-01-01 01:00:00', 1, '" & Root("Backup") & "', '0', '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "')")
+            Dim frmSchedule As New LordaLia.Report_Schedule
+            Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            frmSchedule.GetType.GetField("strArgumentsParameter", objFlags).SetValue(frmSchedule, "4")
+            frmSchedule.GetType.GetMethod("BackgroundWorker1_DoWork", objFlags).Invoke(frmSchedule, {Nothing, Nothing})
+            Assert.True(objServer.PreLogins > 0)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CsvSchedular_TakesTheSourceFolderCsvToTheSourceSqlServer()
         AldeBexUi.Prepare()
         Using objServer As New SqlServerPort
