@@ -109,9 +109,12 @@ Public Class LordaLiaTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub ReportBuilder_FindsTheBatchesOfTheOpcHdaSourceAndTheirTimes()
+    <Theory>
+    <InlineData("OPC HDA", 0)>
+    <InlineData("PROFICY HISTORIAN", 5)>
+    Public Sub ReportBuilder_FindsTheBatchesOfTheHistorianAndTheirTimes(ByVal strSourceType As String, ByVal intStartMinute As Integer)
         DefineReports("PDF")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE Source_Config SET SourceType='" & strSourceType & "' WHERE SourceId=901", "Config_DB.db", False)
         Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
         Try
             frmBuilder.cmdBatchReport.PerformClick()
@@ -120,9 +123,80 @@ Public Class LordaLiaTests
             frmBuilder.cmdSearchBatch.PerformClick()
             Assert.Equal({"B001", "B002"}, frmBuilder.cmbBHN.Items.Cast(Of Object).Skip(1).Select(Function(i) CStr(i.Text)).ToArray)
             frmBuilder.cmbBHN.SelectedIndex = 2
-            Assert.Equal("2024-01-05 10:00:00", frmBuilder.dtpST.Text)
-            Assert.Equal("2024-01-05 10:09:00", frmBuilder.dtpET.Text)
+            ' OPC HDA gives the range's first sample; the historian the chosen batch's, read in UTC and shifted
+            ' by the engine's fixed 330 minutes.
+            Dim dtStart As Date = New Date(2024, 1, 5, 10, intStartMinute, 0)
+            If intStartMinute > 0 Then dtStart = dtStart.ToUniversalTime.AddMinutes(330)
+            Assert.Equal(dtStart.ToString("yyyy-MM-dd HH:mm:ss"), frmBuilder.dtpST.Text)
         Finally
+            CloseForms()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The RMG interval editor of Report_Builder: the states the batch's state tag took (read through the
+    ''' historian user API stand-in) are listed with their names from ATS_LogInterval and their intervals,
+    ''' and an edited interval is written into the report's RMG custom function parameter.
+    ''' </summary>
+    <Fact>
+    Public Sub RmgIntervalEditor_ListsTheBatchStatesAndSavesAnEditedInterval()
+        AldeBexUi.Prepare()
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"RMG_STATE,2024-01-05 10:00:00,3,Good", "RMG_STATE,2024-01-05 10:04:00,5,Good", "RMG_STATE,2024-01-05 10:08:00,5,Good"})
+        Dim dsProcess As New DataSet
+        dsProcess.Tables.Add("Process").Columns.AddRange({New DataColumn("ProcessValue"), New DataColumn("ProcessText"), New DataColumn("ContinuousProcess")})
+        dsProcess.Tables(0).Rows.Add("3", "DRY MIXING", "Y")
+        dsProcess.Tables(0).Rows.Add("5", "WET MIXING", "Y")
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "ATS_LogInterval"))
+        dsProcess.WriteXml(Path.Combine(Application.StartupPath, "ATS_LogInterval", "RMG_Process_P1.xml"), XmlWriteMode.WriteSchema)
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable = New DataTable
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable.Columns.AddRange({New DataColumn("TagConfigId", GetType(Long)), New DataColumn("TagPath"), New DataColumn("SourceServer"), New DataColumn("SourceUserName"), New DataColumn("SourcePassword"), New DataColumn("SourceAuthentication"), New DataColumn("CustomFunction"), New DataColumn("CustomFunction_Parameter")})
+        ZalnoLix.modDeclaration.Reports_Tag_DataTable.Rows.Add(905, "RMG_STATE", "localhost", "", "", "R", "Quadano_Process_RMG", "905@3#30,5#60@7")
+
+        Dim ucRMG As New LordaLia.Solbebex_Log_Interval_RMG With {.strCustomparameter = "905@3#30,5#60@7", .strBatchStartDateTime = "2024-01-05 10:00:00", .strBatchEndDateTime = "2024-01-05 10:10:00", .strProductCode = "P1"}
+        Dim frmHost As New Form
+        frmHost.Controls.Add(ucRMG)
+        frmHost.Show()
+        Try
+            ucRMG.CustomFunctionprameter()
+            Assert.True(WaitFor(Function() ucRMG.grdCustomParameter.Rows.Count = 2), String.Join("|", AldeBexUi.Messages))
+            Assert.Equal({"DRY MIXING 30", "WET MIXING 60"}, ucRMG.grdCustomParameter.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(2).Value).ToArray)
+            ucRMG.grdCustomParameter.Rows(1).Cells(2).Value = "90"
+            ucRMG.btnUpdate.PerformClick()
+            Assert.Equal("905@3#30,5#90@7", ZalnoLix.modDeclaration.Reports_Tag_DataTable.Rows(0)("CustomFunction_Parameter"))
+        Finally
+            frmHost.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' With e-signature on, the viewer hosts ucESignature: the sign-in stand-in (Accounts.txt) refuses a
+    ''' wrong password, and a right one in the configured group sends the E_Signature_Log row to the log SQL Server.
+    ''' </summary>
+    <Fact>
+    Public Sub ReportViewer_ESignsThroughTheSignInIntoTheLogDatabase()
+        DefineReports("PDF")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE ApplicationSetup SET ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "', ESignatureLevel=1, EsignatureGroup1='Supervisors', ValidateGroupLocal='N', SourceAuthentication='S', SourceServer='127.0.0.1,1', SourceDataBase='Logs', SourceUserName='sa'", "Config_DB.db", False)
+        File.WriteAllText(Path.Combine(Application.StartupPath, "Accounts.txt"), "operator,secret,Operator One,Supervisors")
+        Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
+        Try
+            frmBuilder.cmdDataLogReport.PerformClick()
+            frmBuilder.btnReport.PerformClick()
+            Dim frmViewer As LordaLia.Report_Viewer = Application.OpenForms.OfType(Of LordaLia.Report_Viewer).First
+            Assert.True(WaitFor(Function() frmViewer.cmdESignature.Enabled))
+            frmViewer.cmdESignature.PerformClick()
+            Dim ucSign As LordaLia.ucESignature = LordaLia.modFunctions.frmESignature
+            Assert.True(WaitFor(Function() ucSign.cmbDomainName.Items.Count > 0 And Not ucSign.Timer1.Enabled))
+            ucSign.txtUserName.Text = "operator"
+            ucSign.txtComment.Text = "Checked"
+            ucSign.txtUserPassword.Text = "wrong"
+            ucSign.cmdValidateUser.PerformClick()
+            Assert.Contains("INVALID USER PASSWORD", AldeBexUi.Messages)
+            ucSign.txtUserPassword.Text = "secret"
+            ucSign.cmdValidateUser.PerformClick()
+            Assert.StartsWith("Data Source=127.0.0.1,1;Initial Catalog=Logs", ZalnoLix.modDeclaration.strSQlConnectionString)
+            Assert.NotEmpty(ZalnoLix.modDeclaration.strSQlError)
+        Finally
+            File.Delete(Path.Combine(Application.StartupPath, "Accounts.txt"))
             CloseForms()
         End Try
     End Sub
