@@ -1,0 +1,161 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+''' <summary>
+''' 007's source, schedule and diagnosis screens, opened from the menu as the user does. Dialogs the
+''' screens open (the schedule wizard, the save dialog) are answered by OnDialog from a timer.
+''' </summary>
+<Collection("AldeBex")>
+Public Class SourcesTests
+    Private Shared OnDialog As Func(Of Form, Boolean)
+    Private Shared WithEvents tmrDialog As Timer
+
+    ''' <summary>AldeBexUi.Prepare, then a dialog timer on the test's thread, and the login.</summary>
+    Private Shared Sub Start()
+        AldeBexUi.Prepare()
+        OnDialog = Nothing
+        If tmrDialog IsNot Nothing Then tmrDialog.Dispose()
+        tmrDialog = New Timer With {.Interval = 100, .Enabled = True}
+        AldeBexUi.Login()
+    End Sub
+
+    Private Shared Sub tmrDialog_Tick(sender As Object, e As EventArgs) Handles tmrDialog.Tick
+        If OnDialog Is Nothing Then Exit Sub
+        tmrDialog.Enabled = False
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            If frmOpen.Visible AndAlso OnDialog(frmOpen) Then OnDialog = Nothing : Exit For
+        Next
+        tmrDialog.Enabled = True
+    End Sub
+
+    Private Shared Function AllControls(ByVal objParent As Control) As IEnumerable(Of Control)
+        Return objParent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>
+    ''' Picks the row once Search_Form has shown its rows and its message on the column widths (Mono
+    ''' refuses a width of 0 that Search_Form sets) has been answered.
+    ''' </summary>
+    Private Shared Function PickRow(ByVal frmOpen As Form, ByVal strText As String) As Boolean
+        If Not TypeOf frmOpen Is AldeBex.Search_Form OrElse CType(frmOpen, AldeBex.Search_Form).grdSearch.Rows.Count = 0 Then Return False
+        If Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name.Contains("MessageBox")) Then Return False
+        AldeBexUi.PickRow(frmOpen, strText)
+        Return True
+    End Function
+
+    Private Shared Sub Save(ByVal frmForm As Form)
+        AldeBexUi.ToolBar(frmForm).cmdSave.PerformClick()
+        AldeBexUi.Pump()
+    End Sub
+
+    <Fact>
+    Public Sub SystemDiagnosis_ListsTheErrorLogAndExportsIt()
+        Start()
+        AldeBex_Functions.modGeneralFunctions.WriteErrorLogFileXml("Report Processing", "SQLite", "Reports_DT", ZalnoLix.clsCryptography.Encrypt("Config_DB.db"), ZalnoLix.clsCryptography.Encrypt("Select UnitName From Units Union Select 'Line 9'"), "1", "")
+        Dim frmDiagnosis As AldeBex.System_Diagnosis = AldeBexUi.OpenMenu("System_Diagnosis")
+        frmDiagnosis.cmbErrorLog.SelectedItem = "ErrorLog_" & Now.ToString("yyyyMMdd") & ".xml"
+        frmDiagnosis.cmbTableName.SelectedItem = "Report Processing"
+        frmDiagnosis.cmdErrorLog.PerformClick()
+        Dim grdRow As DataGridViewRow = frmDiagnosis.grdErrorLog.Rows.Cast(Of DataGridViewRow).Last
+        Assert.Equal("Reports_DT", grdRow.Cells("Parameter").Value)
+
+        frmDiagnosis.grdErrorLog.CurrentCell = grdRow.Cells("Source")
+        frmDiagnosis.GetType.GetMethod("grdErrorLog_DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmDiagnosis, {frmDiagnosis.grdErrorLog, EventArgs.Empty})
+        Assert.Equal(1, frmDiagnosis.tbMain.SelectedIndex)
+        Assert.Contains(frmDiagnosis.grdResult.Rows.Cast(Of DataGridViewRow), Function(r) r.Cells(0).Value & "" = "Line 9")
+
+        Dim strExport As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xlsx")
+        OnDialog = Function(frmOpen)
+                       Dim cmbName = AllControls(frmOpen).OfType(Of ComboBox).FirstOrDefault(Function(c) c.Text.EndsWith(".xlsx"))
+                       If cmbName Is Nothing Then Return False
+                       cmbName.Text = strExport
+                       AllControls(frmOpen).OfType(Of Button).First(Function(b) b.Text.Contains("Save")).PerformClick()
+                       Return True
+                   End Function
+        frmDiagnosis.tbMain.SelectedIndex = 0
+        frmDiagnosis.cmdExport.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Contains("File Saved at " & strExport, AldeBexUi.Messages)
+        Using objBook As New ClosedXML.Excel.XLWorkbook(strExport)
+            Assert.Equal("Reports_DT", objBook.Worksheet("Report Processing").Column(3).CellsUsed.Last.GetString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OtherConfig_ChecksAndSavesAnSQLiteSource()
+        Start()
+        Dim frmOther As AldeBex.Other_Config = AldeBexUi.OpenMenu("Other_Config")
+        frmOther.cmbSourceType.SelectedItem = "SQL LITE"
+        frmOther.txtSourceAlias.Text = "Batch DB"
+        frmOther.txtSourcePath.Text = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".db")
+        frmOther.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.StartsWith("UNABLE TO CONNECT THE DATABASE", AldeBexUi.Messages.Last)
+
+        frmOther.txtSourcePath.Text = ZalnoLix.modDeclaration.strDBPath & "Config_DB.db"
+        frmOther.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal("DATABASE CONNECTION SUCCESSFUL", AldeBexUi.Messages.Last)
+        Save(frmOther)
+        Dim dtSource As DataTable = AldeBexUi.Query("Select SourceType,SourceServer From Source_Config Where SourceAlias='Batch DB'")
+        Assert.Equal("SQL LITE", dtSource.Rows(0)("SourceType"))
+        Assert.Equal(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", dtSource.Rows(0)("SourceServer"))
+    End Sub
+
+    <Fact>
+    Public Sub OPCConfig_ListsConnectsAndSavesAnOPCUAServer()
+        Start()
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"TT101,2024-01-05 10:00:00,20,Good"})
+        Dim frmOPC As AldeBex.OPC_Config = AldeBexUi.OpenMenu("OPC_Config")
+        frmOPC.cmbSourceType.SelectedItem = "OPC UA"
+        frmOPC.txtUAPort_DAServer.Text = "4840"
+        frmOPC.cmdServer.PerformClick()
+        frmOPC.cmbOPCServer.SelectedIndex = 0
+        Assert.Equal("opc.tcp://localhost:4840/", frmOPC.txtOPCServer.Text)
+        frmOPC.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal("OPC SERVER CONNECTED SUCCESSFULLY", AldeBexUi.Messages.Last)
+
+        frmOPC.txtOPCAlias.Text = "Plant UA"
+        frmOPC.cmbBadQuality.SelectedIndex = 0
+        Save(frmOPC)
+        Assert.Equal("opc.tcp://localhost:4840/", AldeBexUi.Query("Select SourceServer From Source_Config Where SourceType='OPC UA' And SourceAlias='Plant UA'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleConfig_SavesTheScheduleDetailsAndTask_AndDeletesThemAgain()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0);Insert Into Units (UnitSrno,UnitName,GroupLevel) Values (1,'Line 1',0)", "Config_DB.db", False)
+        For Each strExe As String In {"Schedular.exe", "DataProcessing.exe"}
+            If Not File.Exists(Path.Combine(Application.StartupPath, strExe)) Then File.WriteAllText(Path.Combine(Application.StartupPath, strExe), "")
+        Next
+        AldeBex.modDeclaration.strSchedularFilePath = Application.StartupPath & "\DataProcessing.exe" ' as a CSV source save leaves it
+        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
+        frmSchedule.txtScheduleName.Text = "Sources Daily"
+        frmSchedule.cmbReportType.SelectedValue = "DL"
+        frmSchedule.chkReports.SetItemChecked(0, True)
+        frmSchedule.txtFolderPath.Text = Path.GetTempPath()
+        OnDialog = Function(frmOpen)
+                       Dim frmWizard = TryCast(frmOpen, AldeBex.Schedule_Config_Wizard)
+                       If frmWizard Is Nothing Then Return False
+                       frmWizard.cmbUnit.SelectedIndex = 1
+                       frmWizard.cmdAdd.PerformClick()
+                       frmWizard.cmdSave.PerformClick()
+                       Return True
+                   End Function
+        Save(frmSchedule)
+        Dim strId As String = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='Sources Daily' And ReportType='DL' And ReportIds='1' And ScheduleType='D'").Rows(0)(0).ToString
+        Dim dtDetails As DataTable = AldeBexUi.Query("Select UnitId,LogIntervalType,LogInterval From Reports_Schedule_Details Where ScheduleId=" & strId)
+        Assert.Equal({"1", "M", "1"}, dtDetails.Rows(0).ItemArray.Select(Function(o) o.ToString))
+        Dim objTask As Object = New AldeBex.clsScheduleTask().GetTask("Sources Daily")
+        Assert.EndsWith("Schedular.exe", objTask.Definition.Actions(0).Path)
+        Assert.Equal(strId, objTask.Definition.Actions(0).Arguments)
+
+        OnDialog = Function(frmOpen) PickRow(frmOpen, "Sources Daily")
+        AldeBexUi.ToolBar(frmSchedule).cmdFind.PerformClick()
+        AldeBexUi.ToolBar(frmSchedule).cmdDelete.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal(0, AldeBexUi.Query("Select Count(*) From Reports_Schedule_Details Where ScheduleId=" & strId).Rows(0)(0))
+        Assert.Null(New AldeBex.clsScheduleTask().GetTask("Sources Daily"))
+    End Sub
+End Class
