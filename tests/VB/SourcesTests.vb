@@ -10,9 +10,15 @@ Public Class SourcesTests
     Private Shared OnDialog As Func(Of Form, Boolean)
     Private Shared WithEvents tmrDialog As Timer
 
-    ''' <summary>AldeBexUi.Prepare, then a dialog timer on the test's thread, and the login.</summary>
+    ''' <summary>
+    ''' AldeBexUi.Prepare, the programs the tasks run (placed beside the exe by the build), a dialog
+    ''' timer on the test's thread, and the login.
+    ''' </summary>
     Private Shared Sub Start()
         AldeBexUi.Prepare()
+        For Each strExe As String In {"Schedular.exe", "DataProcessing.exe"}
+            If Not File.Exists(Path.Combine(Application.StartupPath, strExe)) Then File.WriteAllText(Path.Combine(Application.StartupPath, strExe), "")
+        Next
         OnDialog = Nothing
         If tmrDialog IsNot Nothing Then tmrDialog.Dispose()
         tmrDialog = New Timer With {.Interval = 100, .Enabled = True}
@@ -126,9 +132,6 @@ Public Class SourcesTests
     Public Sub ScheduleConfig_SavesTheScheduleDetailsAndTask_AndDeletesThemAgain()
         Start()
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0);Insert Into Units (UnitSrno,UnitName,GroupLevel) Values (1,'Line 1',0)", "Config_DB.db", False)
-        For Each strExe As String In {"Schedular.exe", "DataProcessing.exe"}
-            If Not File.Exists(Path.Combine(Application.StartupPath, strExe)) Then File.WriteAllText(Path.Combine(Application.StartupPath, strExe), "")
-        Next
         AldeBex.modDeclaration.strSchedularFilePath = Application.StartupPath & "\DataProcessing.exe" ' as a CSV source save leaves it
         Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
         frmSchedule.txtScheduleName.Text = "Sources Daily"
@@ -157,5 +160,80 @@ Public Class SourcesTests
         AldeBexUi.Pump()
         Assert.Equal(0, AldeBexUi.Query("Select Count(*) From Reports_Schedule_Details Where ScheduleId=" & strId).Rows(0)(0))
         Assert.Null(New AldeBex.clsScheduleTask().GetTask("Sources Daily"))
+    End Sub
+
+    <Fact>
+    Public Sub CSVConfig_SavesTheSourceItsFolderAndItsPollingTask()
+        Start()
+        Dim strSample As String = Path.Combine(Path.GetTempPath(), "Sources_" & Guid.NewGuid.ToString("N") & ".csv")
+        File.WriteAllLines(strSample, {"LogDate,Temp", "2024-01-05 10:00:00,20.5"})
+        Dim frmCSV As AldeBex.CSV_Config = AldeBexUi.OpenMenu("CSV_Config")
+        frmCSV.txtFilePath.Text = strSample
+        frmCSV.txtFileName.Text = Path.GetFileName(strSample)
+        frmCSV.cmdProcessFile.PerformClick()
+        frmCSV.cmbDateTimeCol.SelectedItem = "LogDate"
+        frmCSV.txtSQLAlias.Text = "Sources CSV"
+        frmCSV.cmbSQLServer.Text = "127.0.0.1,1;Connect Timeout=1" ' no server here: fail fast
+        frmCSV.txtTimeOffSet.Text = "0"
+        frmCSV.cmbPollSchedule.SelectedItem = "5"
+        frmCSV.txtFileFolderpath.Text = Path.GetTempPath()
+        frmCSV.cmdAddrecords.PerformClick()
+        Save(frmCSV)
+        Dim strId As String = AldeBexUi.Query("Select SourceId From Source_Config Where SourceAlias='Sources CSV' And SourceType='SQL_CSV' And SourceDataBase='iRAS_CSV_'||SourceId And DateTimeCol='LogDate'").Rows(0)(0).ToString
+        Assert.Equal(Path.GetTempPath(), AldeBexUi.Query("Select FilePath From Source_Config_Files Where SourceId=" & strId).Rows(0)(0))
+        Assert.True(File.Exists(Path.Combine(Application.StartupPath, "CSV_File_Format", strId & "_" & Path.GetFileName(strSample))))
+        Dim objTask As Object = New AldeBex.clsScheduleTask().GetTask("Sources CSV")
+        Assert.EndsWith("DataProcessing.exe", objTask.Definition.Actions(0).Path)
+        Assert.Equal(strId, objTask.Definition.Actions(0).Arguments)
+        Call New AldeBex.clsScheduleTask().DeleteTask("Sources CSV")
+    End Sub
+
+    <Fact>
+    Public Sub SQLConfig_SavesAColumnTableSource_NotWithoutItsDateTimeColumn()
+        Start()
+        Dim frmSQL As AldeBex.SQL_Config = AldeBexUi.OpenMenu("SQL_Config")
+        AldeBexUi.ToolBar(frmSQL).cmdAdd.PerformClick()
+        frmSQL.txtSQLAlias.Text = "Plant SQL"
+        frmSQL.cmbSQLServer.Text = "127.0.0.1"
+        frmSQL.txtPort.Text = "1433"
+        frmSQL.cmbDatabase.Text = "Plant"
+        frmSQL.txtTimeOffSet.Text = "-30"
+        frmSQL.cmbTableType.SelectedValue = "R"
+        Assert.True(frmSQL.pnlTagTable.Visible)
+        frmSQL.cmbTableType.SelectedValue = "C"
+        Assert.False(frmSQL.pnlTagTable.Visible)
+        frmSQL.cmbDataTable.Text = "dbo.Readings"
+        Save(frmSQL)
+        Assert.Equal("PLEASE SELECT DATE TIME COL", AldeBexUi.Messages.Last)
+
+        frmSQL.cmbDateTimeCol.Text = "LogDate"
+        Save(frmSQL)
+        Dim dtSource As DataTable = AldeBexUi.Query("Select TableType,TimeOffset,DataTable,DateTimeCol From Source_Config Where SourceType='SQL' And SourceAlias='Plant SQL'")
+        Assert.Equal({"C", "30", "dbo.Readings", "LogDate"}, dtSource.Rows(0).ItemArray.Select(Function(o) o.ToString))
+    End Sub
+
+    <Fact>
+    Public Sub ReportPlugins_RefusesAnUnknownClientCode()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Source_Config (SourceType,SourceAlias,SourceServer) Values ('SQL','Plant SQL','127.0.0.1')", "Config_DB.db", False)
+        Dim frmPlugins As AldeBex.ReportPlugins = AldeBexUi.OpenMenu("Report_Plugins")
+        frmPlugins.cmdUpdate.PerformClick()
+        Assert.Equal("PLEASE SELECT SOURCE FROM LIST", AldeBexUi.Messages.Last)
+        frmPlugins.cmbSource.SelectedIndex = 1
+        frmPlugins.txtClientCode.Text = "NONE"
+        frmPlugins.cmdUpdate.PerformClick()
+        Assert.Equal("PLEASE ENTER VALID CLIENT CODE", AldeBexUi.Messages.Last)
+    End Sub
+
+    <Fact>
+    Public Sub SQLMonitoring_ChecksEachSQLSource()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Source_Config (SourceType,SourceAlias,SourceServer,SourceDataBase) Values ('SQL','Plant SQL','127.0.0.1,1;Connect Timeout=1','Plant')", "Config_DB.db", False)
+        Dim frmMonitoring As AldeBex.SQL_Monitoring = AldeBexUi.OpenMenu("SQL_Monitoring")
+        Dim grdRow As DataGridViewRow = frmMonitoring.grdSources.Rows(0)
+        Assert.Equal("Plant SQL", grdRow.Cells("Alias").Value)
+        frmMonitoring.cmdCheck.PerformClick()
+        Assert.NotEqual("CONNECTED", grdRow.Cells("Status").Value & "")
+        Assert.NotEqual("", grdRow.Cells("Checked On").Value & "")
     End Sub
 End Class
