@@ -93,6 +93,7 @@ Public Class AutoReportViewer
     End Sub
     Private Sub btnView_Click(sender As System.Object, e As System.EventArgs) Handles btnView.Click
         chekHeader.Checked = False
+        RemoveCheckBoxColumn()
         dgvFileDtl.DataSource = Nothing
         If tvFilePath.SelectedNode Is Nothing Then
             MsgBox("PLEASE SELECT THE FILE TO VIEW", MsgBoxStyle.Information, "Information")
@@ -160,12 +161,12 @@ Public Class AutoReportViewer
 
         End If
         If tmpTbl.Rows.Count > 0 Then
-            AddCheckBoxColumn()
             ' Column 0 is FileName and column 1 is FilePath. The double-click handler reads the
             ' path from Cells(1), so the column order must stay.
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = 0
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
+            AddCheckBoxColumn()
         End If
 
 
@@ -182,16 +183,21 @@ Public Class AutoReportViewer
 
     ''' <summary>
     ''' The delete check box column goes after FileName and FilePath, so their indices stay 0 and 1;
-    ''' the header check box over it ticks every row.
+    ''' the header check box over it ticks every row; the Delete button shows with it. It is removed
+    ''' before the grid is bound again, else the new FileName and FilePath columns come after it.
     ''' </summary>
-    Private Sub AddCheckBoxColumn()
+    Private Sub RemoveCheckBoxColumn()
         If dgvFileDtl.Columns.Contains("checkBoxColumn") Then dgvFileDtl.Columns.Remove("checkBoxColumn")
+    End Sub
+
+    Private Sub AddCheckBoxColumn()
         Dim checkBoxColumn As New DataGridViewCheckBoxColumn With {.Name = "checkBoxColumn", .HeaderText = String.Empty, .Width = 30}
         dgvFileDtl.Columns.Add(checkBoxColumn)
         Dim rect As Rectangle = dgvFileDtl.GetCellDisplayRectangle(checkBoxColumn.Index, -1, True)
         chekHeader.Size = New Size(15, 15)
         chekHeader.Location = New Point(rect.X + (rect.Width - 15) \ 2, rect.Y + (rect.Height - 15) \ 2)
         If Not dgvFileDtl.Controls.Contains(chekHeader) Then dgvFileDtl.Controls.Add(chekHeader)
+        btnDelete.Visible = True
     End Sub
 
 
@@ -297,7 +303,8 @@ Public Class AutoReportViewer
                 If System.IO.File.Exists(fileInfo) Then
                     IO.File.Delete(fileInfo)
 
-                    dgvFileDtl.Rows.RemoveAt(DvRow)
+                    ' Removed through its data row: Mono's RemoveAt on a bound grid drops the last grid row and keeps the data.
+                    CType(rws.DataBoundItem, DataRowView).Delete()
                 End If
             End If
         Next
@@ -311,6 +318,7 @@ Public Class AutoReportViewer
 
     Private Sub btnSearch_Click_1(sender As System.Object, e As System.EventArgs) Handles btnSearch.Click
         Dim rwDVIndex As Integer = 0
+        RemoveCheckBoxColumn()
         Try
             ' tmpTbl is set by any View click. The Else branch therefore runs only before the
             ' first View, and it searches StartupPath\Reports recursively instead of the
@@ -355,10 +363,10 @@ Public Class AutoReportViewer
             End If
 
 
-            AddCheckBoxColumn()
             dgvFileDtl.Columns(0).Width = 800
-            dgvFileDtl.Columns(1).Width = 0
+            dgvFileDtl.Columns(1).Visible = False
             dgvFileDtl.Columns(0).ReadOnly = True
+            AddCheckBoxColumn()
         Catch ex As Exception
             MsgBox("No Record Found", MsgBoxStyle.OkOnly)
 
