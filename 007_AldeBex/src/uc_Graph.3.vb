@@ -211,7 +211,7 @@ Partial Public Class uc_Graph
             col.HeaderText = "GraphTagId"
             col.DataPropertyName = "GraphTagId"
             col.Name = "GraphTagId"
-            col.Width = 0
+            col.Width = col.MinimumWidth ' hidden; Mono refuses a width below MinimumWidth
             ' The id columns stay hidden but remain bound, so each row keeps its database and tag
             ' ids.
             col.Visible = False
@@ -222,7 +222,7 @@ Partial Public Class uc_Graph
             col.HeaderText = "TagConfigId"
             col.DataPropertyName = "TagConfigId"
             col.Name = "TagConfigId"
-            col.Width = 0
+            col.Width = col.MinimumWidth
             col.Visible = False
             Me.grdGraphReportsTags.Columns.Add(col)
 

@@ -408,6 +408,73 @@ Partial Public Class uc_Graph
         End Try
     End Function
 
+    ''' <summary>
+    ''' Saves the control's graph settings row of Reports_Tables_Cells_Controls_Tags for the unit and
+    ''' product shown (no unit: NULL, no product: 0, as GetControlGraphDetail reads it back) and the
+    ''' series of the grid in Reports_Tables_Cells_Controls_Tags_Graph, then shows them again.
+    ''' </summary>
+    Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
+        If Not ValidateMe() Then Exit Sub
+        Try
+            Dim blnLimitsP As Boolean = optAxis_Y_P_Limit_Display_Yes.Checked, blnLimitsS As Boolean = optAxis_Y_S_Limit_Display_Yes.Checked
+            Dim dicSettings As New Dictionary(Of String, Object) From {
+                {"ControlId", lngControlId}, {"ReportId", lngRecordId},
+                {"UnitId", IIf(pnlUnit.Visible AndAlso cmbUnit.SelectedIndex > 0, cmbUnit.SelectedValue, DBNull.Value)},
+                {"ProductId", IIf(pnlProduct.Visible AndAlso cmbProduct.SelectedIndex > 0, cmbProduct.SelectedValue, 0)},
+                {"ControlFormat", txtControlFormat.Text}, {"GraphType", cmbGraphType.SelectedValue}, {"GraphTitle", txtGraphTitle.Text.Trim},
+                {"Display_Legends", IIf(optDisplay_Legends_Yes.Checked, 1, 0)}, {"LegendFont", txtLegend_Font.Text},
+                {"Legend_Display_Position", Math.Max(cmbLegend_Display_Position.SelectedIndex, 0)}, {"LegendTextColor", cmbLedgend_Text_Color.Text},
+                {"Legend_Alignment", Math.Max(cmbLegend_Alignment.SelectedIndex, 0)}, {"Ledgend_Border_Color", cmbLedgend_Border_Color.Text},
+                {"Legend_Border_Width", Val(txtLegend_Border_Width.Text)}, {"Axis_X_Title", txtAxis_X_Title.Text.Trim},
+                {"TagConfigId", IIf(pnlXAxisTag.Visible AndAlso cmbTagXAxis.SelectedIndex > 0, cmbTagXAxis.SelectedValue, DBNull.Value)},
+                {"Upper_Safety_Limit_Title", txtUpperSafety_Limit_Title.Text.Trim}, {"Upper_Safety_Limit", Val(txtUpperSafety_Limit.Text)},
+                {"Lower_Safety_Limit_Title", txtLowerSafety_Limit_Title.Text.Trim}, {"Lower_Safety_Limit", Val(txtLowerSafety_Limit.Text)},
+                {"Axis_X_Label_Angle", Val(cmbAxis_X_Label_Angle.Text)}, {"Axis_X_MajorGrid_Interval", Val(txtAxis_X_MajorGrid_Interval.Text)},
+                {"Axis_X_MinorGrid_Interval", Val(txtAxis_X_MinorGrid_Interval.Text)}, {"Axis_X_Label_Font", txtAxis_X_Label_Font.Text},
+                {"Axis_Y_P_Label_Font", txtAxis_Y_P_Label_Font.Text}, {"Axis_Y_S_Label_Font", txtAxis_Y_S_Label_Font.Text},
+                {"Axis_X_Title_Font", txtAxis_X_Title_Font.Text}, {"Axis_Y_P_Title_Font", txtAxis_Y_P_Title_Font.Text}, {"Axis_Y_S_Title_Font", txtAxis_Y_S_Title_Font.Text},
+                {"Axis_Y_P_Limit_Display", IIf(blnLimitsP, 1, 0)}, {"Axis_Y_S_Limit_Display", IIf(blnLimitsS, 1, 0)}}
+            ' The primary and secondary Y axes and their extra axes 2 to 5: titles, and limits when shown.
+            For Each strAxis As String In {"P", "S"}
+                For Each strNo As String In {"", "2", "3", "4", "5"}
+                    Dim strBox As String = "txtAxis_Y_" & strAxis & IIf(strNo = "", "", "_" & strNo)
+                    Dim blnLimits As Boolean = IIf(strAxis = "P", blnLimitsP, blnLimitsS)
+                    dicSettings("Axis_Y_" & strAxis & strNo & "_Title") = Me.Controls.Find(strBox & "_Title", True)(0).Text.Trim
+                    dicSettings("Axis_Y_" & strAxis & strNo & "_Upper_Limt") = IIf(blnLimits, Val(Me.Controls.Find(strBox & "_Upper_Limt", True)(0).Text), 0)
+                    dicSettings("Axis_Y_" & strAxis & strNo & "_Lower_Limt") = IIf(blnLimits, Val(Me.Controls.Find(strBox & "_Lower_Limt", True)(0).Text), 0)
+                Next
+            Next
+            Dim strNames As List(Of String) = dicSettings.Keys.ToList
+            Dim objValues As List(Of Object) = dicSettings.Values.ToList
+            objValues.AddRange({strLoginName, AldeBex_Functions.modGeneralFunctions.TranslateDateTime(Now), lngControlTagId})
+            Dim n As Integer = strNames.Count
+            If lngControlTagId = 0 Then
+                strQuery = "INSERT INTO Reports_Tables_Cells_Controls_Tags (" & String.Join(",", strNames) & ",CreatedBy,ModifedBy,ModifedDate) VALUES (" &
+                    String.Join(",", strNames.Select(Function(s, i) "@p" & i)) & ",@p" & n & ",@p" & n & ",@p" & n + 1 & ")"
+            Else
+                strQuery = "UPDATE Reports_Tables_Cells_Controls_Tags SET " & String.Join(",", strNames.Select(Function(s, i) s & "=@p" & i)) &
+                    ",ModifedBy=@p" & n & ",ModifedDate=@p" & n + 1 & " WHERE ControlTagId=@p" & n + 2
+            End If
+            Dim lngNewId As Long
+            If ExecuteSQLiteQuery(strQuery, Params(objValues.ToArray), lngNewId) = 0 Then Exit Sub
+            If lngControlTagId = 0 Then lngControlTagId = lngNewId
+            For Each drSeries As DataRow In dtGraphTags.Rows
+                If Val(drSeries("GraphTagId") & "") = 0 Then
+                    strQuery = "INSERT INTO Reports_Tables_Cells_Controls_Tags_Graph (ControlTagId,ControlId,ReportId,TagConfigId,Series_Title,Series_Color,Series_Axsis) VALUES (@p0,@p1,@p2,@p3,@p4,@p5,@p6)"
+                Else
+                    strQuery = "UPDATE Reports_Tables_Cells_Controls_Tags_Graph SET ControlTagId=@p0,ControlId=@p1,ReportId=@p2,TagConfigId=@p3,Series_Title=@p4,Series_Color=@p5,Series_Axsis=@p6 WHERE GraphTagId=@p7"
+                End If
+                ExecuteSQLiteQuery(strQuery, Params(lngControlTagId, lngControlId, lngRecordId, drSeries("TagConfigId"), drSeries("Series_Title"), drSeries("Series_Color"), drSeries("Series_Axsis"), drSeries("GraphTagId")))
+            Next
+            ExecuteSQLiteQuery("UPDATE Reports_Tables_Cells_Controls SET ControlType=@p0 WHERE ControlId=@p1", Params(cmbControlType.SelectedValue, lngControlId))
+            UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Graph Settings", "", "Control Id: " & lngControlId & " " & txtGraphTitle.Text.Trim & " Saved Successfully", String.Empty)
+            MsgBox("RECORD UPDATED SUCESSFULLY", MsgBoxStyle.Information)
+            GetControlGraphDetail()
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "SAVE GRAPH SETTINGS")
+        End Try
+    End Sub
+
 #End Region
 
 

@@ -62,4 +62,41 @@ Public Class DesignerReportTests
         Next
         frmConfig.Close()
     End Sub
+
+    <Fact>
+    Public Sub GraphSettings_SavesTheChartAndItsSeriesAsTheyAreReadBack()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignerDesign.NewReport(frmConfig, "DL", "Trend")
+        Dim tblStd As TableLayoutPanel = DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdTable, "1", "1")
+        Dim lngControlId As Long = DesignerDesign.AddControl(frmConfig, tblStd, 0, 0, Control_Type.Graph, "")
+        DesignerDesign.RightClickControl(frmConfig, lngControlId)
+        DesignerDesign.MenuItem(frmConfig, "Graph Settings").PerformClick()
+        AldeBexUi.Pump(800)
+        Dim ucGraph As AldeBex.uc_Graph = frmConfig.Controls.OfType(Of AldeBex.uc_Graph).First
+        ucGraph.cmbGraphType.SelectedIndex = 0
+        ucGraph.txtGraphTitle.Text = "Reactor trend"
+        ucGraph.txtAxis_X_Title.Text = "Time"
+        ucGraph.txtAxis_Y_P_Title.Text = "Temperature"
+        ucGraph.tbGraph.SelectedTab = ucGraph.tpGraphTags
+        ucGraph.cmbTag.SelectedIndex = ucGraph.cmbTag.FindString("TT101")
+        ucGraph.txtSeries_Title.Text = "TT101"
+        ucGraph.cmbSeries_Color.SelectedIndex = ucGraph.cmbSeries_Color.FindStringExact("Red")
+        ucGraph.cmbSeries_Axsis.SelectedIndex = ucGraph.cmbSeries_Axsis.FindStringExact("P")
+        ucGraph.cmdAddTags.PerformClick()
+        ucGraph.btnSave.PerformClick()
+        AldeBexUi.Pump()
+        DesignerUi.AssertMessage("RECORD UPDATED SUCESSFULLY")
+
+        Dim drGraph As DataRow = AldeBexUi.Query("Select * From Reports_Tables_Cells_Controls_Tags Where ControlId=" & lngControlId).Rows.Cast(Of DataRow).Single
+        Assert.Equal({"L", "Time", "Temperature", "0"}, {drGraph("GraphType"), drGraph("Axis_X_Title"), drGraph("Axis_Y_P_Title"), drGraph("ProductId").ToString})
+        Dim drSeries As DataRow = AldeBexUi.Query("Select * From Reports_Tables_Cells_Controls_Tags_Graph Where ControlTagId=" & drGraph("ControlTagId")).Rows(0)
+        Assert.Equal({"TT101", "Red", "P"}, {drSeries("Series_Title"), drSeries("Series_Color"), drSeries("Series_Axsis")})
+        ucGraph.cmdClose.PerformClick()
+        DesignerDesign.MenuItem(frmConfig, "Graph Settings").PerformClick()
+        AldeBexUi.Pump(800)
+        Assert.Equal("Reactor trend", ucGraph.txtGraphTitle.Text)
+        Assert.Equal(1, ucGraph.grdGraphReportsTags.Rows.Count)
+        frmConfig.Close()
+    End Sub
 End Class

@@ -126,7 +126,7 @@ CREATE TABLE Reports_Tables_Cells (CellId INTEGER PRIMARY KEY AUTOINCREMENT, Tab
 CREATE TABLE Reports_Tables_Cells_Controls (ControlId INTEGER PRIMARY KEY AUTOINCREMENT, CellId INTEGER, ReportId INTEGER,
   ControlType INTEGER);
 CREATE TABLE Reports_Tables_Cells_Controls_Tags (ControlTagId INTEGER PRIMARY KEY AUTOINCREMENT, ControlId INTEGER,
-  ReportId INTEGER, UnitId INTEGER, ProductId INTEGER, TagConfigId INTEGER, TagType TEXT,
+  ReportId INTEGER, UnitId INTEGER, ProductId INTEGER DEFAULT 0, TagConfigId INTEGER, TagType TEXT,
   ControlText TEXT, ControlColor TEXT, ControlFonts TEXT, ControlFormat TEXT, ControlVisibility INTEGER DEFAULT 1,
   ControlDataPosition TEXT DEFAULT '0', DataPosition_Condition TEXT,
   ReplaceTextCondition TEXT, ReplaceFontCondition TEXT, ReplaceColorCondition TEXT,
