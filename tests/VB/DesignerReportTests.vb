@@ -99,4 +99,86 @@ Public Class DesignerReportTests
         Assert.Equal(1, ucGraph.grdGraphReportsTags.Rows.Count)
         frmConfig.Close()
     End Sub
+
+    <Fact>
+    Public Sub WhereCondition_IsSavedForTheTableAndShownAgain()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignPlantLog(frmConfig)
+        Dim tblData As TableLayoutPanel = DesignerUi.AllControls(frmConfig.flpDS).OfType(Of TableLayoutPanel).Single
+        DesignerDesign.RightClick(frmConfig, tblData, 0, 0)
+        DesignerDesign.MenuItem(frmConfig, "Where Condition Setting").PerformClick()
+        AldeBexUi.Pump(800)
+        Dim ucWhere As AldeBex.uc_WhereClause = frmConfig.Controls.OfType(Of AldeBex.uc_WhereClause).First
+        ucWhere.cmbField1.SelectedIndex = ucWhere.cmbField1.FindStringExact("TT101")
+        ucWhere.cmbCondition1.SelectedIndex = ucWhere.cmbCondition1.FindStringExact(">")
+        ucWhere.txtWhereFieldValue1.Text = "22"
+        ucWhere.btnSave.PerformClick()
+        AldeBexUi.Pump()
+        DesignerUi.AssertMessage("WHERE CONDITION UPDATED SUCESSFULLY")
+        Dim drTable As DataRow = AldeBexUi.Query("Select * From Reports_Tables").Rows(0)
+        Assert.Equal({"TT101", ">", "22"}, {drTable("WhereField1"), drTable("WhereCondition1"), drTable("WhereFilter1")})
+        ucWhere.cmdClose.PerformClick()
+        DesignerDesign.MenuItem(frmConfig, "Where Condition Setting").PerformClick()
+        AldeBexUi.Pump(800)
+        Assert.Equal("22", ucWhere.txtWhereFieldValue1.Text)
+        frmConfig.Close()
+    End Sub
+
+    Private Shared Sub PressKeys(ByVal frmConfig As AldeBex.Report_Config, ByVal keyData As Keys)
+        DesignerUi.Raise(frmConfig, "Report_Config_KeyDown", New KeyEventArgs(keyData))
+    End Sub
+
+    Private Shared Function CellOf(ByVal strText As String) As String
+        Dim drCell As DataRow = AldeBexUi.Query("Select RowNo, ColumnNo From Reports_Tables_Cells C Inner Join Reports_Tables_Cells_Controls_Tags T On T.ReportId=C.ReportId Inner Join Reports_Tables_Cells_Controls RC On RC.ControlId=T.ControlId And RC.CellId=C.CellId Where ControlText='" & strText & "'").Rows(0)
+        Return drCell("RowNo") & "," & drCell("ColumnNo")
+    End Function
+
+    <Fact>
+    Public Sub RowsColumnsAndTables_AreMovedAndDeleted()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignerDesign.NewReport(frmConfig, "DL", "Layout")
+        Dim tblStd As TableLayoutPanel = DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdTable, "2", "2")
+        For Each objCell In {New With {.Row = 0, .Col = 0, .Text = "A"}, New With {.Row = 0, .Col = 1, .Text = "B"}, New With {.Row = 1, .Col = 0, .Text = "C"}, New With {.Row = 1, .Col = 1, .Text = "D"}}
+            DesignerDesign.AddControl(frmConfig, tblStd, objCell.Row, objCell.Col, Control_Type.TextLabel, objCell.Text)
+        Next
+        ' A double-click selects the table; Ctrl+R moves row 2 to the top, Ctrl+L column 2 to the left.
+        frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {tblStd, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Dim ucMove As AldeBex.ucMoveRowCol = frmConfig.Controls.OfType(Of AldeBex.ucMoveRowCol).First
+        For Each keyMove As Keys In {Keys.Control Or Keys.R, Keys.Control Or Keys.L}
+            PressKeys(frmConfig, keyMove)
+            ucMove.cmbCurrentPosition.SelectedIndex = 1
+            ucMove.cmbNewPosition.SelectedIndex = 0
+            ucMove.cmdUpdate.PerformClick()
+            AldeBexUi.Pump()
+            frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {DesignerUi.AllControls(frmConfig.flpDS).OfType(Of TableLayoutPanel).Single, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        Next
+        Assert.Equal({"0,0", "1,1"}, {CellOf("D"), CellOf("A")})
+
+        ' Delete Column and Delete Row from the right-click menu of a cell.
+        tblStd = DesignerUi.AllControls(frmConfig.flpDS).OfType(Of TableLayoutPanel).Single
+        For Each strDelete As String In {"Delete Column", "Delete Row"}
+            DesignerDesign.RightClick(frmConfig, tblStd, 0, 0)
+            DesignerDesign.MenuItem(frmConfig, strDelete).PerformClick()
+            AldeBexUi.Pump()
+            tblStd = DesignerUi.AllControls(frmConfig.flpDS).OfType(Of TableLayoutPanel).Single
+        Next
+        Dim drTable As DataRow = AldeBexUi.Query("Select * From Reports_Tables").Rows(0)
+        Assert.Equal({"1", "1"}, {drTable("TableRows").ToString, drTable("TableCols").ToString})
+        Assert.Equal("A", AldeBexUi.Query("Select ControlText From Reports_Tables_Cells_Controls_Tags").Rows.Cast(Of DataRow).Single()(0))
+
+        ' Ctrl+M moves the selected table to the Report Header; Del deletes it there.
+        frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {tblStd, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        PressKeys(frmConfig, Keys.Control Or Keys.M)
+        Dim ucSection As AldeBex.ucReportSection = frmConfig.Controls.OfType(Of AldeBex.ucReportSection).First
+        ucSection.cmbReportSection.SelectedValue = "RH"
+        ucSection.cmdTable.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal("RH", AldeBexUi.Query("Select ReportSection From Reports_Tables").Rows(0)(0))
+        frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {DesignerUi.AllControls(frmConfig.flpRH).OfType(Of TableLayoutPanel).Single, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+        PressKeys(frmConfig, Keys.Delete)
+        Assert.Equal(0, AldeBexUi.Query("Select * From Reports_Tables_Cells").Rows.Count + AldeBexUi.Query("Select * From Reports_Tables").Rows.Count)
+        frmConfig.Close()
+    End Sub
 End Class
