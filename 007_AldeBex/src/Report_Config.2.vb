@@ -282,7 +282,8 @@ Partial Public Class Report_Config
         End If
     End Sub
 
-    Private Sub ObjSubMenuItem_Click(sender As Object, e As EventArgs) Handles ObjSubMenuItem.Click
+    ' Joined to each report item by AddHandler alone: a Handles clause as well copied the section twice.
+    Private Sub ObjSubMenuItem_Click(sender As Object, e As EventArgs)
         If sender.Name.ToString.Contains("rptCopy_") = False Then Exit Sub
 
         If MsgBox("ARE YOU SURE YOU WANT To COPY SECTION?", vbYesNo) = vbNo Then Exit Sub

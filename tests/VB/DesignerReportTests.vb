@@ -11,7 +11,7 @@ Public Class DesignerReportTests
     ''' its two tags ticked and added in Tag_Config. Leaves the user logged in.
     ''' </summary>
     Private Shared Sub PrepareTags()
-        AldeBexUi.Prepare()
+        DesignerUi.Prepare()
         Dim strSource As String = ZalnoLix.modDeclaration.strDBPath & "Plant.db"
         File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", strSource)
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
@@ -179,6 +179,38 @@ Public Class DesignerReportTests
         frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {DesignerUi.AllControls(frmConfig.flpRH).OfType(Of TableLayoutPanel).Single, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
         PressKeys(frmConfig, Keys.Delete)
         Assert.Equal(0, AldeBexUi.Query("Select * From Reports_Tables_Cells").Rows.Count + AldeBexUi.Query("Select * From Reports_Tables").Rows.Count)
+        frmConfig.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CopySection_CopiesTheDataSectionOfAnotherReport()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignPlantLog(frmConfig)
+        Dim lngCopyId As Long = DesignerDesign.NewReport(frmConfig, "DL", "Plant Log Copy")
+        frmConfig.tbReport.SelectedIndex = 4
+        frmConfig.GetType.GetMethod("mnuDataLogReport_MouseHover", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {frmConfig.mnuCopyDataLogReport, EventArgs.Empty})
+        frmConfig.mnuCopyDataLogReport.DropDownItems.Cast(Of ToolStripItem).Single(Function(i) i.Text = "Plant Log").PerformClick()
+        AldeBexUi.Pump()
+        DesignerUi.AssertMessage("SECTION COPIED SUCESSFULLY.")
+        Assert.Equal(4, DesignerUi.AllControls(frmConfig.flpDS).OfType(Of Label).Count)
+
+        Dim objReader As New iTextSharp.text.pdf.PdfReader(DesignerRender.Render(lngCopyId, "2024-01-05 10:00:00", "2024-01-05 10:01:00", "PDF"))
+        Assert.Contains("(22.75)", Text.Encoding.ASCII.GetString(objReader.GetPageContent(1)))
+        frmConfig.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SectionAlignment_TogglesTheFlowOfTheSection()
+        DesignerUi.Prepare()
+        AldeBexUi.Login()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        Dim lngReportId As Long = DesignerDesign.NewReport(frmConfig, "DL", "Flow")
+        frmConfig.tbReport.SelectedIndex = 3
+        frmConfig.mnuHorizontal.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal("H", AldeBexUi.Query("Select RHControlFlow From Reports Where ReportId=" & lngReportId).Rows(0)(0))
+        Assert.Equal(FlowDirection.LeftToRight, frmConfig.flpRH.FlowDirection)
         frmConfig.Close()
     End Sub
 End Class
