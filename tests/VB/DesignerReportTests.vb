@@ -213,4 +213,45 @@ Public Class DesignerReportTests
         Assert.Equal(FlowDirection.LeftToRight, frmConfig.flpRH.FlowDirection)
         frmConfig.Close()
     End Sub
+
+    <Fact>
+    Public Sub TableButtons_AddATableOfEachTypeWithItsRows()
+        DesignerUi.Prepare()
+        AldeBexUi.Login()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignerDesign.NewReport(frmConfig, "DL", "Types")
+        ' Columns first, then the rows each type asks for (data: header rows, summary: header and summary rows, split: sections).
+        DesignerDesign.AddTable(frmConfig, 3, frmConfig.cmdTable, "3", "2")
+        DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdDataTable, "3", "2")
+        DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdSummaryTable, "3", "1", "2")
+        DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdMKTTable, "3")
+        DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdSplitTable, "3", "2")
+        DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdPivotDate, "3")
+        Dim tblEvent As TableLayoutPanel = DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdEventTable, "3")
+        Dim strTables As String() = AldeBexUi.Query("Select TableType || ' ' || ReportSection || ' ' || TableRows || 'x' || TableCols || ' ' || SummaryTableRows From Reports_Tables Order By TableId").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString).ToArray
+        Assert.Equal({"STD RH 2x3 0", "DAT DS 3x3 0", "SUT DS 4x3 2", "MKT DS 2x3 0", "SPT DS 4x3 0", "DPT DS 1x3 0", "EVT DS 2x3 0"}, strTables)
+        DesignerDesign.RightClick(frmConfig, tblEvent, 0, 0)
+        Assert.Equal("whr_" & tblEvent.Name.Replace("tbl_", ""), DesignerDesign.MenuItem(frmConfig, "Where Condition For Event_Start_Time").Name)
+        frmConfig.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PreviewTab_ShowsTheLayoutPdfOfTheDesignedReport()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        DesignPlantLog(frmConfig)
+        ZalnoLix.modDeclaration.pdfPath = String.Empty
+        frmConfig.tbReport.SelectedIndex = 7
+        Dim dtEnd As Date = Now.AddSeconds(30)
+        Do While frmConfig.bgPreviewReport.IsBusy AndAlso Now < dtEnd
+            AldeBexUi.Pump(100)
+        Loop
+        AldeBexUi.Pump()
+        Dim objReader As New iTextSharp.text.pdf.PdfReader(ZalnoLix.modDeclaration.pdfPath)
+        Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
+        For Each strText As String In {"Temperature", "Pressure", "Tag Val"}
+            Assert.Contains("(" & strText & ")", strPage)
+        Next
+        frmConfig.Close()
+    End Sub
 End Class
