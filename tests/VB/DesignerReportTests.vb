@@ -254,4 +254,38 @@ Public Class DesignerReportTests
         Next
         frmConfig.Close()
     End Sub
+
+    <Fact>
+    Public Sub FormulaForm_ReplacesTheTagTextAboveALimitInTheRenderedReport()
+        PrepareTags()
+        Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
+        Dim lngReportId As Long = DesignPlantLog(frmConfig)
+        Dim lngControlId As Long = AldeBexUi.Query("Select ControlId From Reports_Tables_Cells_Controls_Tags T Inner Join Tag_Configuration C On C.TagConfigId=T.TagConfigId Where TagPath='TT101'").Rows(0)(0)
+        DesignerDesign.RightClickControl(frmConfig, lngControlId)
+        DesignerDesign.MenuItem(frmConfig, "Update Settings").PerformClick()
+        AldeBexUi.Pump(800)
+        Dim ucTag As AldeBex.ucTagConfig = frmConfig.Controls.OfType(Of AldeBex.ucTagConfig).First
+        DesignerUi.Answer(Sub(frmFormula)
+                              Dim frmForm As AldeBex.Formula_Form = frmFormula
+                              AldeBexUi.Pump(500)
+                              frmForm.cmbField.SelectedIndex = frmForm.cmbField.FindString("TT101")
+                              frmForm.cmbCondition.SelectedIndex = frmForm.cmbCondition.FindStringExact(">")
+                              frmForm.txtTagValue.Text = "22"
+                              frmForm.txtNewTagValue.Text = "HIGH"
+                              frmForm.cmdAddFormula.PerformClick()
+                              frmForm.cmdSave.PerformClick()
+                          End Sub)
+        ucTag.cmdReplceText.PerformClick()
+        AldeBexUi.Pump()
+        ucTag.cmdSave.PerformClick()
+        AldeBexUi.Pump()
+        Assert.StartsWith("^TT101", AldeBexUi.Query("Select ReplaceTextCondition From Reports_Tables_Cells_Controls_Tags Where ControlId=" & lngControlId).Rows(0)(0).ToString)
+
+        Dim objReader As New iTextSharp.text.pdf.PdfReader(DesignerRender.Render(lngReportId, "2024-01-05 10:00:00", "2024-01-05 10:01:00", "PDF"))
+        Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
+        Assert.Contains("(21.50)", strPage)
+        Assert.Contains("(HIGH)", strPage)
+        Assert.DoesNotContain("(22.75)", strPage)
+        frmConfig.Close()
+    End Sub
 End Class
