@@ -189,14 +189,12 @@ Partial Public Class Tag_Import
                             ' the highest ControlTagId wins whether the row is unit-specific or
                             ' generic. Sorted descending, rows with a NULL ControlTagId come after
                             ' the tagged ones.
-                            strQuery = "ControlId=" & MyTempDataTable.Rows(i)("ControlId") & " And (UnitId=" & MyUnitDataTable.Rows(intRowNum)("UnitId") & " Or UnitId Is NULL Or UnitId=0) And (ProductId=" & MyFilteredProductDataTable.Rows(intProductRow)("ProductId") & " Or ProductId Is NULL Or ProductId=0)"
+                            strQuery = "ControlId=" & MyTempDataTable.Rows(i)("ControlId") & " And (UnitId=" & MyUnitDataTable.Rows(intRowNum)("UnitId") & " Or UnitId Is NULL Or UnitId=0) And (ProductId=" & MyTagDataTable.Rows(MyTagDataTable.Rows.Count - 1)("ProductId") & " Or ProductId Is NULL Or ProductId=0)"
                             MyReportControlTag = MyReportTagDataTable.Select(strQuery, "ControlTagId Desc").CopyToDataTable
 
                         Catch ex As Exception
-                            ' An empty Select makes CopyToDataTable throw, and so does reading
-                            ' MyFilteredProductDataTable when it holds no product row. Either way
-                            ' this row keeps only its ids and names, with ControlTagId 0 and every
-                            ' setting column left DBNull.
+                            ' An empty Select makes CopyToDataTable throw. This row then keeps only its
+                            ' ids and names, with ControlTagId 0 and every setting column left DBNull.
                             MyReportControlTag = Nothing
                         End Try
 

@@ -171,10 +171,8 @@ Partial Public Class Tag_Import
                     Continue For
                 End If
                 If (MyExcelDataTable.Rows(myRowIndex).Item(1).ToString.Trim <> String.Empty) Then
-                    If (MyExcelDataTable.Rows(myRowIndex).Item(1) & "" <> "DL" And
-                        MyExcelDataTable.Rows(myRowIndex).Item(1) & "" <> "BH" And
-                        MyExcelDataTable.Rows(myRowIndex).Item(1) & "" <> "AL" And
-                        MyExcelDataTable.Rows(myRowIndex).Item(1) & "" <> "AU") Then
+                    ' The groups Tag_Config gives tags (PopulateReportType), so a TCD export comes back.
+                    If Not {"DL", "BH", "AL", "AU", "MKT", "SH", "AAU"}.Contains(MyExcelDataTable.Rows(myRowIndex).Item(1) & "") Then
                         MyExcelDataTable.Rows(myRowIndex).Item("ImportError") = "Invalid Value for Tag Group"
                         MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(myRowIndex))
                         Continue For

@@ -8,7 +8,7 @@ Partial Public Class Tag_Import
     Inherits System.Windows.Forms.Form
 
     Private Sub Import_Summary_Section_List()
-        If MyExcelDataTable.Columns.Count <> 17 Then
+        If MyExcelDataTable.Columns.Count <> 18 Then ' the sheet's 17 and ImportError
             If Not MyExcelDataTable Is Nothing Then MyExcelDataTable.Dispose()
             strExcelImportError = "INVALID FILE FORMAT SHEET SHOULD HAVE 17 COLUMNS"
             Exit Sub
@@ -275,7 +275,8 @@ Partial Public Class Tag_Import
                     MyExcelDataTable.Rows(i).Item(10) = "Black"
                 End If
                 If MyExcelDataTable.Rows(i).Item(11).ToString.Trim & "" <> String.Empty Then
-                    If MyExcelDataTable.Rows(i).Item(11) & "" <> "P" And MyExcelDataTable.Rows(i).Item(11) & "" <> "S" Then
+                    ' The axes uc_Graph offers (PopulateAxisComboBox), so a GTM export comes back.
+                    If Not {"P", "P2", "P3", "P4", "P5", "S", "S2", "S3", "S4", "S5"}.Contains(MyExcelDataTable.Rows(i).Item(11) & "") Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Invalid Value for Series Axsis"
                         MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                         Continue For

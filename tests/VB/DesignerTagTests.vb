@@ -138,4 +138,60 @@ Public Class DesignerTagTests
         Assert.Equal("Tag Path cannot be blank", dtErrors.Rows.Cast(Of DataRow).Single()("ImportError"))
         frmImport.Close()
     End Sub
+
+    ''' <summary>A report as Report_Config stores it: a data table with a tag, a summary table with a minimum, a graph (as uc_Graph saves it) with one series.</summary>
+    Private Shared Sub InsertReport()
+        For Each strQuery As String In {
+            "Insert Into Units (UnitId, UnitName, GroupLevel) Values (1, 'Reactor', 0)",
+            "Insert Into Tag_Configuration (TagConfigId, SourceId, SourceType, TagGroup, TagName, TagPath) Values (1, 1, 'OPC HDA', 'DL', 'TT101', 'TT101'), (2, 1, 'OPC HDA', 'DL', 'PT102', 'PT102')",
+            "Insert Into Reports (ReportId, ReportName, ReportType, UnitId, ProductId) Values (1, 'Plant Log', 'DL', 'All', '')",
+            "Insert Into Reports_Tables (TableId, ReportId, TableType, ReportSection, TableSrNo, TableRows, TableCols, SummaryTableRows, SummarySectionDisplay) Values (1, 1, 'DAT', 'DS', 1, 2, 1, 0, ''), (2, 1, 'SUT', 'DS', 2, 3, 1, 1, 'B'), (3, 1, 'STD', 'DS', 3, 1, 1, 0, '')",
+            "Insert Into Reports_Tables_Cells (CellId, TableId, ReportId, RowNo, ColumnNo, CellWidth) Values (1, 1, 1, 0, 0, 40), (2, 1, 1, 1, 0, 40), (3, 2, 1, 1, 0, 40), (4, 3, 1, 0, 0, 40)",
+            "Insert Into Reports_Tables_Cells_Controls (ControlId, CellId, ReportId, ControlType) Values (1, 1, 1, 380), (2, 2, 1, 342), (3, 3, 1, 364), (4, 4, 1, 120)",
+            "Insert Into Reports_Tables_Cells_Controls_Tags (ControlTagId, ControlId, ReportId, TagConfigId, TagType, ControlText, ControlColor, ControlFonts, ControlFormat, GraphType, GraphTitle, Axis_Y_P_Title, Axis_X_Title) Values " &
+                "(1, 1, 1, NULL, '', 'Temperature', 'Black', 'Arial, 9.75pt', '', NULL, NULL, NULL, NULL), (2, 2, 1, 1, 'N', '', 'Black', 'Arial, 9.75pt', '2', NULL, NULL, NULL, NULL), " &
+                "(3, 3, 1, NULL, '', '', 'Black', 'Arial, 9.75pt', '2', NULL, NULL, NULL, NULL), (4, 4, 1, NULL, '', '', 'Black', 'Arial, 9.75pt', '', 'L', 'Trend', 'Temperature', 'Time')",
+            "Update Reports_Tables_Cells_Controls_Tags Set Display_Legends=1, Legend_Display_Position=0, Legend_Alignment=0, Legend_Border_Width=0, Axis_X_Label_Angle=0, Axis_X_MajorGrid_Interval=0, Axis_X_MinorGrid_Interval=0 Where ControlTagId=4",
+            "Insert Into Reports_Tables_Cells_Controls_Tags_Graph (GraphTagId, ControlTagId, ControlId, ReportId, TagConfigId, Series_Title, Series_Color, Series_Axsis) Values (1, 4, 4, 1, 1, 'TT101', 'Red', 'P')"}
+            AldeBexUi.Query(strQuery)
+        Next
+    End Sub
+
+    ''' <summary>Exports a workbook of the report, changes one cell of its first data row, and imports it back.</summary>
+    Private Shared Function RoundTrip(ByVal frmImport As AldeBex.Tag_Import, ByVal strType As String, ByVal strSheet As String, ByVal intCell As Integer, ByVal strValue As String) As DataTable
+        Dim strDir As String = Path.GetDirectoryName(ZalnoLix.modDeclaration.strDBPath)
+        Process(frmImport, 0, strType, "Plant Log", strDir)
+        Dim strFile As String = Path.Combine(strDir, "Plant Log_" & strType & "_1.xlsx")
+        Dim objBook As NPOI.XSSF.UserModel.XSSFWorkbook
+        Using objStream As New FileStream(strFile, FileMode.Open)
+            objBook = New NPOI.XSSF.UserModel.XSSFWorkbook(objStream)
+        End Using
+        objBook.GetSheet(strSheet).GetRow(1).CreateCell(intCell).SetCellValue(strValue)
+        Using objStream As New FileStream(strFile, FileMode.Create)
+            objBook.Write(objStream)
+        End Using
+        Process(frmImport, 1, strType, "Plant Log", strFile)
+        Return frmImport.grdErrorGrid.DataSource
+    End Function
+
+    <Fact>
+    Public Sub TagImport_ReportWorkbooksGoOutAndComeBackIntoTheirTables()
+        DesignerUi.Prepare()
+        InsertReport()
+        AldeBexUi.Login()
+        Dim frmImport As AldeBex.Tag_Import = AldeBexUi.OpenMenu("Tag_Import")
+        Dim dtErrors As DataTable = RoundTrip(frmImport, "TM", "Tag_Mapping", 12, "Blue")
+        Assert.Empty(dtErrors.Rows.Cast(Of DataRow).Select(Function(r) r("ImportError")))
+        Assert.Equal("Blue", AldeBexUi.Query("Select ControlColor From Reports_Tables_Cells_Controls_Tags Where ControlId=2 And UnitId=1").Rows(0)(0))
+        dtErrors = RoundTrip(frmImport, "SSL", "Tag_Mapping", 12, "Green")
+        Assert.Empty(dtErrors.Rows.Cast(Of DataRow).Select(Function(r) r("ImportError")))
+        Assert.Equal("Green", AldeBexUi.Query("Select ControlColor From Reports_Tables_Cells_Controls_Tags Where ControlId=3").Rows(0)(0))
+        dtErrors = RoundTrip(frmImport, "GS", "Graph_Settings", 8, "Reactor trend")
+        Assert.Empty(dtErrors.Rows.Cast(Of DataRow).Select(Function(r) r("ImportError")))
+        Assert.Equal("Reactor trend", AldeBexUi.Query("Select GraphTitle From Reports_Tables_Cells_Controls_Tags Where ControlId=4 And UnitId=1").Rows(0)(0))
+        dtErrors = RoundTrip(frmImport, "GTM", "Graph_Tag_Mapping", 10, "Blue")
+        Assert.Empty(dtErrors.Rows.Cast(Of DataRow).Select(Function(r) r("ImportError")))
+        Assert.Equal("Blue", AldeBexUi.Query("Select Series_Color From Reports_Tables_Cells_Controls_Tags_Graph").Rows(0)(0))
+        frmImport.Close()
+    End Sub
 End Class
