@@ -135,6 +135,8 @@ Public Class Report_Module_Setup
             strqry = strqry & ";Update Reports_Modules Set ModuleName= '" & ReplaceStr1(txtMKT.Text.Trim) & "' where ReportType='MKT';"
 
             If UpdateSQLLiteTabelQuery(strqry, modDeclaration.strConfigDBName, True) = 1 Then
+                ' The unit, sub-unit and product classifications are the names of their menu entries.
+                ExecuteSQLiteQuery("Update Project_Menu Set MenuName=CASE MenuCommand WHEN 'Units' THEN @p0 WHEN 'Units_Sub' THEN @p1 ELSE @p2 END Where MenuCommand In ('Units','Units_Sub','Products')", Params(txtUnit.Text.Trim, txtSubUnit.Text.Trim, txtProduct.Text.Trim))
 
                 Update_AuditLog(ApplicationSetup_DT, Modules_dt, Menu_dt)
 
