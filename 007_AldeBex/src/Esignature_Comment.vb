@@ -83,14 +83,14 @@ Public Class Esignature_Comment
                 myDataRowView = CType(chkEsignatureGrp.Items(Index), DataRowView)
                 myDataRow = myDataRowView.Row
                 If EsignatureGrpId <> String.Empty Then EsignatureGrpId += ","
-                EsignatureGrpId += myDataRow(chkEsignatureGrp.ValueMember)
+                EsignatureGrpId &= myDataRow(chkEsignatureGrp.ValueMember)
             End If
         Next
         If txtRecordId.Text.Trim = String.Empty Then
             strQuery = "Insert Into Esignature_Comment (Comment,Esignature_Group,CreatedBy,ModifedBy) Values( '" & ReplaceStr1(txtComment.Text) & "','" & ReplaceStr1(EsignatureGrpId) & "' ,'" & ReplaceStr1(strLoginName) & "','" & ReplaceStr1(strLoginName) & "')"
             txtRecordId.Text = modSQLite.InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True)
 
-            If Val(txtRecordId.Text) > 1 Then
+            If Val(txtRecordId.Text) > 0 Then
                 UpdateUserAuditTrail(modDeclaration.intUserId, strLoginName, strUserName, "Esignature Comment", "", "NEW RECORD SAVED SUCESSFULLY", String.Empty)
                 MsgBox("NEW RECORD ADDED SUCESSFULLY", MsgBoxStyle.Information)
             End If
@@ -107,7 +107,7 @@ Public Class Esignature_Comment
         If frmtoolBar.strMode = "A" Then
             txtRecordId.Clear()
             txtComment.Clear()
-            For Each CheckedIndex As Integer In chkEsignatureGrp.CheckedIndices
+            For Each CheckedIndex As Integer In chkEsignatureGrp.CheckedIndices.Cast(Of Integer).ToList
                 chkEsignatureGrp.SetItemCheckState(CheckedIndex, CheckState.Unchecked)
             Next
         End If

@@ -187,8 +187,7 @@ Public Class Search_Form
 
             If Not IsNothing(strColWidth) Then
                 For intCount As Integer = 0 To strColWidth.Length - 1
-                    grdSearch.Columns(intCount).Width = CInt(strColWidth(intCount))
-                    If CDbl(strColWidth(intCount)) = 0 Then grdSearch.Columns(intCount).Visible = False
+                    If CDbl(strColWidth(intCount)) = 0 Then grdSearch.Columns(intCount).Visible = False Else grdSearch.Columns(intCount).Width = CInt(strColWidth(intCount))
                 Next
             End If
 

@@ -6,22 +6,31 @@
 ''' </summary>
 Public Class ucToolBar
     Public strMode As String = "A"
-    Public strAccess As String = String.Empty
+    Private strRights As String = String.Empty
     Public myDataSet As DataSet
     Public lngRecordIndex As Long
 
+    ''' <summary>
+    ''' Setting the rights sets the buttons, before the form disables any of its own.
+    ''' </summary>
+    Public Property strAccess As String
+        Get
+            Return strRights
+        End Get
+        Set(value As String)
+            strRights = value & ""
+            SaveValidate()
+        End Set
+    End Property
+
     Private Function HasRight(ByVal intRight As Integer) As Boolean
-        Return strAccess & "" <> String.Empty AndAlso strAccess.Length > intRight AndAlso strAccess.Substring(intRight, 1) = "1"
+        Return strRights.Length > intRight AndAlso strRights.Substring(intRight, 1) = "1"
     End Function
 
     Private Function RecordCount() As Long
         If myDataSet Is Nothing OrElse myDataSet.Tables.Count = 0 Then Return 0
         Return myDataSet.Tables(0).Rows.Count
     End Function
-
-    Private Sub ucToolBar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        SaveValidate()
-    End Sub
 
     ''' <summary>
     ''' Sets the buttons for the mode after an add, save or delete: Save needs the add right in add

@@ -57,6 +57,8 @@ Public Module AldeBexUi
     Public Sub PickRow(ByVal frmSearch As AldeBex.Search_Form, ByVal strText As String)
         Dim intRow As Integer = frmSearch.grdSearch.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) c.Value & "" = strText)).Index
         frmSearch.GetType.GetMethod("grdSearch_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmSearch, {frmSearch.grdSearch, New DataGridViewCellEventArgs(1, intRow)})
+        ' Called from a timer rather than a mouse message, Close leaves the dialog open under Mono.
+        If frmSearch.Visible Then frmSearch.DialogResult = DialogResult.Cancel
     End Sub
 
     Public Function Query(ByVal strQuery As String) As DataTable
