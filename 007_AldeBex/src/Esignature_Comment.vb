@@ -162,7 +162,7 @@ Public Class Esignature_Comment
         frmtoolBar.strMode = "E"
         txtRecordId.Text = lngRecordId
         txtComment.Clear()
-        For Each CheckedIndex As Integer In chkEsignatureGrp.CheckedIndices
+        For Each CheckedIndex As Integer In chkEsignatureGrp.CheckedIndices.Cast(Of Integer).ToList
             chkEsignatureGrp.SetItemCheckState(CheckedIndex, CheckState.Unchecked)
         Next
         myDataTable = modSQLite.GetSQLiteDataTable("Select * from Esignature_Comment Where CommentId=" & txtRecordId.Text & " Order By CommentId ASC", strConfigDBName, True, Nothing)

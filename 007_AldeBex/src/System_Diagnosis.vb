@@ -91,7 +91,7 @@ Public NotInheritable Class System_Diagnosis
             ConnectionString.HeaderText = "Connection String"
             ConnectionString.DataPropertyName = "ConnectionString"
             ConnectionString.Name = "ConnectionString"
-            ConnectionString.Width = 0
+            ConnectionString.Visible = False
             ConnectionString.ReadOnly = False
             grdErrorLog.Columns.Add(ConnectionString)
 
@@ -99,7 +99,7 @@ Public NotInheritable Class System_Diagnosis
             Query.HeaderText = "Query"
             Query.DataPropertyName = "Query"
             Query.Name = "Query"
-            Query.Width = 0
+            Query.Visible = False
             Query.ReadOnly = False
             grdErrorLog.Columns.Add(Query)
 

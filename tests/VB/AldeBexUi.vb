@@ -10,6 +10,9 @@ Imports System.Windows.Forms
 Public Module AldeBexUi
     Public Messages As New List(Of String)
     Public OnSearch As Action(Of AldeBex.Search_Form)
+    ''' <summary>Run once on the first visible open form of type OnFormType (a dialog the code shows).</summary>
+    Public OnForm As Action(Of Form)
+    Public OnFormType As Type
     Private WithEvents tmrAnswer As Timer
 
     Public Sub Prepare()
@@ -21,6 +24,7 @@ Public Module AldeBexUi
         AldeBex.modDeclaration.strDBPath = ZalnoLix.modDeclaration.strDBPath
         Messages.Clear()
         OnSearch = Nothing
+        OnForm = Nothing
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
     End Sub
 
@@ -81,6 +85,11 @@ Public Module AldeBexUi
                 Dim objAction = OnSearch
                 OnSearch = Nothing
                 objAction(frmSearch)
+            ElseIf OnForm IsNot Nothing AndAlso frmOpen.GetType Is OnFormType AndAlso frmOpen.Visible Then
+                Dim objAction = OnForm
+                OnForm = Nothing
+                objAction(frmOpen)
+                If frmOpen.Visible Then frmOpen.DialogResult = DialogResult.Cancel
             ElseIf frmOpen.GetType.Name.Contains("MessageBox") Then
                 Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")

@@ -1,0 +1,203 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Windows.Forms
+
+''' <summary>
+''' The setup screens of the menu, each opened from MDIParent1 after a login, as a user tries them.
+''' </summary>
+<Collection("AldeBex")>
+Public Class AldeBexSetupTests
+
+    Private Shared Function Open(ByVal strCommand As String) As Form
+        AldeBexUi.Prepare()
+        AldeBexUi.Login()
+        Dim frmOpen As Form = AldeBexUi.OpenMenu(strCommand)
+        AldeBexUi.Pump(1500)
+        Return frmOpen
+    End Function
+
+    <Fact>
+    Public Sub ApplicationSetup_SavesTheNamesAndWritesTheLogo()
+        Dim frmSetup As AldeBex.Application_Setup = Open("Application_Setup")
+        frmSetup.txtCompanyName.Text = "Acme Pharma"
+        frmSetup.cmdUpdate.PerformClick()
+        Assert.Equal("Acme Pharma", AldeBexUi.Query("Select CompanyName From ApplicationSetup").Rows(0)(0))
+        Dim strImage As String = Path.Combine(Path.GetTempPath(), "logo_" & Guid.NewGuid.ToString("N") & ".png")
+        Using bmpLogo As New Drawing.Bitmap(400, 100)
+            bmpLogo.Save(strImage, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        frmSetup.ResizeImage(strImage, "logo.png", Application.StartupPath & "\Logo", "Logo_L.jpg", 100, 50, True, True)
+        Using imgLogo As Drawing.Image = Drawing.Image.FromFile(Path.Combine(Application.StartupPath, "Logo", "Logo_L.jpg"))
+            Assert.Equal(New Drawing.Size(100, 50), imgLogo.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmtpConfig_SavesAndSendsTheTestMailToTheServer()
+        Dim lstSmtp As New TcpListener(IPAddress.Loopback, 0)
+        lstSmtp.Start()
+        Dim strReceived As String = String.Empty
+        Dim thrSmtp As New Threading.Thread(Sub()
+                                                Using objClient = lstSmtp.AcceptTcpClient(), objStream = objClient.GetStream(), objReader As New StreamReader(objStream), objWriter As New StreamWriter(objStream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                                    objWriter.WriteLine("220 sink")
+                                                    Dim blnData As Boolean = False
+                                                    Do
+                                                        Dim strLine As String = objReader.ReadLine()
+                                                        If strLine Is Nothing Then Exit Do
+                                                        If blnData Then
+                                                            If strLine = "." Then blnData = False : objWriter.WriteLine("250 queued") Else strReceived &= strLine & vbLf
+                                                        ElseIf strLine.StartsWith("DATA") Then
+                                                            blnData = True : objWriter.WriteLine("354 go")
+                                                        ElseIf strLine.StartsWith("QUIT") Then
+                                                            objWriter.WriteLine("221 bye") : Exit Do
+                                                        Else
+                                                            objWriter.WriteLine("250 ok")
+                                                        End If
+                                                    Loop
+                                                End Using
+                                            End Sub)
+        thrSmtp.IsBackground = True
+        thrSmtp.Start()
+        Dim frmSmtp As AldeBex.SMTP_Config = Open("SMTP_Config")
+        frmSmtp.txtSMTPEmail.Text = "reports@plant.local"
+        frmSmtp.txtSMTPAddress.Text = "127.0.0.1"
+        frmSmtp.txtSMTPPort.Text = CType(lstSmtp.LocalEndpoint, IPEndPoint).Port.ToString
+        frmSmtp.optAuthenticationNo.Checked = True
+        frmSmtp.optSSLNo.Checked = True
+        frmSmtp.cmdUpdate.PerformClick()
+        Assert.Equal("127.0.0.1", AldeBexUi.Query("Select SMTPAddress From SMTP_Config").Rows(0)(0))
+        frmSmtp.txtEmailAddress.Text = "qa@plant.local"
+        frmSmtp.cmdSendMail.PerformClick()
+        AldeBexUi.Pump(3000)
+        lstSmtp.Stop()
+        Assert.Contains("EMAIL SENT SUCESSFULLY", AldeBexUi.Messages)
+        Assert.Contains("THIS IS A TEST MAIL FROM REPORTING APPLICATION", strReceived)
+    End Sub
+
+    <Fact>
+    Public Sub ESignatureConfig_SavesTheLevelAndGroups()
+        AldeBexUi.Prepare()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Update ApplicationSetup Set ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "'", "Config_DB.db", False)
+        AldeBexUi.Login()
+        Dim frmESign As AldeBex.ESignature_Config = AldeBexUi.OpenMenu("ESignature_Config")
+        AldeBexUi.Pump(1500)
+        frmESign.cmbESignatureLevel.SelectedIndex = 1
+        frmESign.txtEsignatureGroup1.Text = "QA"
+        frmESign.cmdUpdate.PerformClick()
+        Dim dtSetup As DataTable = AldeBexUi.Query("Select ESignatureLevel,EsignatureGroup1 From ApplicationSetup")
+        Assert.Equal("1", dtSetup.Rows(0)(0) & "")
+        Assert.Equal("QA", dtSetup.Rows(0)(1))
+    End Sub
+
+    <Fact>
+    Public Sub ManageUser_SavedRightsDecideTheGroupsMenu()
+        Dim frmRights As AldeBex.Manage_User = Open("Manage_User")
+        frmRights.cmbUserGroup.SelectedValue = 1L
+        Dim grdRow = frmRights.grdAccess.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("MenuName").Value & "" = "Shift Master")
+        grdRow.Cells("MenuShowRight").Value = False
+        frmRights.cmdUpdate.PerformClick()
+        Dim strMenu As String = AldeBex.modFunctions.ProjectAccess_ListData(1)
+        Dim dtMenu As DataTable = AldeBexUi.Query(strMenu)
+        Assert.Equal("False", dtMenu.Select("MenuCommand='Shift_Master'")(0)("MenuShowRight"))
+        Assert.Equal("True", dtMenu.Select("MenuCommand='Units'")(0)("MenuShowRight"))
+    End Sub
+
+    <Fact>
+    Public Sub SystemDiagnosis_ListsTheErrorLogsAndShowsTheirRows()
+        AldeBexFunctionsLog()
+        Dim frmDiagnosis As AldeBex.System_Diagnosis = Open("System_Diagnosis")
+        Dim intLog As Integer = frmDiagnosis.cmbErrorLog.FindStringExact("ErrorLog_" & Now.ToString("yyyyMMdd") & ".xml")
+        Assert.True(intLog > 0)
+        frmDiagnosis.cmbErrorLog.SelectedIndex = intLog
+        frmDiagnosis.cmdErrorLog.PerformClick()
+        Assert.True(frmDiagnosis.grdErrorLog.Rows.Count > 0)
+    End Sub
+
+    Private Shared Sub AldeBexFunctionsLog()
+        TestHome.Prepare()
+        AldeBex_Functions.modGeneralFunctions.WriteErrorLogFileXml("Report Processing", "SQL", "Tag1", "", "", "", "timeout")
+    End Sub
+
+    <Fact>
+    Public Sub OtherConfig_SavesAnSQLiteSourceAndChecksIt()
+        Dim frmOther As AldeBex.Other_Config = Open("Other_Config")
+        AldeBexUi.ToolBar(frmOther).cmdAdd.PerformClick()
+        frmOther.cmbSourceType.SelectedItem = "SQL LITE"
+        frmOther.txtSourceAlias.Text = "Batch store"
+        frmOther.txtSourcePath.Text = ZalnoLix.modDeclaration.strDBPath & "Config_DB.db"
+        frmOther.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Contains("DATABASE CONNECTION SUCCESSFUL", AldeBexUi.Messages)
+        AldeBexUi.ToolBar(frmOther).cmdSave.PerformClick()
+        Assert.Equal("SQL LITE", AldeBexUi.Query("Select SourceType From Source_Config Where SourceAlias='Batch store'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub OPCConfig_ListsConnectsAndSavesAnHDAServer()
+        TestHome.Prepare()
+        File.WriteAllText(Path.Combine(Application.StartupPath, "ProcessData.csv"), "TIC101,2024-01-01 00:00:00,21.5" & vbLf)
+        Dim frmOPC As AldeBex.OPC_Config = Open("OPC_Config")
+        AldeBexUi.ToolBar(frmOPC).cmdAdd.PerformClick()
+        frmOPC.cmbSourceType.SelectedItem = "OPC HDA"
+        frmOPC.cmdServer.PerformClick()
+        Assert.True(frmOPC.cmbOPCServer.Items.Count > 0)
+        frmOPC.cmbOPCServer.SelectedIndex = 0
+        frmOPC.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Contains("OPC SERVER CONNECTED SUCCESSFULLY", AldeBexUi.Messages)
+        frmOPC.txtOPCAlias.Text = "Historian"
+        AldeBexUi.ToolBar(frmOPC).cmdSave.PerformClick()
+        Assert.Equal("OPC HDA", AldeBexUi.Query("Select SourceType From Source_Config Where SourceAlias='Historian'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleConfig_RegistersTheTaskWithItsDetailsAndDeletesBoth()
+        AldeBexUi.Prepare()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily log','DL',0)", "Config_DB.db", False)
+        AldeBexUi.Login()
+        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
+        AldeBexUi.Pump(1000)
+        AldeBexUi.ToolBar(frmSchedule).cmdAdd.PerformClick()
+        frmSchedule.txtScheduleName.Text = "Nightly_" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        frmSchedule.cmbReportType.SelectedValue = "DL"
+        frmSchedule.chkReports.SetItemChecked(0, True)
+        frmSchedule.cmbScheduleType.SelectedValue = "D"
+        frmSchedule.txtFolderPath.Text = Path.GetTempPath()
+        AldeBexUi.OnFormType = GetType(AldeBex.Schedule_Config_Wizard)
+        AldeBexUi.OnForm = Sub(frmOpen)
+                               Dim frmWizard As AldeBex.Schedule_Config_Wizard = frmOpen
+                               frmWizard.txtLogInterval.Text = "5"
+                               frmWizard.cmdAdd.PerformClick()
+                               frmWizard.cmdSave.PerformClick()
+                           End Sub
+        AldeBexUi.ToolBar(frmSchedule).cmdSave.PerformClick()
+        AldeBexUi.Pump()
+        Dim lngScheduleId As Long = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='" & frmSchedule.txtScheduleName.Text & "'").Rows(0)(0)
+        Assert.Equal("5", AldeBexUi.Query("Select LogInterval From Reports_Schedule_Details Where ScheduleId=" & lngScheduleId).Rows(0)(0) & "")
+        Dim objTasks As New AldeBex.clsScheduleTask
+        Assert.NotNull(objTasks.GetTask(frmSchedule.txtScheduleName.Text))
+        AldeBexUi.ToolBar(frmSchedule).cmdDelete.PerformClick()
+        Assert.Null(objTasks.GetTask(frmSchedule.txtScheduleName.Text))
+        Assert.Equal(0, AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleId=" & lngScheduleId).Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SQLConfig_SavesAnSQLServerSource()
+        Dim frmSQL As AldeBex.SQL_Config = Open("SQL_Config")
+        AldeBexUi.ToolBar(frmSQL).cmdAdd.PerformClick()
+        frmSQL.txtSQLAlias.Text = "Plant SQL"
+        frmSQL.cmbSQLServer.Text = "sqlhost"
+        frmSQL.txtPort.Text = "1433"
+        frmSQL.cmbDatabase.Text = "Plant"
+        frmSQL.txtTimeOffSet.Text = "0"
+        frmSQL.cmbTableType.SelectedValue = "C"
+        frmSQL.cmbDataTable.Text = "dbo.Data"
+        frmSQL.cmbDateTimeCol.Text = "LogTime"
+        Assert.False(frmSQL.pnlTagTable.Visible)
+        AldeBexUi.ToolBar(frmSQL).cmdSave.PerformClick()
+        Dim dtSource As DataTable = AldeBexUi.Query("Select SourceType,TableType,DateTimeCol From Source_Config Where SourceAlias='Plant SQL'")
+        Assert.Equal("SQL", dtSource.Rows(0)("SourceType"))
+        Assert.Equal("C", dtSource.Rows(0)("TableType"))
+    End Sub
+End Class
