@@ -65,6 +65,7 @@ Public Class AldeBexSetupTests
         frmSmtp.txtSMTPPort.Text = CType(lstSmtp.LocalEndpoint, IPEndPoint).Port.ToString
         frmSmtp.optAuthenticationNo.Checked = True
         frmSmtp.optSSLNo.Checked = True
+        frmSmtp.txtSMTPSignature.Text = "Reporting"
         frmSmtp.cmdUpdate.PerformClick()
         Assert.Equal("127.0.0.1", AldeBexUi.Query("Select SMTPAddress From SMTP_Config").Rows(0)(0))
         frmSmtp.txtEmailAddress.Text = "qa@plant.local"
@@ -84,6 +85,7 @@ Public Class AldeBexSetupTests
         AldeBexUi.Pump(1500)
         frmESign.cmbESignatureLevel.SelectedIndex = 1
         frmESign.txtEsignatureGroup1.Text = "QA"
+        frmESign.txtEsignatureGroupLabel1.Text = "Approved by"
         frmESign.cmdUpdate.PerformClick()
         Dim dtSetup As DataTable = AldeBexUi.Query("Select ESignatureLevel,EsignatureGroup1 From ApplicationSetup")
         Assert.Equal("1", dtSetup.Rows(0)(0) & "")
@@ -137,7 +139,10 @@ Public Class AldeBexSetupTests
     Public Sub OPCConfig_ListsConnectsAndSavesAnHDAServer()
         TestHome.Prepare()
         File.WriteAllText(Path.Combine(Application.StartupPath, "ProcessData.csv"), "TIC101,2024-01-01 00:00:00,21.5" & vbLf)
-        Dim frmOPC As AldeBex.OPC_Config = Open("OPC_Config")
+        AldeBexUi.Prepare()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Delete From Source_Config Where SourceType='OPC HDA'", "Config_DB.db", False)
+        AldeBexUi.Login()
+        Dim frmOPC As AldeBex.OPC_Config = AldeBexUi.OpenMenu("OPC_Config")
         AldeBexUi.ToolBar(frmOPC).cmdAdd.PerformClick()
         frmOPC.cmbSourceType.SelectedItem = "OPC HDA"
         frmOPC.cmdServer.PerformClick()
@@ -159,7 +164,8 @@ Public Class AldeBexSetupTests
         Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
         AldeBexUi.Pump(1000)
         AldeBexUi.ToolBar(frmSchedule).cmdAdd.PerformClick()
-        frmSchedule.txtScheduleName.Text = "Nightly_" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        Dim strName As String = "Nightly_" & Guid.NewGuid.ToString("N").Substring(0, 6)
+        frmSchedule.txtScheduleName.Text = strName
         frmSchedule.cmbReportType.SelectedValue = "DL"
         frmSchedule.chkReports.SetItemChecked(0, True)
         frmSchedule.cmbScheduleType.SelectedValue = "D"
@@ -173,12 +179,13 @@ Public Class AldeBexSetupTests
                            End Sub
         AldeBexUi.ToolBar(frmSchedule).cmdSave.PerformClick()
         AldeBexUi.Pump()
-        Dim lngScheduleId As Long = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='" & frmSchedule.txtScheduleName.Text & "'").Rows(0)(0)
+        Dim lngScheduleId As Long = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='" & strName & "'").Rows(0)(0)
         Assert.Equal("5", AldeBexUi.Query("Select LogInterval From Reports_Schedule_Details Where ScheduleId=" & lngScheduleId).Rows(0)(0) & "")
         Dim objTasks As New AldeBex.clsScheduleTask
-        Assert.NotNull(objTasks.GetTask(frmSchedule.txtScheduleName.Text))
+        Assert.NotNull(objTasks.GetTask(strName))
+        frmSchedule.DisplayOperation(lngScheduleId, Nothing, 0)
         AldeBexUi.ToolBar(frmSchedule).cmdDelete.PerformClick()
-        Assert.Null(objTasks.GetTask(frmSchedule.txtScheduleName.Text))
+        Assert.Null(objTasks.GetTask(strName))
         Assert.Equal(0, AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleId=" & lngScheduleId).Rows.Count)
     End Sub
 

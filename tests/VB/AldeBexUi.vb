@@ -87,9 +87,13 @@ Public Module AldeBexUi
                 objAction(frmSearch)
             ElseIf OnForm IsNot Nothing AndAlso frmOpen.GetType Is OnFormType AndAlso frmOpen.Visible Then
                 Dim objAction = OnForm
+                Dim frmDialog As Form = frmOpen
                 OnForm = Nothing
-                objAction(frmOpen)
-                If frmOpen.Visible Then frmOpen.DialogResult = DialogResult.Cancel
+                ' Posted, so that the message boxes it raises are answered by the next ticks.
+                frmDialog.BeginInvoke(Sub()
+                                          objAction(frmDialog)
+                                          If frmDialog.Visible Then frmDialog.DialogResult = DialogResult.Cancel
+                                      End Sub)
             ElseIf frmOpen.GetType.Name.Contains("MessageBox") Then
                 Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")
