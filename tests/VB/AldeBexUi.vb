@@ -17,6 +17,11 @@ Public Module AldeBexUi
 
     Public Sub Prepare()
         TestHome.Prepare()
+        ' Each test starts as the program does: no main window (closed as Log Out closes it) and no login.
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            If TypeOf frmOpen Is AldeBex.MDIParent1 Then CType(frmOpen, AldeBex.MDIParent1).intLogOut = 1
+            If TypeOf frmOpen Is AldeBex.MDIParent1 Or TypeOf frmOpen Is AldeBex.LoginForm Then frmOpen.Dispose()
+        Next
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "AldeBexTests_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strDir)
         File.Copy(Path.Combine(Application.StartupPath, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
