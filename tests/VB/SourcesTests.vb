@@ -85,6 +85,7 @@ Public Class SourcesTests
         Using objBook As New ClosedXML.Excel.XLWorkbook(strExport)
             Assert.Equal("Reports_DT", objBook.Worksheet("Report Processing").Column(3).CellsUsed.Last.GetString)
         End Using
+        frmDiagnosis.Close()
     End Sub
 
     <Fact>
@@ -106,6 +107,7 @@ Public Class SourcesTests
         Dim dtSource As DataTable = AldeBexUi.Query("Select SourceType,SourceServer From Source_Config Where SourceAlias='Batch DB'")
         Assert.Equal("SQL LITE", dtSource.Rows(0)("SourceType"))
         Assert.Equal(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", dtSource.Rows(0)("SourceServer"))
+        frmOther.Close()
     End Sub
 
     <Fact>
@@ -126,6 +128,7 @@ Public Class SourcesTests
         frmOPC.cmbBadQuality.SelectedIndex = 0
         Save(frmOPC)
         Assert.Equal("opc.tcp://localhost:4840/", AldeBexUi.Query("Select SourceServer From Source_Config Where SourceType='OPC UA' And SourceAlias='Plant UA'").Rows(0)(0))
+        frmOPC.Close()
     End Sub
 
     <Fact>
@@ -160,6 +163,7 @@ Public Class SourcesTests
         AldeBexUi.Pump()
         Assert.Equal(0, AldeBexUi.Query("Select Count(*) From Reports_Schedule_Details Where ScheduleId=" & strId).Rows(0)(0))
         Assert.Null(New AldeBex.clsScheduleTask().GetTask("Sources Daily"))
+        frmSchedule.Close()
     End Sub
 
     <Fact>
@@ -186,6 +190,7 @@ Public Class SourcesTests
         Assert.EndsWith("DataProcessing.exe", objTask.Definition.Actions(0).Path)
         Assert.Equal(strId, objTask.Definition.Actions(0).Arguments)
         Call New AldeBex.clsScheduleTask().DeleteTask("Sources CSV")
+        frmCSV.Close()
     End Sub
 
     <Fact>
@@ -210,6 +215,7 @@ Public Class SourcesTests
         Save(frmSQL)
         Dim dtSource As DataTable = AldeBexUi.Query("Select TableType,TimeOffset,DataTable,DateTimeCol From Source_Config Where SourceType='SQL' And SourceAlias='Plant SQL'")
         Assert.Equal({"C", "30", "dbo.Readings", "LogDate"}, dtSource.Rows(0).ItemArray.Select(Function(o) o.ToString))
+        frmSQL.Close()
     End Sub
 
     <Fact>
@@ -223,6 +229,7 @@ Public Class SourcesTests
         frmPlugins.txtClientCode.Text = "NONE"
         frmPlugins.cmdUpdate.PerformClick()
         Assert.Equal("PLEASE ENTER VALID CLIENT CODE", AldeBexUi.Messages.Last)
+        frmPlugins.Close()
     End Sub
 
     <Fact>
@@ -235,5 +242,6 @@ Public Class SourcesTests
         frmMonitoring.cmdCheck.PerformClick()
         Assert.NotEqual("CONNECTED", grdRow.Cells("Status").Value & "")
         Assert.NotEqual("", grdRow.Cells("Checked On").Value & "")
+        frmMonitoring.Close()
     End Sub
 End Class
