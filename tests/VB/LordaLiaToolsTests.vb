@@ -21,6 +21,16 @@ Public Class LordaLiaToolsTests
         Return blnDone()
     End Function
 
+    ''' <summary>
+    ''' The tools end with Application.Exit, which closes every open form and runs its closing handlers
+    ''' (some of them end the process): forms that other tests left open are disposed first.
+    ''' </summary>
+    Private Shared Sub DisposeOpenForms()
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            frmOpen.Dispose()
+        Next
+    End Sub
+
     Private Shared Sub Config(ByVal strQuery As String)
         Assert.Equal(1, ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery(strQuery, "Config_DB.db", False))
     End Sub
@@ -142,6 +152,7 @@ Public Class LordaLiaToolsTests
             Dim strFolder As String = DefineReport()
             SqlSource(1, "SQL", objServer)
             Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, FolderPath) VALUES (3, 'Recipe', 'DL', '9', '" & strFolder & "')")
+            DisposeOpenForms()
             Dim frmTool As Form = Activator.CreateInstance(objForm)
             Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             objForm.GetField("strArgumentsParameter", objFlags).SetValue(frmTool, "3|B12|2024-01-05#10:00:00|2024-01-05#11:00:00")
@@ -221,6 +232,7 @@ Public Class LordaLiaToolsTests
         File.WriteAllText(strTool, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & strArgs & "'" & vbLf)
         Process.Start("chmod", "+x """ & strTool & """").WaitForExit()
 
+        DisposeOpenForms()
         Dim frmRecipe As New LordaLia.frmRecipeDataProcessing
         frmRecipe.Show()
         frmRecipe.dtpStartTime.Value = New Date(2024, 1, 5, 10, 0, 0)
