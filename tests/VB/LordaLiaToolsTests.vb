@@ -63,8 +63,8 @@ Public Class LordaLiaToolsTests
     ''' ApplicationType set to intType, assemblies from bin/), as its task would start it, and stops it
     ''' once blnDone holds (it then waits on a message box about the missing server).
     ''' </summary>
-    Private Shared Function RunTool(ByVal intType As Integer, ByVal strArgument As String, ByVal blnDone As Func(Of Boolean)) As String
-        Dim strHome As String = Root("Tool")
+    Private Shared Function RunTool(ByVal intType As Integer, ByVal strArgument As String, ByVal blnDone As Func(Of Boolean), Optional ByVal strHome As String = Nothing) As String
+        If strHome Is Nothing Then strHome = Root("Tool")
         Directory.CreateDirectory(Path.Combine(strHome, "Data"))
         File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", Path.Combine(strHome, "Data", "Config_DB.db"))
         Dim strExe As String = "Tool" & intType & "_" & Guid.NewGuid.ToString("N").Substring(0, 6) & ".exe"
@@ -94,6 +94,20 @@ Public Class LordaLiaToolsTests
             frmSchedule.GetType.GetMethod("BackgroundWorker1_DoWork", objFlags).Invoke(frmSchedule, {Nothing, Nothing})
             Assert.True(objServer.PreLogins > 0)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportSchedule_UnlicensedDeletesTheTaskOfAScheduleOlderThanSevenDays()
+        AldeBexUi.Prepare()
+        Dim strFolder As String = DefineReport()
+        Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, LastScheduleExecDate, CreateDate) " &
+            "VALUES (5, 'Old Log', 'DL', '9', 'D', '2024-01-01 06:00:00', 1, '" & strFolder & "', '0', '" & Today.AddDays(-2).ToString("yyyy-MM-dd") & "', '" & Today.AddDays(-8).ToString("yyyy-MM-dd HH:mm:ss") & "')")
+        Dim strHome As String = Root("Tool")
+        Directory.CreateDirectory(Path.Combine(strHome, "Tasks"))
+        Dim strTask As String = Path.Combine(strHome, "Tasks", "Old Log.task")
+        File.WriteAllText(strTask, "Command=Schedular.exe 5")
+        RunTool(1, "5", Function() Not File.Exists(strTask), strHome)
+        Assert.Empty(Directory.GetFiles(strFolder, "*", SearchOption.AllDirectories))
     End Sub
 
     <Fact>
