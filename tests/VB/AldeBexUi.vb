@@ -10,10 +10,18 @@ Imports System.Windows.Forms
 Public Module AldeBexUi
     Public Messages As New List(Of String)
     Public OnSearch As Action(Of AldeBex.Search_Form)
+    ''' <summary>Run once on the first visible open form of type OnFormType (a dialog the code shows).</summary>
+    Public OnForm As Action(Of Form)
+    Public OnFormType As Type
     Private WithEvents tmrAnswer As Timer
 
     Public Sub Prepare()
         TestHome.Prepare()
+        ' Each test starts as the program does: no main window (closed as Log Out closes it) and no login.
+        For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList
+            If TypeOf frmOpen Is AldeBex.MDIParent1 Then CType(frmOpen, AldeBex.MDIParent1).intLogOut = 1
+            If TypeOf frmOpen Is AldeBex.MDIParent1 Or TypeOf frmOpen Is AldeBex.LoginForm Then frmOpen.Dispose()
+        Next
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "AldeBexTests_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strDir)
         File.Copy(Path.Combine(Application.StartupPath, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
@@ -21,6 +29,7 @@ Public Module AldeBexUi
         AldeBex.modDeclaration.strDBPath = ZalnoLix.modDeclaration.strDBPath
         Messages.Clear()
         OnSearch = Nothing
+        OnForm = Nothing
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
     End Sub
 
@@ -57,6 +66,8 @@ Public Module AldeBexUi
     Public Sub PickRow(ByVal frmSearch As AldeBex.Search_Form, ByVal strText As String)
         Dim intRow As Integer = frmSearch.grdSearch.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) c.Value & "" = strText)).Index
         frmSearch.GetType.GetMethod("grdSearch_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmSearch, {frmSearch.grdSearch, New DataGridViewCellEventArgs(1, intRow)})
+        ' Called from a timer rather than a mouse message, Close leaves the dialog open under Mono.
+        If frmSearch.Visible Then frmSearch.DialogResult = DialogResult.Cancel
     End Sub
 
     Public Function Query(ByVal strQuery As String) As DataTable
@@ -79,6 +90,15 @@ Public Module AldeBexUi
                 Dim objAction = OnSearch
                 OnSearch = Nothing
                 objAction(frmSearch)
+            ElseIf OnForm IsNot Nothing AndAlso frmOpen.GetType Is OnFormType AndAlso frmOpen.Visible Then
+                Dim objAction = OnForm
+                Dim frmDialog As Form = frmOpen
+                OnForm = Nothing
+                ' Posted, so that the message boxes it raises are answered by the next ticks.
+                frmDialog.BeginInvoke(Sub()
+                                          objAction(frmDialog)
+                                          If frmDialog.Visible Then frmDialog.DialogResult = DialogResult.Cancel
+                                      End Sub)
             ElseIf frmOpen.GetType.Name.Contains("MessageBox") Then
                 Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")
