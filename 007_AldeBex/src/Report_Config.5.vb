@@ -413,6 +413,14 @@ Partial Public Class Report_Config
             ' The fragment asks the PDF viewer to hide its toolbar and navigation panes and open
             ' at 100% zoom.
             objWebBrowser.Navigate(pdfPath & "#toolbar=0&navpanes=0&zoom=100%")
+            ' Mono's WebBrowser shows no PDF: the desktop's viewer opens it, or the message names it.
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then
+                Try
+                    Process.Start(pdfPath)
+                Catch ex As Exception
+                    MsgBox("REPORT PREVIEW SAVED AS " & pdfPath, MsgBoxStyle.Information)
+                End Try
+            End If
 
         Else
 

@@ -247,6 +247,7 @@ Public Class DesignerReportTests
             AldeBexUi.Pump(100)
         Loop
         AldeBexUi.Pump()
+        DesignerUi.AssertMessage("REPORT PREVIEW SAVED AS " & ZalnoLix.modDeclaration.pdfPath)
         Dim objReader As New iTextSharp.text.pdf.PdfReader(ZalnoLix.modDeclaration.pdfPath)
         Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
         For Each strText As String In {"Temperature", "Pressure", "Tag Val"}
