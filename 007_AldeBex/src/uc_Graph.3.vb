@@ -56,7 +56,7 @@ Partial Public Class uc_Graph
         ' Maps each Control_Type name to its numeric value, stored as text, so the combo shows
         ' names and returns the number as a string.
         For Each ii As Integer In [Enum].GetValues(GetType(modStructures.Control_Type))
-            dictionary.Add([Enum].GetName(GetType(modStructures.Control_Type), ii), ii)
+            dictionary([Enum].GetName(GetType(modStructures.Control_Type), ii)) = ii ' numbers with two names come twice
         Next
         cmbControlType.DisplayMember = "Key"
         cmbControlType.ValueMember = "Value"
@@ -211,7 +211,7 @@ Partial Public Class uc_Graph
             col.HeaderText = "GraphTagId"
             col.DataPropertyName = "GraphTagId"
             col.Name = "GraphTagId"
-            col.Width = 0
+            col.Width = col.MinimumWidth ' hidden; Mono refuses a width below MinimumWidth
             ' The id columns stay hidden but remain bound, so each row keeps its database and tag
             ' ids.
             col.Visible = False
@@ -222,7 +222,7 @@ Partial Public Class uc_Graph
             col.HeaderText = "TagConfigId"
             col.DataPropertyName = "TagConfigId"
             col.Name = "TagConfigId"
-            col.Width = 0
+            col.Width = col.MinimumWidth
             col.Visible = False
             Me.grdGraphReportsTags.Columns.Add(col)
 
