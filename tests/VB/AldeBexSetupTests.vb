@@ -13,7 +13,7 @@ Public Class AldeBexSetupTests
         AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmOpen As Form = AldeBexUi.OpenMenu(strCommand)
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         Return frmOpen
     End Function
 
@@ -70,7 +70,7 @@ Public Class AldeBexSetupTests
         Assert.Equal("127.0.0.1", AldeBexUi.Query("Select SMTPAddress From SMTP_Config").Rows(0)(0))
         frmSmtp.txtEmailAddress.Text = "qa@plant.local"
         frmSmtp.cmdSendMail.PerformClick()
-        AldeBexUi.Pump(3000)
+        AldeBexUi.WaitFor(Function() AldeBexUi.Messages.Count > 1, 10)
         lstSmtp.Stop()
         Assert.Contains("EMAIL SENT SUCESSFULLY", AldeBexUi.Messages)
         Assert.Contains("THIS IS A TEST MAIL FROM REPORTING APPLICATION", strReceived)
@@ -82,7 +82,7 @@ Public Class AldeBexSetupTests
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Update ApplicationSetup Set ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "'", "Config_DB.db", False)
         AldeBexUi.Login()
         Dim frmESign As AldeBex.ESignature_Config = AldeBexUi.OpenMenu("ESignature_Config")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         frmESign.cmbESignatureLevel.SelectedIndex = 1
         frmESign.txtEsignatureGroup1.Text = "QA"
         frmESign.txtEsignatureGroupLabel1.Text = "Approved by"
@@ -162,7 +162,7 @@ Public Class AldeBexSetupTests
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily log','DL',0)", "Config_DB.db", False)
         AldeBexUi.Login()
         Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
-        AldeBexUi.Pump(1000)
+        AldeBexUi.Pump()
         AldeBexUi.ToolBar(frmSchedule).cmdAdd.PerformClick()
         Dim strName As String = "Nightly_" & Guid.NewGuid.ToString("N").Substring(0, 6)
         frmSchedule.txtScheduleName.Text = strName

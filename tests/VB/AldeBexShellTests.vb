@@ -7,7 +7,7 @@ Public Class AldeBexShellTests
     Public Sub Login_OpensTheMenuAndTheUnlicensedDashboard()
         AldeBexUi.Prepare()
         Dim frmMain = AldeBexUi.Login()
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         Assert.True(frmMain.Visible)
         Assert.Equal("1", AldeBex.modDeclaration.strUserGroupID)
         Assert.Contains(frmMain.MenuStrip1.Items.Cast(Of ToolStripItem), Function(i) i.Text.Trim = "Administration")

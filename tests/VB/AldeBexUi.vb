@@ -74,13 +74,35 @@ Public Module AldeBexUi
         Return ZalnoLix.modSQLite.GetSQLiteDataTable(strQuery, "Config_DB.db", False)
     End Function
 
-    Public Sub Pump(Optional ByVal intMilliseconds As Integer = 300)
-        Dim dtEnd As Date = Now.AddMilliseconds(intMilliseconds)
-        Do While Now < dtEnd
+    ''' <summary>
+    ''' Runs the messages posted so far, then waits while a screen of the program has a timer still to
+    ''' tick: the screens load and save on a timer's first tick, which stops it (the periodic ones left out).
+    ''' </summary>
+    Public Sub Pump()
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).ToList.Any(AddressOf Pending))
+    End Sub
+
+    Public Function WaitFor(ByVal blnDone As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60) As Boolean
+        Dim dtEnd As Date = Now.AddSeconds(intSeconds)
+        Do
             Application.DoEvents()
             Threading.Thread.Sleep(10)
-        Loop
-    End Sub
+        Loop Until blnDone() OrElse Now > dtEnd
+        Return blnDone()
+    End Function
+
+    Private ReadOnly strPeriodic() As String = {"_tmrActivationCount", "_tmrCheckSentizationStatus", "System_Diagnosis._Timer1"}
+
+    Private Function Pending(ByVal objControl As Control) As Boolean
+        If objControl.GetType.Namespace = "AldeBex" OrElse objControl.GetType.Namespace = "LordaLia" Then
+            For Each objField In objControl.GetType.GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If objField.FieldType IsNot GetType(Timer) OrElse strPeriodic.Contains(objField.Name) OrElse strPeriodic.Contains(objControl.GetType.Name & "." & objField.Name) Then Continue For
+                Dim tmrField As Timer = objField.GetValue(objControl)
+                If tmrField IsNot Nothing AndAlso tmrField.Enabled Then Return True
+            Next
+        End If
+        Return objControl.Controls.Cast(Of Control).Any(AddressOf Pending)
+    End Function
 
     Private Sub tmrAnswer_Tick(sender As Object, e As EventArgs) Handles tmrAnswer.Tick
         For Each frmOpen As Form In Application.OpenForms.Cast(Of Form).ToList

@@ -8,7 +8,7 @@ Public Module DesignerDesign
         frmConfig.cmbReportType.SelectedValue = strType
         AldeBexUi.Pump()
         frmConfig.cmdReports.PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Dim ucReport As AldeBex.uc_Reports = frmConfig.Controls.OfType(Of AldeBex.uc_Reports).First
         ucReport.txtReportName.Text = strName : ucReport.txtReportAlias.Text = strName
         ucReport.txtReportCode.Text = strName.Substring(0, 2) : ucReport.txtReportSrNo.Text = "1"
@@ -17,7 +17,7 @@ Public Module DesignerDesign
         ucReport.cmbPaperOrientation.SelectedIndex = 0
         ucReport.cmbPaperSize.Text = "A4"
         ucReport.btnSave.PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         frmConfig.lstReports.SelectedIndex = frmConfig.lstReports.FindStringExact(strName)
         AldeBexUi.Pump()
         Return AldeBexUi.Query("Select ReportId From Reports Where ReportName='" & strName & "'").Rows(0)(0)
@@ -29,7 +29,7 @@ Public Module DesignerDesign
         AldeBexUi.Pump()
         DesignerUi.Answer(strAnswers.Select(Function(s) DesignerUi.Typed(s)).ToArray)
         cmdTable.PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Return DesignerUi.AllControls(frmConfig.tbReport.SelectedTab).OfType(Of TableLayoutPanel).Last
     End Function
 
@@ -63,7 +63,7 @@ Public Module DesignerDesign
                               DesignerUi.AllControls(frmProps).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                           End Sub)
         frmConfig.mnuAddControl.PerformClick()
-        AldeBexUi.Pump(500)
+        AldeBexUi.Pump()
         Return AldeBexUi.Query("Select Max(ControlId) From Reports_Tables_Cells_Controls").Rows(0)(0)
     End Function
 
@@ -71,7 +71,7 @@ Public Module DesignerDesign
     Public Function SetTag(ByVal frmConfig As AldeBex.Report_Config, ByVal lngControlId As Long, ByVal strTagPath As String) As AldeBex.ucTagConfig
         RightClickControl(frmConfig, lngControlId)
         MenuItem(frmConfig, "Update Settings").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Dim ucTag As AldeBex.ucTagConfig = frmConfig.Controls.OfType(Of AldeBex.ucTagConfig).First
         ucTag.cmbTag.SelectedValue = AldeBexUi.Query("Select TagConfigId From Tag_Configuration Where TagPath='" & strTagPath & "'").Rows(0)(0)
         ucTag.cmbResolution.SelectedIndex = 2

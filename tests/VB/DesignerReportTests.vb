@@ -19,7 +19,7 @@ Public Class DesignerReportTests
         AldeBexUi.Query("INSERT INTO Source_Config (SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES ('SQLite', 'Plant', '" & strSource & "', 'ProcessLog', 'LogDateTime')")
         AldeBexUi.Login()
         Dim frmTags As AldeBex.Tag_Config = AldeBexUi.OpenMenu("Tag_Config")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         frmTags.cmbSourceType.SelectedIndex = frmTags.cmbSourceType.FindStringExact("Plant")
         frmTags.cmbReportType.SelectedValue = "DL"
         frmTags.cmdPopulateTags.PerformClick()
@@ -34,7 +34,7 @@ Public Class DesignerReportTests
 
     Private Shared Function OpenDesigner() As AldeBex.Report_Config
         Dim frmConfig As AldeBex.Report_Config = AldeBexUi.OpenMenu("ReportConfig")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         Return frmConfig
     End Function
 
@@ -72,7 +72,7 @@ Public Class DesignerReportTests
         Dim lngControlId As Long = DesignerDesign.AddControl(frmConfig, tblStd, 0, 0, Control_Type.Graph, "")
         DesignerDesign.RightClickControl(frmConfig, lngControlId)
         DesignerDesign.MenuItem(frmConfig, "Graph Settings").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Dim ucGraph As AldeBex.uc_Graph = frmConfig.Controls.OfType(Of AldeBex.uc_Graph).First
         ucGraph.cmbGraphType.SelectedIndex = 0
         ucGraph.txtGraphTitle.Text = "Reactor trend"
@@ -94,7 +94,7 @@ Public Class DesignerReportTests
         Assert.Equal({"TT101", "Red", "P"}, {drSeries("Series_Title"), drSeries("Series_Color"), drSeries("Series_Axsis")})
         ucGraph.cmdClose.PerformClick()
         DesignerDesign.MenuItem(frmConfig, "Graph Settings").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Assert.Equal("Reactor trend", ucGraph.txtGraphTitle.Text)
         Assert.Equal(1, ucGraph.grdGraphReportsTags.Rows.Count)
         frmConfig.Close()
@@ -108,7 +108,7 @@ Public Class DesignerReportTests
         Dim tblData As TableLayoutPanel = DesignerUi.AllControls(frmConfig.flpDS).OfType(Of TableLayoutPanel).Single
         DesignerDesign.RightClick(frmConfig, tblData, 0, 0)
         DesignerDesign.MenuItem(frmConfig, "Where Condition Setting").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Dim ucWhere As AldeBex.uc_WhereClause = frmConfig.Controls.OfType(Of AldeBex.uc_WhereClause).First
         ucWhere.cmbField1.SelectedIndex = ucWhere.cmbField1.FindStringExact("TT101")
         ucWhere.cmbCondition1.SelectedIndex = ucWhere.cmbCondition1.FindStringExact(">")
@@ -120,7 +120,7 @@ Public Class DesignerReportTests
         Assert.Equal({"TT101", ">", "22"}, {drTable("WhereField1"), drTable("WhereCondition1"), drTable("WhereFilter1")})
         ucWhere.cmdClose.PerformClick()
         DesignerDesign.MenuItem(frmConfig, "Where Condition Setting").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Assert.Equal("22", ucWhere.txtWhereFieldValue1.Text)
         frmConfig.Close()
     End Sub
@@ -242,10 +242,7 @@ Public Class DesignerReportTests
         DesignPlantLog(frmConfig)
         ZalnoLix.modDeclaration.pdfPath = String.Empty
         frmConfig.tbReport.SelectedIndex = 7
-        Dim dtEnd As Date = Now.AddSeconds(30)
-        Do While frmConfig.bgPreviewReport.IsBusy AndAlso Now < dtEnd
-            AldeBexUi.Pump(100)
-        Loop
+        AldeBexUi.WaitFor(Function() Not frmConfig.bgPreviewReport.IsBusy, 30)
         AldeBexUi.Pump()
         DesignerUi.AssertMessage("REPORT PREVIEW SAVED AS " & ZalnoLix.modDeclaration.pdfPath)
         Dim objReader As New iTextSharp.text.pdf.PdfReader(ZalnoLix.modDeclaration.pdfPath)
@@ -264,11 +261,11 @@ Public Class DesignerReportTests
         Dim lngControlId As Long = AldeBexUi.Query("Select ControlId From Reports_Tables_Cells_Controls_Tags T Inner Join Tag_Configuration C On C.TagConfigId=T.TagConfigId Where TagPath='TT101'").Rows(0)(0)
         DesignerDesign.RightClickControl(frmConfig, lngControlId)
         DesignerDesign.MenuItem(frmConfig, "Update Settings").PerformClick()
-        AldeBexUi.Pump(800)
+        AldeBexUi.Pump()
         Dim ucTag As AldeBex.ucTagConfig = frmConfig.Controls.OfType(Of AldeBex.ucTagConfig).First
         DesignerUi.Answer(Sub(frmFormula)
                               Dim frmForm As AldeBex.Formula_Form = frmFormula
-                              AldeBexUi.Pump(500)
+                              AldeBexUi.Pump()
                               frmForm.cmbField.SelectedIndex = frmForm.cmbField.FindString("TT101")
                               frmForm.cmbCondition.SelectedIndex = frmForm.cmbCondition.FindStringExact(">")
                               frmForm.txtTagValue.Text = "22"

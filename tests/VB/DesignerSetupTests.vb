@@ -9,7 +9,7 @@ Public Class DesignerSetupTests
         DesignerUi.Prepare()
         AldeBexUi.Login()
         Dim frmSetup As AldeBex.Report_Module_Setup = AldeBexUi.OpenMenu("Report_Module_Setup")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         Using objServer As New SqlServerPort
             frmSetup.txtDL.Text = "Plant Log"
             frmSetup.txtUnit.Text = "Reactors"
@@ -36,7 +36,7 @@ Public Class DesignerSetupTests
         DesignerUi.Prepare()
         AldeBexUi.Login()
         Dim frmScreen As AldeBex.Report_Screen_Setup = AldeBexUi.OpenMenu("Report_Screen_Setup")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         frmScreen.cmbReportType.SelectedValue = "DL"
         frmScreen.cmbSection.SelectedIndex = frmScreen.cmbSection.FindStringExact("Unit")
         frmScreen.txtSectionText.Text = "Reactor"

@@ -12,7 +12,7 @@ Public Class DesignerTagTests
             "TT101,2024-01-05 10:00:00,20,Good", "PT102,2024-01-05 10:00:00,1.5,Good"})
         AldeBexUi.Login()
         Dim frmTags As AldeBex.Tag_Config = AldeBexUi.OpenMenu("Tag_Config")
-        AldeBexUi.Pump(1500)
+        AldeBexUi.Pump()
         frmTags.cmbReportType.SelectedValue = "DL"
         frmTags.cmdPopulateTags.PerformClick()
         AldeBexUi.Pump()
@@ -98,11 +98,8 @@ Public Class DesignerTagTests
         frmImport.cmbSource.SelectedIndex = frmImport.cmbSource.FindStringExact(strSourceText)
         frmImport.txtExcelFilePath.Text = strPath
         frmImport.cmdProcessFile.PerformClick()
-        AldeBexUi.Pump(500)
-        Dim dtEnd As Date = Now.AddSeconds(30)
-        Do Until frmImport.cmdProcessFile.Enabled OrElse Now > dtEnd
-            AldeBexUi.Pump(100)
-        Loop
+        AldeBexUi.Pump()
+        AldeBexUi.WaitFor(Function() frmImport.cmdProcessFile.Enabled, 30)
     End Sub
 
     <Fact>

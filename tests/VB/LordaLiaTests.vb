@@ -42,20 +42,12 @@ Public Class LordaLiaTests
         Return strReports
     End Function
 
-    Private Shared Function WaitFor(ByVal blnDone As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60) As Boolean
-        Dim dtEnd As Date = Now.AddSeconds(intSeconds)
-        Do Until blnDone() OrElse Now > dtEnd
-            AldeBexUi.Pump(100)
-        Loop
-        Return blnDone()
-    End Function
-
     ''' <summary>SplashScreen connects, loads the setup and opens Report_Builder (type 8: as 0, without ending other instances).</summary>
     Private Shared Function StartReportBuilder() As LordaLia.Report_Builder
         LordaLia.modFunctions.intApplicationType = 8
         Dim frmSplash As New LordaLia.SplashScreen
         frmSplash.Show()
-        Assert.True(WaitFor(Function() Application.OpenForms.OfType(Of LordaLia.Report_Builder).Any(Function(f) f.Visible)))
+        Assert.True(AldeBexUi.WaitFor(Function() Application.OpenForms.OfType(Of LordaLia.Report_Builder).Any(Function(f) f.Visible)))
         frmSplash.Dispose()
         Dim frmBuilder As LordaLia.Report_Builder = Application.OpenForms.OfType(Of LordaLia.Report_Builder).First
         AldeBexUi.Pump()
@@ -81,7 +73,7 @@ Public Class LordaLiaTests
             frmBuilder.btnReport.PerformClick()
 
             Dim frmViewer As LordaLia.Report_Viewer = Application.OpenForms.OfType(Of LordaLia.Report_Viewer).First
-            Assert.True(WaitFor(Function() frmViewer.cmdSave.Enabled), String.Join("|", AldeBexUi.Messages))
+            Assert.True(AldeBexUi.WaitFor(Function() frmViewer.cmdSave.Enabled), String.Join("|", AldeBexUi.Messages))
             Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(ZalnoLix.modDeclaration.pdfPath).GetPageContent(1))
             For Each strText As String In {"(Temperature)", "(20.00)", "(21.25)", "(1.50)", "DEMO APP"}
                 Assert.Contains(strText, strPage)
@@ -158,7 +150,7 @@ Public Class LordaLiaTests
         frmHost.Show()
         Try
             ucRMG.CustomFunctionprameter()
-            Assert.True(WaitFor(Function() ucRMG.grdCustomParameter.Rows.Count = 2), String.Join("|", AldeBexUi.Messages))
+            Assert.True(AldeBexUi.WaitFor(Function() ucRMG.grdCustomParameter.Rows.Count = 2), String.Join("|", AldeBexUi.Messages))
             Assert.Equal({"DRY MIXING 30", "WET MIXING 60"}, ucRMG.grdCustomParameter.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value & " " & r.Cells(2).Value).ToArray)
             ucRMG.grdCustomParameter.Rows(1).Cells(2).Value = "90"
             ucRMG.btnUpdate.PerformClick()
@@ -182,10 +174,10 @@ Public Class LordaLiaTests
             frmBuilder.cmdDataLogReport.PerformClick()
             frmBuilder.btnReport.PerformClick()
             Dim frmViewer As LordaLia.Report_Viewer = Application.OpenForms.OfType(Of LordaLia.Report_Viewer).First
-            Assert.True(WaitFor(Function() frmViewer.cmdESignature.Enabled))
+            Assert.True(AldeBexUi.WaitFor(Function() frmViewer.cmdESignature.Enabled))
             frmViewer.cmdESignature.PerformClick()
             Dim ucSign As LordaLia.ucESignature = LordaLia.modFunctions.frmESignature
-            Assert.True(WaitFor(Function() ucSign.cmbDomainName.Items.Count > 0 And Not ucSign.Timer1.Enabled))
+            Assert.True(AldeBexUi.WaitFor(Function() ucSign.cmbDomainName.Items.Count > 0 And Not ucSign.Timer1.Enabled))
             ucSign.txtUserName.Text = "operator"
             ucSign.txtComment.Text = "Checked"
             ucSign.txtUserPassword.Text = "wrong"

@@ -13,14 +13,6 @@ Public Class LordaLiaToolsTests
         Return strDir
     End Function
 
-    Private Shared Function WaitFor(ByVal blnDone As Func(Of Boolean), Optional ByVal intSeconds As Integer = 60) As Boolean
-        Dim dtEnd As Date = Now.AddSeconds(intSeconds)
-        Do Until blnDone() OrElse Now > dtEnd
-            AldeBexUi.Pump(100)
-        Loop
-        Return blnDone()
-    End Function
-
     ''' <summary>
     ''' The tools end with Application.Exit, which closes every open form and runs its closing handlers
     ''' (some of them end the process): forms that other tests left open are disposed first.
@@ -74,7 +66,7 @@ Public Class LordaLiaToolsTests
         objStart.EnvironmentVariables("MONO_PATH") = TestHome.RepoBin
         objStart.EnvironmentVariables("MONO_IOMAP") = "all"
         Using objRun As Process = Process.Start(objStart)
-            Dim blnRan As Boolean = WaitFor(blnDone, 120)
+            Dim blnRan As Boolean = AldeBexUi.WaitFor(blnDone, 120)
             If Not objRun.HasExited Then objRun.Kill()
             Assert.True(blnRan)
         End Using
@@ -141,7 +133,7 @@ Public Class LordaLiaToolsTests
             SqlSource(33, "SQL", objServer)
             Dim frmRestore As New LordaLia.Restore_DataBase
             frmRestore.Show()
-            Assert.True(WaitFor(Function() frmRestore.cmbSourceType.Items.Count > 0))
+            Assert.True(AldeBexUi.WaitFor(Function() frmRestore.cmbSourceType.Items.Count > 0))
             frmRestore.cmbSourceType.SelectedIndex = frmRestore.cmbSourceType.Items.Count - 1
             Assert.Equal(objServer.Port.ToString, frmRestore.txtPort.Text)
             frmRestore.txtFilePath.Text = Path.Combine(Path.GetTempPath(), "Plant.bak")
@@ -253,10 +245,7 @@ Public Class LordaLiaToolsTests
         frmRecipe.dtpEndTime.Value = New Date(2024, 1, 5, 11, 30, 0)
         frmRecipe.txtBachNo.Text = "B 12"
         frmRecipe.btnProcessData.PerformClick()
-        For intWait As Integer = 1 To 50
-            If File.Exists(strArgs) Then Exit For
-            AldeBexUi.Pump(100)
-        Next
+        AldeBexUi.WaitFor(Function() File.Exists(strArgs), 5)
         Assert.Equal("1|B#12|2024-01-05#10:00:00|2024-01-05#11:30:00", File.ReadAllText(strArgs).Trim)
         File.Delete(strTool)
     End Sub
