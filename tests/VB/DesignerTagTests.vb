@@ -98,7 +98,8 @@ Public Class DesignerTagTests
         frmImport.cmbSource.SelectedIndex = frmImport.cmbSource.FindStringExact(strSourceText)
         frmImport.txtExcelFilePath.Text = strPath
         frmImport.cmdProcessFile.PerformClick()
-        AldeBexUi.Pump()
+        ' The click starts Timer1, which runs the import on its first tick two seconds on: ticked at once.
+        If frmImport.Timer1.Enabled Then DesignerUi.Raise(frmImport, "Timer1_Tick")
         AldeBexUi.WaitFor(Function() frmImport.cmdProcessFile.Enabled, 30)
     End Sub
 

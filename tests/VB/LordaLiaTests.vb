@@ -167,7 +167,8 @@ Public Class LordaLiaTests
     <Fact>
     Public Sub ReportViewer_ESignsThroughTheSignInIntoTheLogDatabase()
         DefineReports("PDF")
-        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE ApplicationSetup SET ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "', ESignatureLevel=1, EsignatureGroup1='Supervisors', ValidateGroupLocal='N', SourceAuthentication='S', SourceServer='127.0.0.1,1', SourceDataBase='Logs', SourceUserName='sa'", "Config_DB.db", False)
+        Dim objServer As New SqlServerPort
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE ApplicationSetup SET ESignature='" & ZalnoLix.clsCryptography.Encrypt("Y") & "', ESignatureLevel=1, EsignatureGroup1='Supervisors', ValidateGroupLocal='N', SourceAuthentication='S', SourceServer='127.0.0.1," & objServer.Port & "', SourceDataBase='Logs', SourceUserName='sa'", "Config_DB.db", False)
         File.WriteAllText(Path.Combine(Application.StartupPath, "Accounts.txt"), "operator,secret,Operator One,Supervisors")
         Dim frmBuilder As LordaLia.Report_Builder = StartReportBuilder()
         Try
@@ -185,9 +186,11 @@ Public Class LordaLiaTests
             Assert.Contains("INVALID USER PASSWORD", AldeBexUi.Messages)
             ucSign.txtUserPassword.Text = "secret"
             ucSign.cmdValidateUser.PerformClick()
-            Assert.StartsWith("Data Source=127.0.0.1,1;Initial Catalog=Logs", ZalnoLix.modDeclaration.strSQlConnectionString)
+            Assert.StartsWith("Data Source=127.0.0.1," & objServer.Port & ";Initial Catalog=Logs", ZalnoLix.modDeclaration.strSQlConnectionString)
+            Assert.True(objServer.PreLogins > 0)
             Assert.NotEmpty(ZalnoLix.modDeclaration.strSQlError)
         Finally
+            objServer.Dispose()
             File.Delete(Path.Combine(Application.StartupPath, "Accounts.txt"))
             CloseForms()
         End Try

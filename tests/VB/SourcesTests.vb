@@ -199,7 +199,7 @@ Public Class SourcesTests
         Dim frmSQL As AldeBex.SQL_Config = AldeBexUi.OpenMenu("SQL_Config")
         AldeBexUi.ToolBar(frmSQL).cmdAdd.PerformClick()
         frmSQL.txtSQLAlias.Text = "Plant SQL"
-        frmSQL.cmbSQLServer.Text = "127.0.0.1"
+        frmSQL.cmbSQLServer.Text = "127.0.0.1;Connect Timeout=1" ' no server here: the column lists fail fast
         frmSQL.txtPort.Text = "1433"
         frmSQL.cmbDatabase.Text = "Plant"
         frmSQL.txtTimeOffSet.Text = "-30"
