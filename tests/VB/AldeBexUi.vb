@@ -3,7 +3,8 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Drives 007's own forms in the test host. Prepare copies bin/Data etc. beside the test host, points
-''' both modDeclaration copies at a fresh copy of Config_DB.db and starts a timer on the test's thread
+''' both modDeclaration copies at a fresh copy of this worktree's bin/Data/Config_DB.db (the test host's
+''' folder may be shared with other checkouts) and starts a timer on the test's thread
 ''' that answers each message box the code shows (Yes / OK, recording its text in Messages) and hands
 ''' an open Search_Form to OnSearch.
 ''' </summary>
@@ -24,12 +25,13 @@ Public Module AldeBexUi
         Next
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "AldeBexTests_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strDir)
-        File.Copy(Path.Combine(Application.StartupPath, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
+        File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
         ZalnoLix.modDeclaration.strDBPath = strDir & Path.DirectorySeparatorChar
         AldeBex.modDeclaration.strDBPath = ZalnoLix.modDeclaration.strDBPath
         Messages.Clear()
         OnSearch = Nothing
         OnForm = Nothing
+        If tmrAnswer IsNot Nothing Then tmrAnswer.Dispose()
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
     End Sub
 

@@ -10,13 +10,10 @@ Public Module DesignerUi
     Private ReadOnly lstAnswered As New List(Of Form)
     Private WithEvents tmrDialogs As Timer
 
-    ''' <summary>
-    ''' AldeBexUi.Prepare with the database this worktree built: the test host's folder is shared with
-    ''' other checkouts, whose runs may have copied an older Config_DB.db there.
-    ''' </summary>
+    ''' <summary>AldeBexUi.Prepare, and no answer left over from an earlier test.</summary>
     Public Sub Prepare()
         AldeBexUi.Prepare()
-        IO.File.Copy(IO.Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", True)
+        quAnswers.Clear()
     End Sub
 
     Public Sub Raise(ByVal objTarget As Object, ByVal strHandler As String, Optional ByVal objArgs As EventArgs = Nothing)
