@@ -143,7 +143,7 @@ Public Class Tag_Config
                         MyTagDatatable.Dispose()
                     End If
                 End If
-            ElseIf MySourceDataTable.Rows(0)("SourceType").ToString = "MS ACCESS" Or MySourceDataTable.Rows(0)("SourceType").ToString = "SQLite" Then
+            ElseIf MySourceDataTable.Rows(0)("SourceType").ToString = "MS ACCESS" Or MySourceDataTable.Rows(0)("SourceType").ToString = "SQL LITE" Then
                 Call PopulateAccessTags(String.Empty)
             End If
         Catch ex As Exception
@@ -264,9 +264,9 @@ Public Class Tag_Config
         Else
             strQuery = "Select * from " & MySourceDataTable.Rows(0)("DataTable")
         End If
-        If MySourceDataTable.Rows(0)("SourceType").ToString = "SQLite" Then
+        If MySourceDataTable.Rows(0)("SourceType").ToString = "SQL LITE" Then
             ' The engine's SQLite source: a database file whose table has one column per tag.
-            MyDataTable = GetSQLiteDataTable(strQuery, MySourceDataTable.Rows(0)("SourceDataBase") & "", False)
+            MyDataTable = GetSQLiteDataTable(strQuery, MySourceDataTable.Rows(0)("SourceServer") & "", False)
         Else
             MyDataTable = GetAccessDataTable(strQuery, strSqlConnectionString)
         End If

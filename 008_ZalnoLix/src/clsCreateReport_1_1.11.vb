@@ -519,7 +519,7 @@ Partial Public Class clsCreateReport_1_1
             Else
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", clsCryptography.Encrypt(strSQLConnectionString), clsCryptography.Encrypt(strQuery), String.Empty, String.Empty)
             End If
-        ElseIf strSourceType = "SQLite" Then
+        ElseIf strSourceType = "SQL LITE" Then
             strQuery = String.Empty
             If MyTempDataTable.Rows(0)("CustomQuery") & "" <> String.Empty Then
                 strQuery = CustomQuery(MyTempDataTable.Rows(0)("CustomQuery"))
@@ -527,9 +527,9 @@ Partial Public Class clsCreateReport_1_1
             Else
                 strQuery = "Select * from " & MyTempDataTable.Rows(0)("DataTable") & ""
             End If
-            ' The SQLite read takes SourceDataBase straight from the row; no connection string is
-            ' built in this branch.
-            tblRawDatatable = GetSQLiteDataTable(strQuery, MyTempDataTable.Rows(0)("SourceDataBase") & "", False, OutEx)
+            ' The SQLite read takes the database file (SourceServer) straight from the row; no
+            ' connection string is built in this branch.
+            tblRawDatatable = GetSQLiteDataTable(strQuery, MyTempDataTable.Rows(0)("SourceServer") & "", False, OutEx)
             If Not OutEx Is Nothing Then
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", String.Empty, clsCryptography.Encrypt(strQuery), String.Empty, OutEx.Message)
                 OutEx = Nothing

@@ -517,7 +517,7 @@ Partial Public Class clsCreateReport_1_1
             Else
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", clsCryptography.Encrypt(strSQLConnectionString), clsCryptography.Encrypt(strQuery), "", "")
             End If
-        ElseIf MyTempDataTable.Rows(0)("SourceType").ToString = "SQLite" Then
+        ElseIf MyTempDataTable.Rows(0)("SourceType").ToString = "SQL LITE" Then
             strQuery = String.Empty
             If MyTempDataTable.Rows(0)("CustomQuery") & "" <> String.Empty Then
                 strQuery = modReportFunctions.CustomQuery(MyTempDataTable.Rows(0)("CustomQuery"))
@@ -525,7 +525,7 @@ Partial Public Class clsCreateReport_1_1
             Else
                 strQuery = "Select * from " & MyTempDataTable.Rows(0)("DataTable") & ""
             End If
-            GetSourceDataTable = GetSQLiteDataTable(strQuery, MyTempDataTable.Rows(0)("SourceDataBase") & "", OutEx:=OutEx)
+            GetSourceDataTable = GetSQLiteDataTable(strQuery, MyTempDataTable.Rows(0)("SourceServer") & "", OutEx:=OutEx)
             If OutEx IsNot Nothing Then
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", "", clsCryptography.Encrypt(strQuery), "", OutEx.Message)
                 OutEx = Nothing

@@ -7,7 +7,7 @@ Imports ZalnoLix.modStructures
 Public Class DesignerReportTests
 
     ''' <summary>
-    ''' A plant database with one column per tag as the engine's SQLite source (no 007 screen writes one);
+    ''' A plant database with one column per tag saved in Other_Config as an SQL LITE source;
     ''' its two tags ticked and added in Tag_Config. Leaves the user logged in.
     ''' </summary>
     Private Shared Sub PrepareTags()
@@ -16,8 +16,14 @@ Public Class DesignerReportTests
         File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", strSource)
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
             "INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5, 1.25), ('2024-01-05 10:01:00', 22.75, 1.5)", strSource, False)
-        AldeBexUi.Query("INSERT INTO Source_Config (SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES ('SQLite', 'Plant', '" & strSource & "', 'ProcessLog', 'LogDateTime')")
         AldeBexUi.Login()
+        Dim frmOther As AldeBex.Other_Config = AldeBexUi.OpenMenu("Other_Config")
+        frmOther.cmbSourceType.SelectedItem = "SQL LITE"
+        frmOther.txtSourceAlias.Text = "Plant"
+        frmOther.txtSourcePath.Text = strSource
+        frmOther.txtSourceDatatable.Text = "ProcessLog"
+        AldeBexUi.ToolBar(frmOther).cmdSave.PerformClick()
+        frmOther.Close()
         Dim frmTags As AldeBex.Tag_Config = AldeBexUi.OpenMenu("Tag_Config")
         AldeBexUi.Pump(1500)
         frmTags.cmbSourceType.SelectedIndex = frmTags.cmbSourceType.FindStringExact("Plant")

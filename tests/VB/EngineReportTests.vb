@@ -25,14 +25,14 @@ Public Class EngineReportTests
         modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
             "INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5, 1.25), ('2024-01-05 10:01:00', 22.75, 1.5)", strSource, False)
 
-        Dim lngSourceId As Long = Insert("INSERT INTO Source_Config (SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES ('SQLite', 'Plant', '" & strSource & "', 'ProcessLog', 'LogDateTime')")
+        Dim lngSourceId As Long = Insert("INSERT INTO Source_Config (SourceType, SourceAlias, SourceServer, DataTable) VALUES ('SQL LITE', 'Plant', '" & strSource & "', 'ProcessLog')")
         Dim lngReportId As Long = Insert("INSERT INTO Reports (ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES ('Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', '" & strOutput & "')")
         Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (" & lngReportId & ", 1, 'DAT', 'DS', 1, 2, 2, '2', 1, '')")
         For Each objCell As Object() In New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}}
             Dim lngCellId As Long = Insert("INSERT INTO Reports_Tables_Cells (TableId, ReportId, RowNo, RowSpan, ColumnNo, ColSpan, CellBgColor, CellBorder, CellAlignment, CellWidth, CellHeight, CellPadding, ControlAlignment, CellRotation) VALUES (" & lngTableId & ", " & lngReportId & ", " & objCell(0) & ", 0, " & objCell(1) & ", 0, 'White', 15, 32, 40, 0, '2,2,2,2', 32, 0)")
             Dim lngControlId As Long = Insert("INSERT INTO Reports_Tables_Cells_Controls (CellId, ReportId, ControlType) VALUES (" & lngCellId & ", " & lngReportId & ", " & objCell(2) & ")")
             Dim strTagConfigId As String = "NULL"
-            If objCell(4) <> "" Then strTagConfigId = Insert("INSERT INTO Tag_Configuration (SourceId, SourceType, TagName, TagPath, TagId) VALUES (" & lngSourceId & ", 'SQLite', '" & objCell(4) & "', '" & objCell(4) & "', '" & objCell(4) & "')").ToString
+            If objCell(4) <> "" Then strTagConfigId = Insert("INSERT INTO Tag_Configuration (SourceId, SourceType, TagName, TagPath, TagId) VALUES (" & lngSourceId & ", 'SQL LITE', '" & objCell(4) & "', '" & objCell(4) & "', '" & objCell(4) & "')").ToString
             Insert("INSERT INTO Reports_Tables_Cells_Controls_Tags (ControlId, ReportId, TagConfigId, TagType, ControlText, ControlColor, ControlFonts, ControlFormat, ControlDataPosition, ReplaceTextCondition, ReplaceFontCondition, ReplaceColorCondition) VALUES (" & lngControlId & ", " & lngReportId & ", " & strTagConfigId & ", 'N', '" & objCell(3) & "', '#000000', 'Arial, 9pt', '2', '0', '', '', '')")
         Next
 

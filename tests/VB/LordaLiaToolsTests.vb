@@ -47,8 +47,8 @@ Public Class LordaLiaToolsTests
     ''' </summary>
     Private Shared Function DefineReport() As String
         Config("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL); INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5), ('2024-01-05 10:30:00', 22.5);" &
-            "INSERT INTO Source_Config (SourceId, SourceType, SourceAlias, SourceDataBase, DataTable, DateTimeCol) VALUES (7, 'SQLite', 'Plant', '" & ZalnoLix.modDeclaration.strDBPath & "Config_DB.db', 'ProcessLog', 'LogDateTime');" &
-            "INSERT INTO Tag_Configuration (TagConfigId, SourceId, SourceType, TagName, TagPath, TagId) VALUES (70, 7, 'SQLite', 'TT101', 'TT101', 'TT101');" &
+            "INSERT INTO Source_Config (SourceId, SourceType, SourceAlias, SourceServer, DataTable) VALUES (7, 'SQL LITE', 'Plant', '" & ZalnoLix.modDeclaration.strDBPath & "Config_DB.db', 'ProcessLog');" &
+            "INSERT INTO Tag_Configuration (TagConfigId, SourceId, SourceType, TagName, TagPath, TagId) VALUES (70, 7, 'SQL LITE', 'TT101', 'TT101', 'TT101');" &
             "INSERT INTO Units (UnitId, UnitName, UnitCode, UnitDesc) VALUES (5, 'Line 1', 'L1', 'Line 1');" &
             "INSERT INTO Reports (ReportId, ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES (9, 'Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', 'PDF');" &
             "INSERT INTO Reports_Tables (TableId, ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (90, 9, 1, 'DAT', 'DS', 1, 1, 1, '2', 1, '');" &
