@@ -23,6 +23,9 @@ Public Module AldeBexUi
             If TypeOf frmOpen Is AldeBex.MDIParent1 Then CType(frmOpen, AldeBex.MDIParent1).intLogOut = 1
             If TypeOf frmOpen Is AldeBex.MDIParent1 Or TypeOf frmOpen Is AldeBex.LoginForm Then frmOpen.Dispose()
         Next
+        ' A quit message that an earlier test's Application.Exit posted (the LordaLia tools end so) would end
+        ' the next dialog unanswered.
+        Application.DoEvents()
         Dim strDir As String = Path.Combine(Path.GetTempPath(), "AldeBexTests_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(strDir)
         File.Copy(Path.Combine(TestHome.RepoBin, "Data", "Config_DB.db"), Path.Combine(strDir, "Config_DB.db"))
@@ -31,6 +34,7 @@ Public Module AldeBexUi
         Messages.Clear()
         OnSearch = Nothing
         OnForm = Nothing
+        DesignerUi.quAnswers.Clear()
         If tmrAnswer IsNot Nothing Then tmrAnswer.Dispose()
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
     End Sub

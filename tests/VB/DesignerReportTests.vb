@@ -11,7 +11,7 @@ Public Class DesignerReportTests
     ''' its two tags ticked and added in Tag_Config. Leaves the user logged in.
     ''' </summary>
     Private Shared Sub PrepareTags()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         Dim strSource As String = ZalnoLix.modDeclaration.strDBPath & "Plant.db"
         File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", strSource)
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
@@ -208,7 +208,7 @@ Public Class DesignerReportTests
 
     <Fact>
     Public Sub SectionAlignment_TogglesTheFlowOfTheSection()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
         Dim lngReportId As Long = DesignerDesign.NewReport(frmConfig, "DL", "Flow")
@@ -222,7 +222,7 @@ Public Class DesignerReportTests
 
     <Fact>
     Public Sub TableButtons_AddATableOfEachTypeWithItsRows()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
         DesignerDesign.NewReport(frmConfig, "DL", "Types")

@@ -6,7 +6,7 @@ Public Class DesignerSetupTests
 
     <Fact>
     Public Sub ReportModuleSetup_SavesModuleNamesSwitchesAndTheLogDatabaseOnItsSqlServer()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmSetup As AldeBex.Report_Module_Setup = AldeBexUi.OpenMenu("Report_Module_Setup")
         AldeBexUi.Pump()
@@ -33,7 +33,7 @@ Public Class DesignerSetupTests
 
     <Fact>
     Public Sub ReportScreenSetup_SavesAFieldOfAReportTypeResetsItAndSavesTheColours()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmScreen As AldeBex.Report_Screen_Setup = AldeBexUi.OpenMenu("Report_Screen_Setup")
         AldeBexUi.Pump()

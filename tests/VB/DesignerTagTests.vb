@@ -7,7 +7,7 @@ Public Class DesignerTagTests
 
     <Fact>
     Public Sub TagConfig_AddsEditsAndDeletesTickedTagsOfTheOPCHDASource()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"TagName,TimeStamp,Value,Quality",
             "TT101,2024-01-05 10:00:00,20,Good", "PT102,2024-01-05 10:00:00,1.5,Good"})
         AldeBexUi.Login()
@@ -33,7 +33,7 @@ Public Class DesignerTagTests
 
     <Fact>
     Public Sub TagConfigManage_AddsFindsEditsAndDeletesATag()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Login()
         Dim frmTag As AldeBex.Tag_Config_Manage = AldeBexUi.OpenMenu("Tag_Config_Manage")
         Dim ucBar = AldeBexUi.ToolBar(frmTag)
@@ -61,7 +61,7 @@ Public Class DesignerTagTests
 
     <Fact>
     Public Sub TagGrouping_SavesTheTagsPickedForAUnitAndShowsThemAgain()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Query("Insert Into Units (UnitName, GroupLevel, UnitGroupId) Values ('Reactor', 0, 0)")
         AldeBexUi.Query("Insert Into Tag_Configuration (SourceId, SourceType, TagGroup, TagName, TagPath) Values (1, 'OPC HDA', 'DL', 'Temperature', 'TT101'), (1, 'OPC HDA', 'DL', 'Pressure', 'PT102')")
         AldeBexUi.Login()
@@ -105,7 +105,7 @@ Public Class DesignerTagTests
 
     <Fact>
     Public Sub TagImport_ExportsTheTagListAndImportsItBackWithTheBadRowInTheErrorGrid()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         AldeBexUi.Query("Insert Into Tag_Configuration (SourceId, SourceType, TagGroup, TagName, TagPath) Values (1, 'OPC HDA', 'DL', 'Temperature', 'TT101')")
         AldeBexUi.Login()
         Dim frmImport As AldeBex.Tag_Import = AldeBexUi.OpenMenu("Tag_Import")
@@ -174,7 +174,7 @@ Public Class DesignerTagTests
 
     <Fact>
     Public Sub TagImport_ReportWorkbooksGoOutAndComeBackIntoTheirTables()
-        DesignerUi.Prepare()
+        AldeBexUi.Prepare()
         InsertReport()
         AldeBexUi.Login()
         Dim frmImport As AldeBex.Tag_Import = AldeBexUi.OpenMenu("Tag_Import")

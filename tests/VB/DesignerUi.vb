@@ -6,15 +6,9 @@ Imports System.Windows.Forms
 ''' each modal form other than a message box or Search_Form that opens takes the next queued answer.
 ''' </summary>
 Public Module DesignerUi
-    Private ReadOnly quAnswers As New Queue(Of Action(Of Form))
+    Friend ReadOnly quAnswers As New Queue(Of Action(Of Form))
     Private ReadOnly lstAnswered As New List(Of Form)
     Private WithEvents tmrDialogs As Timer
-
-    ''' <summary>AldeBexUi.Prepare, and no answer left over from an earlier test.</summary>
-    Public Sub Prepare()
-        AldeBexUi.Prepare()
-        quAnswers.Clear()
-    End Sub
 
     Public Sub Raise(ByVal objTarget As Object, ByVal strHandler As String, Optional ByVal objArgs As EventArgs = Nothing)
         objTarget.GetType.GetMethod(strHandler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(objTarget, {objTarget, If(objArgs, EventArgs.Empty)})

@@ -171,16 +171,14 @@ Public Class LordaLiaToolsTests
     <Fact>
     Public Sub CalvoTro_PollsTheUnitsWinCCSqlServer()
         AldeBexUi.Prepare()
-        Using objServer As New SqlServerPort
+        Using objServer As New SqlServerPort, frmTool As New LordaLia.CalvoTro_AlmeDor_132
             DefineReport()
             SqlSource(7, "SQL", objServer)
             Config("UPDATE Units SET UnitDesc='TANK1|101|102' WHERE UnitId=5; UPDATE Reports SET UnitId='5'; UPDATE Reports_Tables_Cells_Controls_Tags SET UnitId=5")
-            Dim frmTool As New LordaLia.CalvoTro_AlmeDor_132
             Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
             frmTool.GetType.GetField("strUnitCode", objFlags).SetValue(frmTool, "TANK1")
             frmTool.GetType.GetMethod("tmrLoad_Tick", objFlags).Invoke(frmTool, {Nothing, EventArgs.Empty})
-            Assert.True(frmTool.tmrCheckSentizationStatus.Enabled)
-            frmTool.tmrCheckSentizationStatus.Enabled = False
+            Assert.True(frmTool.tmrCheckSentizationStatus.Enabled) ' stopped with the tool's disposal, before it ticks in a later test
             Assert.Contains("Data Source=127.0.0.1," & objServer.Port & ";", ZalnoLix.modDeclaration.strSQlConnectionString)
         End Using
     End Sub
