@@ -403,7 +403,8 @@ Partial Public Class SQL_Config
     ''' screen and the engine pass as @projectUID to the message-table procedure.
     ''' </summary>
     Private Sub SavePCSSourceProjectId()
-        Dim strProjectId As String = GetSQLiteDataString("Select BadQualityValue From Source_Config Where SourceId=" & Val(txtRecordId.Text), strConfigDBName)
+        Dim tmpProjectTable As DataTable = GetSQLiteDataTable("Select BadQualityValue From Source_Config Where SourceId=@p0", strConfigDBName, True, Nothing, Params(Val(txtRecordId.Text)))
+        Dim strProjectId As String = If(tmpProjectTable Is Nothing OrElse tmpProjectTable.Rows.Count = 0, String.Empty, tmpProjectTable.Rows(0)(0).ToString)
         strProjectId = InputBox("PLEASE ENTER PCS 7 PROJECT UID", lblFormName.Text, strProjectId).Trim
         If strProjectId = String.Empty Then Exit Sub
         ExecuteSQLiteQuery("Update Source_Config Set BadQualityValue=@p0 Where SourceId=@p1", Params(strProjectId, Val(txtRecordId.Text)))
@@ -439,7 +440,7 @@ Partial Public Class SQL_Config
     ''' Runs a query on the server and database of the form (the connection CheckSQLConnectivity
     ''' builds) and gives the values of its first column; Nothing when it cannot connect.
     ''' </summary>
-    Private Function GetServerList(ByVal strListQuery As String) As List(Of String)
+    Private Function GetServerList(ByVal strListQuery As String, ByVal ParamArray objValues() As Object) As List(Of String)
         Dim lstValues As New List(Of String)
         Try
             DisplayPleaseWaitControl(frmWait, True)
@@ -448,6 +449,9 @@ Partial Public Class SQL_Config
             Using cnn As New SqlConnection(strSQlConnectionString)
                 cnn.Open()
                 Using command = New SqlCommand(strListQuery, cnn)
+                    For intIndex As Integer = 0 To objValues.Length - 1
+                        command.Parameters.AddWithValue("@p" & intIndex, objValues(intIndex))
+                    Next
                     Using reader = command.ExecuteReader
                         While reader.Read()
                             lstValues.Add(reader(0).ToString)
@@ -496,7 +500,7 @@ Partial Public Class SQL_Config
     Private Function GetTableColumns(ByVal strTable As String) As List(Of String)
         If strTable.Trim = String.Empty Or cmbSQLServer.Text.Trim = String.Empty Then Return Nothing
         Dim strParts() As String = strTable.Replace("[", "").Replace("]", "").Split(".")
-        Return GetServerList("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME='" & ReplaceStr1(strParts(strParts.Length - 1)) & "'" & IIf(strParts.Length > 1, " AND TABLE_SCHEMA='" & ReplaceStr1(strParts(0)) & "'", "") & " Order By ORDINAL_POSITION")
+        Return GetServerList("SELECT COLUMN_NAME FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME=@p0" & IIf(strParts.Length > 1, " AND TABLE_SCHEMA=@p1", "") & " Order By ORDINAL_POSITION", strParts(strParts.Length - 1), strParts(0))
     End Function
 
     Private Sub cmbDataTable_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDataTable.SelectedIndexChanged, cmbDataTable.Validated

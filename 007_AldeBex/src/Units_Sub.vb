@@ -217,7 +217,7 @@ Public Class Units_Sub
                 txtSrNo.Text = MyDT.Rows(0).Item("UnitSrno") & String.Empty
                 txtName.Text = MyDT.Rows(0).Item("UnitName") & String.Empty
                 txtCode.Text = MyDT.Rows(0).Item("UnitCode") & String.Empty
-                cmbUnitGroup.SelectedValue = MyDT.Rows(0).Item("UnitGroupId") & String.Empty
+                cmbUnitGroup.SelectedValue = MyDT.Rows(0).Item("UnitGroupId")
                 txtUnitDesc.Text = MyDT.Rows(0).Item("UnitDesc") & ""
             End If
         End If

@@ -35,7 +35,7 @@ Public Class AldeBexMasterTests
     End Sub
 
     <Fact>
-    Public Sub UnitsSub_SavedUnderItsUnitFoundAndDeleted()
+    Public Sub UnitsSub_SavedUnderItsUnitFoundWithItSavedAgainAndDeleted()
         Dim frmSub As AldeBex.Units_Sub = Open("Units_Sub")
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Units (UnitSrno,UnitName,UnitCode,GroupLevel) Values (1,'Line A','LA',0)", "Config_DB.db", False)
         frmSub.Close()
@@ -46,6 +46,10 @@ Public Class AldeBexMasterTests
         AldeBexUi.ToolBar(frmSub).cmdSave.PerformClick()
         Assert.Equal(1L, AldeBexUi.Query("Select GroupLevel From Units Where UnitName='Dryer 1'").Rows(0)(0))
         FindAndShow(frmSub, "Dryer 1")
+        Assert.Equal("Line A", frmSub.cmbUnitGroup.Text)
+        frmSub.txtCode.Text = "D2"
+        AldeBexUi.ToolBar(frmSub).cmdSave.PerformClick()
+        Assert.Equal(1, AldeBexUi.Query("Select S.UnitId From Units S Inner Join Units U On U.UnitId=S.UnitGroupId Where S.UnitCode='D2' And U.UnitName='Line A'").Rows.Count)
         AldeBexUi.ToolBar(frmSub).cmdDelete.PerformClick()
         Assert.Equal(0, AldeBexUi.Query("Select UnitId From Units Where UnitName='Dryer 1'").Rows.Count)
     End Sub

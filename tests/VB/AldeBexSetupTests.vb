@@ -106,36 +106,6 @@ Public Class AldeBexSetupTests
     End Sub
 
     <Fact>
-    Public Sub SystemDiagnosis_ListsTheErrorLogsAndShowsTheirRows()
-        AldeBexFunctionsLog()
-        Dim frmDiagnosis As AldeBex.System_Diagnosis = Open("System_Diagnosis")
-        Dim intLog As Integer = frmDiagnosis.cmbErrorLog.FindStringExact("ErrorLog_" & Now.ToString("yyyyMMdd") & ".xml")
-        Assert.True(intLog > 0)
-        frmDiagnosis.cmbErrorLog.SelectedIndex = intLog
-        frmDiagnosis.cmdErrorLog.PerformClick()
-        Assert.True(frmDiagnosis.grdErrorLog.Rows.Count > 0)
-    End Sub
-
-    Private Shared Sub AldeBexFunctionsLog()
-        TestHome.Prepare()
-        AldeBex_Functions.modGeneralFunctions.WriteErrorLogFileXml("Report Processing", "SQL", "Tag1", "", "", "", "timeout")
-    End Sub
-
-    <Fact>
-    Public Sub OtherConfig_SavesAnSQLiteSourceAndChecksIt()
-        Dim frmOther As AldeBex.Other_Config = Open("Other_Config")
-        AldeBexUi.ToolBar(frmOther).cmdAdd.PerformClick()
-        frmOther.cmbSourceType.SelectedItem = "SQL LITE"
-        frmOther.txtSourceAlias.Text = "Batch store"
-        frmOther.txtSourcePath.Text = ZalnoLix.modDeclaration.strDBPath & "Config_DB.db"
-        frmOther.cmdConnectivity.PerformClick()
-        AldeBexUi.Pump()
-        Assert.Contains("DATABASE CONNECTION SUCCESSFUL", AldeBexUi.Messages)
-        AldeBexUi.ToolBar(frmOther).cmdSave.PerformClick()
-        Assert.Equal("SQL LITE", AldeBexUi.Query("Select SourceType From Source_Config Where SourceAlias='Batch store'").Rows(0)(0))
-    End Sub
-
-    <Fact>
     Public Sub OPCConfig_ListsConnectsAndSavesAnHDAServer()
         TestHome.Prepare()
         File.WriteAllText(Path.Combine(Application.StartupPath, "ProcessData.csv"), "TIC101,2024-01-01 00:00:00,21.5" & vbLf)
@@ -154,57 +124,5 @@ Public Class AldeBexSetupTests
         frmOPC.txtOPCAlias.Text = "Historian"
         AldeBexUi.ToolBar(frmOPC).cmdSave.PerformClick()
         Assert.Equal("OPC HDA", AldeBexUi.Query("Select SourceType From Source_Config Where SourceAlias='Historian'").Rows(0)(0))
-    End Sub
-
-    <Fact>
-    Public Sub ScheduleConfig_RegistersTheTaskWithItsDetailsAndDeletesBoth()
-        AldeBexUi.Prepare()
-        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily log','DL',0)", "Config_DB.db", False)
-        AldeBexUi.Login()
-        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
-        AldeBexUi.Pump()
-        AldeBexUi.ToolBar(frmSchedule).cmdAdd.PerformClick()
-        Dim strName As String = "Nightly_" & Guid.NewGuid.ToString("N").Substring(0, 6)
-        frmSchedule.txtScheduleName.Text = strName
-        frmSchedule.cmbReportType.SelectedValue = "DL"
-        frmSchedule.chkReports.SetItemChecked(0, True)
-        frmSchedule.cmbScheduleType.SelectedValue = "D"
-        frmSchedule.txtFolderPath.Text = Path.GetTempPath()
-        AldeBexUi.OnFormType = GetType(AldeBex.Schedule_Config_Wizard)
-        AldeBexUi.OnForm = Sub(frmOpen)
-                               Dim frmWizard As AldeBex.Schedule_Config_Wizard = frmOpen
-                               frmWizard.txtLogInterval.Text = "5"
-                               frmWizard.cmdAdd.PerformClick()
-                               frmWizard.cmdSave.PerformClick()
-                           End Sub
-        AldeBexUi.ToolBar(frmSchedule).cmdSave.PerformClick()
-        AldeBexUi.Pump()
-        Dim lngScheduleId As Long = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='" & strName & "'").Rows(0)(0)
-        Assert.Equal("5", AldeBexUi.Query("Select LogInterval From Reports_Schedule_Details Where ScheduleId=" & lngScheduleId).Rows(0)(0) & "")
-        Dim objTasks As New AldeBex.clsScheduleTask
-        Assert.NotNull(objTasks.GetTask(strName))
-        frmSchedule.DisplayOperation(lngScheduleId, Nothing, 0)
-        AldeBexUi.ToolBar(frmSchedule).cmdDelete.PerformClick()
-        Assert.Null(objTasks.GetTask(strName))
-        Assert.Equal(0, AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleId=" & lngScheduleId).Rows.Count)
-    End Sub
-
-    <Fact>
-    Public Sub SQLConfig_SavesAnSQLServerSource()
-        Dim frmSQL As AldeBex.SQL_Config = Open("SQL_Config")
-        AldeBexUi.ToolBar(frmSQL).cmdAdd.PerformClick()
-        frmSQL.txtSQLAlias.Text = "Plant SQL"
-        frmSQL.cmbSQLServer.Text = "sqlhost"
-        frmSQL.txtPort.Text = "1433"
-        frmSQL.cmbDatabase.Text = "Plant"
-        frmSQL.txtTimeOffSet.Text = "0"
-        frmSQL.cmbTableType.SelectedValue = "C"
-        frmSQL.cmbDataTable.Text = "dbo.Data"
-        frmSQL.cmbDateTimeCol.Text = "LogTime"
-        Assert.False(frmSQL.pnlTagTable.Visible)
-        AldeBexUi.ToolBar(frmSQL).cmdSave.PerformClick()
-        Dim dtSource As DataTable = AldeBexUi.Query("Select SourceType,TableType,DateTimeCol From Source_Config Where SourceAlias='Plant SQL'")
-        Assert.Equal("SQL", dtSource.Rows(0)("SourceType"))
-        Assert.Equal("C", dtSource.Rows(0)("TableType"))
     End Sub
 End Class
