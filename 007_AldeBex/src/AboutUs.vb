@@ -215,14 +215,13 @@ Public NotInheritable Class AboutUs
                             ' ProductCode is rewritten from this shifted value.
                             strTagCount1 = MakeString(Convert.ToString(CInt(strTagCount), 2), 7) + "0"
                             strTagCount = Convert.ToInt32(strTagCount1, 2)
-                            ' The key sum is the shifted ProductCode number plus the decrypted
-                            ' TagCount. For example, a shifted value of 10 and a TagCount of 20
-                            ' give 30. This sum is also stored in intApplicationModuleKey.
+                            ' The shifted ProductCode number plus the decrypted TagCount goes into
+                            ' intApplicationModuleKey. For example, 10 and 20 give 30.
                             Dim TagCount As Integer = CDbl(strTagCount) + Val(clsCryptography.Decrypt(ApplicationSetup_DT.Rows(0)("TagCount")))
                             intApplicationModuleKey = TagCount
-                            ' Hyphens are removed from the machine fingerprint, and its first five
-                            ' characters feed the key. The fingerprint must therefore have at
-                            ' least five characters left after the hyphens are removed.
+                            ' The fingerprint must have at least five characters left after the
+                            ' hyphens are removed. SerialFromKey, the licence stand-in, gives a key
+                            ' that nothing later equals.
                             strTagCount = Replace(AldeBex_Class.Security.FingerPrint.Value().ToString(), "-", "")
                             Dim strKey As String = SerialFromKey(TagCount + modSerial.FromBase36(strTagCount.Substring(0, 5)))
                             ' The rebuilt ProductCode has the form "ZEL-<shifted

@@ -31,9 +31,9 @@ Public NotInheritable Class Activation
             End If
             Dim strActivationKey As String
             strActivationKey = Replace(txtProductKey.Text, "-", "")
-            ' Only the first five characters of the product key, with dashes removed, decide the
-            ' expected key. A shorter key or an out-of-range value throws and ends in the catch
-            ' below.
+            ' SerialFromKey is the licence stand-in, so no entered key matches. A product key
+            ' shorter than five characters without dashes, or an out-of-range value, throws and
+            ' ends in the catch below.
             strActivationKey = SerialFromKey(CInt(FromBase36(strActivationKey.Substring(0, 5))))
 
             If strActivationKey <> txtActivationKey.Text.ToString Then

@@ -44,9 +44,8 @@ SELECT DISTINCT TagConfigId from Reports_Tables_Cells_Controls_Tags_Graph WHERE 
                 If IsDBNull(dsAppInfo.Tables(0).Rows(0)("ActivationKey")) Or dsAppInfo.Tables(0).Rows(0)("ActivationKey").ToString = "" Then
                     strApplicationLicense = "NL"
                 Else
-                    ' The first five characters of the dashless fingerprint are read as base 36.
-                    ' When the derived serial differs from the stored key, strApplicationLicense
-                    ' keeps its previous value.
+                    ' SerialFromKey is the licence stand-in and never equals the stored key, so
+                    ' strApplicationLicense keeps its previous value.
                     strTemp = Replace(Security.FingerPrint.Value().ToString(), "-", "")
                     strTemp = SerialFromKey(intApplicationModuleKey + FromBase36(strTemp.Substring(0, 5)))
                     If (strTemp = dsAppInfo.Tables(0).Rows(0)("ActivationKey")) Then strApplicationLicense = "L"

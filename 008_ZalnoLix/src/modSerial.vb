@@ -1,6 +1,6 @@
 ''' <summary>
-''' The licence arithmetic CheckApplicationSetup and AldeBex's activation screens compare with the stored
-''' ActivationKey: the product key's first five characters read as base 36, and the serial of a number.
+''' The stand-in for the maker's licence service, which cannot be had here: SerialFromKey refuses every
+''' key. FromBase36 reads base-36 text as a number.
 ''' </summary>
 Public Module modSerial
     Private Const strBase36Digits As String = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ"
@@ -12,11 +12,8 @@ Public Module modSerial
         Next
     End Function
 
-    ''' <summary>Four groups of five characters of the number's SHA-256 digest, e.g. "1F3A9-...".</summary>
+    ''' <summary>The licence stand-in: a new random value on each call, which no entered or stored ActivationKey equals.</summary>
     Public Function SerialFromKey(ByVal lngKey As Long) As String
-        Using objSHA As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
-            Dim strHash As String = BitConverter.ToString(objSHA.ComputeHash(Text.Encoding.ASCII.GetBytes(lngKey.ToString))).Replace("-", "")
-            Return String.Join("-", Enumerable.Range(0, 4).Select(Function(i) strHash.Substring(i * 5, 5)))
-        End Using
+        Return Guid.NewGuid().ToString()
     End Function
 End Module

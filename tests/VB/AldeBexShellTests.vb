@@ -61,6 +61,25 @@ Public Class AldeBexShellTests
     End Sub
 
     <Fact>
+    Public Sub Activation_RefusesTheKeySerialFromKeyGaveAndTheCopyStaysUnlicensed()
+        AldeBexUi.Prepare()
+        Dim frmActivation As New AldeBex.Activation
+        frmActivation.Show()
+        Dim strProductKey As String = Replace(frmActivation.txtProductKey.Text, "-", "").Substring(0, 5)
+        frmActivation.txtActivationKey.Text = ZalnoLix.modSerial.SerialFromKey(CInt(ZalnoLix.modSerial.FromBase36(strProductKey)))
+        frmActivation.cmdActivate.PerformClick()
+        AldeBexUi.Pump()
+        frmActivation.Dispose()
+        Assert.Contains("INVALID ACTIVATION KEY.", AldeBexUi.Messages)
+        Assert.Equal("", AldeBexUi.Query("Select ActivationKey From ApplicationSetup").Rows(0)(0) & "")
+        ZalnoLix.modProjectFuntion.CheckApplicationSetup(False)
+        Dim strKey As String = ZalnoLix.modSerial.SerialFromKey(ZalnoLix.modDeclaration.intApplicationModuleKey + ZalnoLix.modSerial.FromBase36(strProductKey))
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Update ApplicationSetup Set ActivationKey='" & strKey & "'", "Config_DB.db", False)
+        ZalnoLix.modProjectFuntion.CheckApplicationSetup(False)
+        Assert.Equal("NL", ZalnoLix.modDeclaration.strApplicationLicense)
+    End Sub
+
+    <Fact>
     Public Sub LogOut_ShowsTheLoginAgain()
         AldeBexUi.Prepare()
         Dim frmMain = AldeBexUi.Login()
