@@ -3,8 +3,8 @@ Imports AldeBex_Class
 Imports AldeBex_Functions
 
 ''' <summary>
-''' Lists the configured SQL sources (Source_Config) and, on Check, tries each connection and shows
-''' its status and the time it was checked.
+''' Lists the configured SQL Server sources (Source_Config types SQL and SQL_CSV) and, on Check, tries
+''' each connection and shows its status and the time it was checked.
 ''' </summary>
 Public Class SQL_Monitoring
     Dim MySourceTable As DataTable
@@ -17,7 +17,7 @@ Public Class SQL_Monitoring
     End Sub
 
     Private Sub PopulateSources()
-        MySourceTable = GetSQLiteDataTable("Select SourceId,SourceAlias As [Alias],SourceType As [Type],SourceServer As [Server],SourceDataBase As [Database],'' As Status,'' As [Checked On] From Source_Config Where SourceType Like 'SQL%' Order By SourceAlias", strConfigDBName, True, Nothing)
+        MySourceTable = GetSQLiteDataTable("Select SourceId,SourceAlias As [Alias],SourceType As [Type],SourceServer As [Server],SourceDataBase As [Database],'' As Status,'' As [Checked On] From Source_Config Where SourceType In ('SQL','SQL_CSV') Order By SourceAlias", strConfigDBName, True, Nothing)
         grdSources.DataSource = MySourceTable
         If MySourceTable IsNot Nothing Then grdSources.Columns("SourceId").Visible = False
     End Sub

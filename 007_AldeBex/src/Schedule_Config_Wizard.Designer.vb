@@ -35,7 +35,8 @@ Partial Class Schedule_Config_Wizard
         Me.cmbLogIntervalType = New System.Windows.Forms.ComboBox()
         Me.txtLogInterval = New System.Windows.Forms.TextBox()
         Me.Label5 = New System.Windows.Forms.Label()
-        Me.cmbGraphFilterOption = New System.Windows.Forms.ComboBox()
+        Me.chkDataLog = New System.Windows.Forms.CheckBox()
+        Me.chkGraph = New System.Windows.Forms.CheckBox()
         Me.cmdAdd = New System.Windows.Forms.Button()
         Me.grdDetails = New System.Windows.Forms.DataGridView()
         Me.cmdDelete = New System.Windows.Forms.Button()
@@ -164,15 +165,25 @@ Partial Class Schedule_Config_Wizard
         Me.Label5.Text = "Graph Filter"
         Me.Controls.Add(Me.Label5)
         '
-        'cmbGraphFilterOption
+        'chkDataLog
         '
-        Me.cmbGraphFilterOption.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.cmbGraphFilterOption.Location = New System.Drawing.Point(545, 156)
-        Me.cmbGraphFilterOption.Name = "cmbGraphFilterOption"
-        Me.cmbGraphFilterOption.Size = New System.Drawing.Size(80, 24)
-        Me.cmbGraphFilterOption.TabIndex = 12
-        Me.cmbGraphFilterOption.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.Controls.Add(Me.cmbGraphFilterOption)
+        Me.chkDataLog.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkDataLog.Location = New System.Drawing.Point(545, 156)
+        Me.chkDataLog.Name = "chkDataLog"
+        Me.chkDataLog.Size = New System.Drawing.Size(95, 24)
+        Me.chkDataLog.TabIndex = 12
+        Me.chkDataLog.Text = "Data Log"
+        Me.Controls.Add(Me.chkDataLog)
+        '
+        'chkGraph
+        '
+        Me.chkGraph.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.chkGraph.Location = New System.Drawing.Point(645, 156)
+        Me.chkGraph.Name = "chkGraph"
+        Me.chkGraph.Size = New System.Drawing.Size(100, 24)
+        Me.chkGraph.TabIndex = 13
+        Me.chkGraph.Text = "Log Trend"
+        Me.Controls.Add(Me.chkGraph)
         '
         'cmdAdd
         '
@@ -180,7 +191,7 @@ Partial Class Schedule_Config_Wizard
         Me.cmdAdd.Location = New System.Drawing.Point(857, 152)
         Me.cmdAdd.Name = "cmdAdd"
         Me.cmdAdd.Size = New System.Drawing.Size(90, 32)
-        Me.cmdAdd.TabIndex = 13
+        Me.cmdAdd.TabIndex = 14
         Me.cmdAdd.Text = "&Add"
         Me.Controls.Add(Me.cmdAdd)
         '
@@ -189,7 +200,7 @@ Partial Class Schedule_Config_Wizard
         Me.grdDetails.Location = New System.Drawing.Point(12, 194)
         Me.grdDetails.Name = "grdDetails"
         Me.grdDetails.Size = New System.Drawing.Size(935, 270)
-        Me.grdDetails.TabIndex = 14
+        Me.grdDetails.TabIndex = 15
         Me.grdDetails.AllowUserToAddRows = False
         Me.grdDetails.ReadOnly = True
         Me.grdDetails.RowHeadersVisible = False
@@ -203,7 +214,7 @@ Partial Class Schedule_Config_Wizard
         Me.cmdDelete.Location = New System.Drawing.Point(567, 470)
         Me.cmdDelete.Name = "cmdDelete"
         Me.cmdDelete.Size = New System.Drawing.Size(120, 40)
-        Me.cmdDelete.TabIndex = 15
+        Me.cmdDelete.TabIndex = 16
         Me.cmdDelete.Text = "&Delete"
         Me.Controls.Add(Me.cmdDelete)
         '
@@ -213,7 +224,7 @@ Partial Class Schedule_Config_Wizard
         Me.cmdSave.Location = New System.Drawing.Point(697, 470)
         Me.cmdSave.Name = "cmdSave"
         Me.cmdSave.Size = New System.Drawing.Size(120, 40)
-        Me.cmdSave.TabIndex = 16
+        Me.cmdSave.TabIndex = 17
         Me.cmdSave.Text = "&Save"
         Me.Controls.Add(Me.cmdSave)
         '
@@ -223,7 +234,7 @@ Partial Class Schedule_Config_Wizard
         Me.cmdClose.Location = New System.Drawing.Point(827, 470)
         Me.cmdClose.Name = "cmdClose"
         Me.cmdClose.Size = New System.Drawing.Size(120, 40)
-        Me.cmdClose.TabIndex = 17
+        Me.cmdClose.TabIndex = 18
         Me.cmdClose.Text = "&Close"
         Me.Controls.Add(Me.cmdClose)
         '
@@ -255,7 +266,8 @@ Partial Class Schedule_Config_Wizard
     Friend WithEvents cmbLogIntervalType As System.Windows.Forms.ComboBox
     Friend WithEvents txtLogInterval As System.Windows.Forms.TextBox
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents cmbGraphFilterOption As System.Windows.Forms.ComboBox
+    Friend WithEvents chkDataLog As System.Windows.Forms.CheckBox
+    Friend WithEvents chkGraph As System.Windows.Forms.CheckBox
     Friend WithEvents cmdAdd As System.Windows.Forms.Button
     Friend WithEvents grdDetails As System.Windows.Forms.DataGridView
     Friend WithEvents cmdDelete As System.Windows.Forms.Button

@@ -3,8 +3,9 @@ Imports AldeBex_Functions
 
 ''' <summary>
 ''' Opened by Schedule_Config after a schedule is saved: the unit / sub unit, product, log interval
-''' and graph filter passes of the schedule, kept as Reports_Schedule_Details rows, which the
-''' scheduler reads one report run per row for each report of the schedule.
+''' and graph filter (GraphFilterOption, as Report_Builder sets it) passes of the schedule, kept as
+''' Reports_Schedule_Details rows, which the scheduler reads one report run per row for each report of
+''' the schedule.
 ''' </summary>
 Public Class Schedule_Config_Wizard
     Dim strScheduleId As String
@@ -21,7 +22,16 @@ Public Class Schedule_Config_Wizard
         End If
         txtReports.Text = strReports
         lblFormName.Text = Me.Text & " (" & strReportType & ")"
-        MyDetailTable = GetSQLiteDataTable("Select D.UnitId,D.Sub_UnitId,D.ProductId,IfNull(SU.UnitName,U.UnitName) As Unit,P.ProductName As Product,D.LogIntervalType,D.LogInterval,D.GraphFilterOption,D.TagConfigIds From Reports_Schedule_Details D Left Outer Join Units U On U.UnitId=D.UnitId Left Outer Join Units SU On SU.UnitId=D.Sub_UnitId Left Outer Join Products P On P.ProductId=D.ProductId Where D.ScheduleId=@p0", strConfigDBName, True, Nothing, Params(Val(strScheduleId)))
+        ' As Report_Builder, the Data Log and Log Trend boxes are offered only for a report whose Graph
+        ' Filter (Report Configuration) is Yes.
+        Dim MyFilterTable As DataTable = GetSQLiteDataTable("Select ReportId From Reports Where GraphFilterOption='Y' And ','||@p0||',' Like '%,'||ReportId||',%'", strConfigDBName, True, Nothing, Params(strReportIds & ""))
+        Dim blnFilter As Boolean = MyFilterTable IsNot Nothing AndAlso MyFilterTable.Rows.Count > 0
+        Label5.Visible = blnFilter
+        chkDataLog.Visible = blnFilter
+        chkGraph.Visible = blnFilter
+        ' The "N" / "Y" an earlier wizard stored held neither "D" nor "G", so the engine dropped every
+        ' data and graph table: shown and saved again as "" (no filter).
+        MyDetailTable = GetSQLiteDataTable("Select D.UnitId,D.Sub_UnitId,D.ProductId,IfNull(SU.UnitName,U.UnitName) As Unit,P.ProductName As Product,D.LogIntervalType,D.LogInterval,Case When D.GraphFilterOption In ('N','Y') Then '' Else D.GraphFilterOption End As GraphFilterOption,D.TagConfigIds From Reports_Schedule_Details D Left Outer Join Units U On U.UnitId=D.UnitId Left Outer Join Units SU On SU.UnitId=D.Sub_UnitId Left Outer Join Products P On P.ProductId=D.ProductId Where D.ScheduleId=@p0", strConfigDBName, True, Nothing, Params(Val(strScheduleId)))
         grdDetails.DataSource = MyDetailTable
     End Sub
 
@@ -40,8 +50,6 @@ Public Class Schedule_Config_Wizard
         PopulateUnitSubUnitCombo(cmbUnit, lblUnit.Text)
         cmbLogIntervalType.Items.AddRange({"M", "S"})
         cmbLogIntervalType.SelectedIndex = 0
-        cmbGraphFilterOption.Items.AddRange({"N", "Y"})
-        cmbGraphFilterOption.SelectedIndex = 0
         txtLogInterval.Text = "1"
     End Sub
 
@@ -82,7 +90,9 @@ Public Class Schedule_Config_Wizard
         End If
         MyDataRow("LogIntervalType") = cmbLogIntervalType.Text
         MyDataRow("LogInterval") = Val(txtLogInterval.Text)
-        MyDataRow("GraphFilterOption") = cmbGraphFilterOption.Text
+        ' As Report_Builder builds it: "", "D", "G" or "DG"; the engine keeps the data tables (DAT, SUT,
+        ' SPT, DPT) only with "D" and the graph tables (STD) only with "G", and every table with "".
+        MyDataRow("GraphFilterOption") = IIf(chkDataLog.Visible And chkDataLog.Checked, "D", "") & IIf(chkGraph.Visible And chkGraph.Checked, "G", "")
         MyDetailTable.Rows.Add(MyDataRow)
     End Sub
 

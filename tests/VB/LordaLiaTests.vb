@@ -197,13 +197,47 @@ Public Class LordaLiaTests
     End Sub
 
     ''' <summary>
-    ''' Schedular.exe (the task's action) in a home of its own: a daily schedule last run two days ago writes
-    ''' one report a day into its folder tree, mails each to the SMTP server and moves LastScheduleExecDate.
+    ''' Schedular.exe (the task's action) in a home of its own, for a daily schedule saved through Schedule
+    ''' Configuration and its wizard (Line 1, hourly, Data Log ticked as the report's Graph Filter offers it)
+    ''' whose last run the save puts two days back: one report a day into its folder tree, each holding its
+    ''' data table's values, mailed to the SMTP server, and LastScheduleExecDate moved.
     ''' </summary>
     <Fact>
     Public Sub Schedular_WritesAndMailsEachMissedDayAndMovesTheLastRun()
         DefineReports("PDF")
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE Reports SET GraphFilterOption='Y' WHERE ReportId=901", "Config_DB.db", False)
         Dim strHome As String = Path.Combine(Path.GetTempPath(), "Schedular_" & Guid.NewGuid.ToString("N"))
+        Dim dtRun As Date = Now.Date.AddDays(-2)
+        AldeBexUi.Login()
+        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
+        frmSchedule.txtScheduleName.Text = "Daily Plant Log"
+        frmSchedule.cmbReportType.SelectedValue = "DL"
+        frmSchedule.chkReports.SetItemChecked(0, True)
+        frmSchedule.cmbScheduleType.SelectedValue = "D"
+        frmSchedule.dtpStartDate.Value = dtRun.AddDays(1)
+        frmSchedule.dtpScheduleTime.Value = dtRun.AddHours(6)
+        frmSchedule.cmbDataDays.SelectedItem = "1"
+        frmSchedule.txtFolderPath.Text = Path.Combine(strHome, "Reports")
+        frmSchedule.optEmailOptionYes.Checked = True
+        frmSchedule.txtEmailAddress.Text = "ops@plant.local"
+        frmSchedule.txtEmailSubject.Text = "Daily plant log"
+        frmSchedule.txtEmailContent.Text = "The plant log of the day."
+        AldeBexUi.OnFormType = GetType(AldeBex.Schedule_Config_Wizard)
+        AldeBexUi.OnForm = Sub(frmOpen)
+                               Dim frmWizard As AldeBex.Schedule_Config_Wizard = frmOpen
+                               frmWizard.cmbUnit.Text = "Line 1"
+                               frmWizard.txtLogInterval.Text = "60"
+                               frmWizard.chkDataLog.Checked = True
+                               frmWizard.cmdAdd.PerformClick()
+                               frmWizard.cmdSave.PerformClick()
+                           End Sub
+        AldeBexUi.ToolBar(frmSchedule).cmdSave.PerformClick()
+        AldeBexUi.Pump()
+        frmSchedule.Close()
+        Call New AldeBex.clsScheduleTask().DeleteTask("Daily Plant Log")
+        Dim strId As String = AldeBexUi.Query("SELECT ScheduleId FROM Reports_Schedule WHERE ScheduleName='Daily Plant Log'").Rows(0)(0).ToString
+        Assert.Equal({"901", "M", "60", "D"}, AldeBexUi.Query("SELECT UnitId, LogIntervalType, LogInterval, GraphFilterOption FROM Reports_Schedule_Details WHERE ScheduleId=" & strId).Rows(0).ItemArray.Select(Function(o) o.ToString))
+
         For Each strFolder As String In {"Data", "Logo"}
             Directory.CreateDirectory(Path.Combine(strHome, strFolder))
             For Each strFile As String In Directory.GetFiles(Path.Combine(Application.StartupPath, strFolder))
@@ -214,19 +248,16 @@ Public Class LordaLiaTests
         For Each strFile As String In {"Schedular.exe", "Schedular.exe.config"}
             File.Copy(Path.Combine(TestHome.RepoBin, strFile), Path.Combine(strHome, strFile))
         Next
-        Dim dtRun As Date = Now.Date.AddDays(-2)
         File.WriteAllLines(Path.Combine(strHome, "ProcessData.csv"), {"TT101," & dtRun.AddHours(7).ToString("yyyy-MM-dd HH:mm:ss") & ",21.5,Good", "PT102," & dtRun.AddHours(7).ToString("yyyy-MM-dd HH:mm:ss") & ",1.5,Good"})
         Dim objSmtp As New TcpListener(IPAddress.Loopback, 0)
         objSmtp.Start()
         Dim strDB As String = Path.Combine(strHome, "Data", "Config_DB.db")
-        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("DELETE FROM SMTP_Config; INSERT INTO SMTP_Config (SMTPEmail, SMTPAddress, SMTPPort, SMTPAuthentication, SMTPSSL) VALUES ('reports@plant.local', '127.0.0.1', " & CType(objSmtp.LocalEndpoint, IPEndPoint).Port & ", 0, 0);
-            INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, EmailAddress, EmailSubject, LastScheduleExecDate, CreateDate)
-            VALUES (901, 'Daily Plant Log', 'DL', '901', 'D', '" & dtRun.ToString("yyyy-MM-dd") & " 06:00:00', 1, '" & Path.Combine(strHome, "Reports") & "', '1', 'ops@plant.local', 'Daily plant log', '" & dtRun.ToString("yyyy-MM-dd") & " 06:00:00', '" & Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", strDB, False)
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("DELETE FROM SMTP_Config; INSERT INTO SMTP_Config (SMTPEmail, SMTPAddress, SMTPPort, SMTPAuthentication, SMTPSSL) VALUES ('reports@plant.local', '127.0.0.1', " & CType(objSmtp.LocalEndpoint, IPEndPoint).Port & ", 0, 0)", strDB, False)
 
         Dim lstMails As New List(Of String)
         Dim objSink As New Threading.Thread(Sub() ReceiveMails(objSmtp, lstMails)) With {.IsBackground = True}
         objSink.Start()
-        Dim objStart As New ProcessStartInfo("mono", "Schedular.exe 901") With {.WorkingDirectory = strHome, .UseShellExecute = False}
+        Dim objStart As New ProcessStartInfo("mono", "Schedular.exe " & strId) With {.WorkingDirectory = strHome, .UseShellExecute = False}
         objStart.EnvironmentVariables("MONO_PATH") = TestHome.RepoBin
         objStart.EnvironmentVariables("MONO_IOMAP") = "all"
         Using objRun As Process = Process.Start(objStart)
@@ -234,12 +265,19 @@ Public Class LordaLiaTests
         End Using
         objSmtp.Stop()
 
-        Dim strFiles() As String = Directory.GetFiles(Path.Combine(strHome, "Reports"), "*.pdf", SearchOption.AllDirectories).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray
-        Assert.Equal({"Plant_Log_" & dtRun.ToString("ddMMyyyy") & "_0600_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600.pdf", "Plant_Log_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600_" & Now.ToString("ddMMyyyy") & "_0600.pdf"}, strFiles)
+        Dim strPaths() As String = Directory.GetFiles(Path.Combine(strHome, "Reports"), "*.pdf", SearchOption.AllDirectories).OrderBy(Function(f) Path.GetFileName(f)).ToArray
+        Dim strFiles() As String = strPaths.Select(Function(f) Path.GetFileName(f)).ToArray
+        Assert.Equal({"Plant_Log_Line_1_" & dtRun.ToString("ddMMyyyy") & "_0600_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600.pdf", "Plant_Log_Line_1_" & dtRun.AddDays(1).ToString("ddMMyyyy") & "_0600_" & Now.ToString("ddMMyyyy") & "_0600.pdf"}, strFiles)
+        For Each strPdf As String In strPaths
+            Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(strPdf).GetPageContent(1))
+            For Each strText As String In {"(Temperature)", "(Pressure)", "(21.50)", "(1.50)"}
+                Assert.Contains(strText, strPage)
+            Next
+        Next
         Assert.Equal(2, lstMails.Count)
         Assert.Contains("Subject: Daily plant log", lstMails(0))
         Assert.Contains(strFiles(0), lstMails(0))
-        Assert.Equal(Now.Date.AddHours(6), CDate(ZalnoLix.modSQLite.GetSQLiteDataTable("SELECT LastScheduleExecDate FROM Reports_Schedule WHERE ScheduleId=901", strDB, False).Rows(0)(0)))
+        Assert.Equal(Now.Date.AddHours(6), CDate(ZalnoLix.modSQLite.GetSQLiteDataTable("SELECT LastScheduleExecDate FROM Reports_Schedule WHERE ScheduleId=" & strId, strDB, False).Rows(0)(0)))
     End Sub
 
     ''' <summary>The least of an SMTP server: each message's text is kept.</summary>

@@ -232,16 +232,27 @@ Public Class SourcesTests
         frmPlugins.Close()
     End Sub
 
+    ''' <summary>
+    ''' The SQL Server sources (SQL Configuration's SQL, CSV Configuration's SQL_CSV) are listed and each is
+    ''' checked at its server; an SQL LITE source of Other Configuration is not listed.
+    ''' </summary>
     <Fact>
     Public Sub SQLMonitoring_ChecksEachSQLSource()
         Start()
-        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Source_Config (SourceType,SourceAlias,SourceServer,SourceDataBase) Values ('SQL','Plant SQL','127.0.0.1,1;Connect Timeout=1','Plant')", "Config_DB.db", False)
-        Dim frmMonitoring As AldeBex.SQL_Monitoring = AldeBexUi.OpenMenu("SQL_Monitoring")
-        Dim grdRow As DataGridViewRow = frmMonitoring.grdSources.Rows(0)
-        Assert.Equal("Plant SQL", grdRow.Cells("Alias").Value)
-        frmMonitoring.cmdCheck.PerformClick()
-        Assert.NotEqual("CONNECTED", grdRow.Cells("Status").Value & "")
-        Assert.NotEqual("", grdRow.Cells("Checked On").Value & "")
-        frmMonitoring.Close()
+        Using objServer As New SqlServerPort
+            ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Source_Config (SourceType,SourceAlias,SourceAuthentication,SourceServer,SourcePort,SourceDataBase,SourceUserName,SourcePassword) Values " &
+                "('SQL','Plant SQL','S','127.0.0.1','" & objServer.Port & "','Plant','sa','x'), ('SQL_CSV','Plant CSV','S','127.0.0.1','" & objServer.Port & "','iRAS_CSV_2','sa','x'), " &
+                "('SQL LITE','Plant SQLite','','" & ZalnoLix.modDeclaration.strDBPath & "Config_DB.db','','','','')", "Config_DB.db", False)
+            Dim frmMonitoring As AldeBex.SQL_Monitoring = AldeBexUi.OpenMenu("SQL_Monitoring")
+            Dim grdRows = frmMonitoring.grdSources.Rows.Cast(Of DataGridViewRow).ToList
+            Assert.Equal({"Plant CSV|SQL_CSV", "Plant SQL|SQL"}, grdRows.Select(Function(r) r.Cells("Alias").Value & "|" & r.Cells("Type").Value).ToArray)
+            frmMonitoring.cmdCheck.PerformClick()
+            Assert.True(AldeBexUi.WaitFor(Function() objServer.PreLogins >= 2, 10), "pre-logins: " & objServer.PreLogins)
+            For Each grdRow As DataGridViewRow In grdRows
+                Assert.NotEqual("CONNECTED", grdRow.Cells("Status").Value & "")
+                Assert.NotEqual("", grdRow.Cells("Checked On").Value & "")
+            Next
+            frmMonitoring.Close()
+        End Using
     End Sub
 End Class

@@ -199,9 +199,12 @@ CREATE TABLE SMTP_Config (SMTPEmail TEXT, SMTPAddress TEXT, SMTPUserName TEXT, S
 -- (module bits 111111011: Batch, Data Log, MKT, Alarm, Audit, Shift on, E-Signature off, Backup
 -- and Scheduler on; 100 tags), TagCount = Encrypt('100'), ESignature = Encrypt('N'),
 -- UnitSubUnitCount and ClientInstallation = Encrypt('NA'). ActivationKey is empty, so the copy
--- stays unlicensed ("NL").
+-- stays unlicensed ("NL"). FilePath, the reports folder Report_Viewer's SAVE files into and
+-- AutoReportViewer shows, is Reports in the working folder (bin\Reports started from bin, made by the
+-- build); written ".\Reports" because Mono's MONO_IOMAP=all maps the "\" the code joins only after a
+-- rooted or "." start (a bare "Reports\Data_Log" becomes one folder of that name).
 INSERT INTO ApplicationSetup VALUES (
-  'Company', 'Reporting', '', 'N',
+  'Company', 'Reporting', '.\Reports', 'N',
   'uMWtrQ1wBNHr1/QApFBY5g==', 'v5fQxOUmQKk=', 'CD5HGIdWTmU=', 'lS67N0UemX4=', 'CD5HGIdWTmU=',
   '',
   1, '', '', '', '', '',
