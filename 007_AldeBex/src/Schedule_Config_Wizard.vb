@@ -29,9 +29,7 @@ Public Class Schedule_Config_Wizard
         Label5.Visible = blnFilter
         chkDataLog.Visible = blnFilter
         chkGraph.Visible = blnFilter
-        ' The "N" / "Y" an earlier wizard stored held neither "D" nor "G", so the engine dropped every
-        ' data and graph table: shown and saved again as "" (no filter).
-        MyDetailTable = GetSQLiteDataTable("Select D.UnitId,D.Sub_UnitId,D.ProductId,IfNull(SU.UnitName,U.UnitName) As Unit,P.ProductName As Product,D.LogIntervalType,D.LogInterval,Case When D.GraphFilterOption In ('N','Y') Then '' Else D.GraphFilterOption End As GraphFilterOption,D.TagConfigIds From Reports_Schedule_Details D Left Outer Join Units U On U.UnitId=D.UnitId Left Outer Join Units SU On SU.UnitId=D.Sub_UnitId Left Outer Join Products P On P.ProductId=D.ProductId Where D.ScheduleId=@p0", strConfigDBName, True, Nothing, Params(Val(strScheduleId)))
+        MyDetailTable = GetSQLiteDataTable("Select D.UnitId,D.Sub_UnitId,D.ProductId,IfNull(SU.UnitName,U.UnitName) As Unit,P.ProductName As Product,D.LogIntervalType,D.LogInterval,D.GraphFilterOption,D.TagConfigIds From Reports_Schedule_Details D Left Outer Join Units U On U.UnitId=D.UnitId Left Outer Join Units SU On SU.UnitId=D.Sub_UnitId Left Outer Join Products P On P.ProductId=D.ProductId Where D.ScheduleId=@p0", strConfigDBName, True, Nothing, Params(Val(strScheduleId)))
         grdDetails.DataSource = MyDetailTable
     End Sub
 

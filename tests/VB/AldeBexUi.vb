@@ -11,6 +11,9 @@ Imports System.Windows.Forms
 Public Module AldeBexUi
     Public Messages As New List(Of String)
     Public OnSearch As Action(Of AldeBex.Search_Form)
+    ''' <summary>Run once on the first visible open form of type OnFormType (a dialog the code shows).</summary>
+    Public OnForm As Action(Of Form)
+    Public OnFormType As Type
     Private WithEvents tmrAnswer As Timer
 
     Public Sub Prepare()
@@ -30,6 +33,7 @@ Public Module AldeBexUi
         AldeBex.modDeclaration.strDBPath = ZalnoLix.modDeclaration.strDBPath
         Messages.Clear()
         OnSearch = Nothing
+        OnForm = Nothing
         DesignerUi.quAnswers.Clear()
         If tmrAnswer IsNot Nothing Then tmrAnswer.Dispose()
         tmrAnswer = New Timer With {.Interval = 50, .Enabled = True}
@@ -114,6 +118,15 @@ Public Module AldeBexUi
                 Dim objAction = OnSearch
                 OnSearch = Nothing
                 objAction(frmSearch)
+            ElseIf OnForm IsNot Nothing AndAlso frmOpen.GetType Is OnFormType AndAlso frmOpen.Visible Then
+                Dim objAction = OnForm
+                Dim frmDialog As Form = frmOpen
+                OnForm = Nothing
+                ' Posted, so that the message boxes it raises are answered by the next ticks.
+                frmDialog.BeginInvoke(Sub()
+                                          objAction(frmDialog)
+                                          If frmDialog.Visible Then frmDialog.DialogResult = DialogResult.Cancel
+                                      End Sub)
             ElseIf frmOpen.GetType.Name.Contains("MessageBox") Then
                 Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 Messages.Add(frmOpen.GetType.GetField("msgbox_text", objFlags).GetValue(frmOpen) & "")
