@@ -238,7 +238,7 @@ Public Class Tag_Config
     End Sub
     Private Sub PopulateAccessTags(ByVal strReportType As String)
         Dim strSourceId As String = MySourceDataTable.Rows(0)("SourceId")
-        strSqlConnectionString = GetAccessConnectionString(strSourceId)
+        If MySourceDataTable.Rows(0)("SourceType").ToString = "MS ACCESS" Then strSqlConnectionString = GetAccessConnectionString(strSourceId)
         If (MySourceDataTable.Rows(0)("CustomQuery") & "") <> "" Then
             strQuery = MySourceDataTable.Rows(0)("CustomQuery")
             If strQuery.Contains(";") Then

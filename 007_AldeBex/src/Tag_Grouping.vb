@@ -222,12 +222,12 @@ FROM Tag_Grouping TG INNER JOIN Source_Config SC ON SC.SourceId=TG.SourceId LEFT
                 If myDataTable.Rows(0)("UnitGroupId") & "" <> "" AndAlso myDataTable.Rows(0)("UnitGroupId") > 0 Then
                     ' The parent is set first because its SelectedIndexChanged fills cmbSubUnit,
                     ' which must hold the sub-unit value before it can be selected.
-                    cmbUnit.SelectedValue = myDataTable.Rows(0)("UnitGroupId") & ""
-                    cmbSubUnit.SelectedValue = myDataTable.Rows(0)("UnitId") & ""
+                    cmbUnit.SelectedValue = CLng(myDataTable.Rows(0)("UnitGroupId"))
+                    cmbSubUnit.SelectedValue = CLng(myDataTable.Rows(0)("UnitId"))
                 Else
-                    cmbUnit.SelectedValue = myDataTable.Rows(0)("UnitId") & ""
+                    cmbUnit.SelectedValue = CLng(myDataTable.Rows(0)("UnitId"))
                     ' 0 matches the placeholder row added in PopulateSubUnit.
-                    cmbSubUnit.SelectedValue = 0
+                    cmbSubUnit.SelectedValue = 0L
                 End If
 
                 frmTagSelection.DisplayTags(myDataTable.Rows(0)("TagConfigIds") & "")

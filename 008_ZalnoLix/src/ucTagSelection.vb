@@ -50,6 +50,7 @@ Public Class ucTagSelection
         MyTagDataTable.Rows.Clear()
         Dim MyDataTable As DataTable = GetSQLiteDataTable(strTagQuery & "',' || @TagConfigIds || ',' LIKE '%,' || TagConfigId || ',%'", strConfigDBName, True, Nothing, {New SQLiteParameter("@TagConfigIds", strIds)})
         If MyDataTable IsNot Nothing Then MyTagDataTable.Merge(MyDataTable, False, MissingSchemaAction.Ignore)
+        lstTags.DisplayMember = "TagName"
         lstTags.DataSource = MyTagDataTable
     End Sub
 
@@ -57,6 +58,7 @@ Public Class ucTagSelection
         Dim drTag As DataRowView = TryCast(cmbTag.SelectedItem, DataRowView)
         If drTag Is Nothing OrElse MyTagDataTable.Select("TagConfigId=" & drTag("TagConfigId")).Length > 0 Then Exit Sub
         MyTagDataTable.Rows.Add(drTag("TagConfigId"), drTag("SourceId"), drTag("TagName"))
+        lstTags.DisplayMember = "TagName"
         lstTags.DataSource = MyTagDataTable
     End Sub
 

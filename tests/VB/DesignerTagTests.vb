@@ -31,6 +31,42 @@ Public Class DesignerTagTests
         frmTags.Close()
     End Sub
 
+    ''' <summary>
+    ''' An SQL LITE source lists its table's columns as tags without touching OLE DB: under Mono an
+    ''' OleDbConnection's finalizer throws and ends the program. The test host swallows finalizer exceptions
+    ''' (its legacyUnhandledExceptionPolicy), so the shared connection string, which an OLE DB lookup
+    ''' overwrites, must be left as it was.
+    ''' </summary>
+    <Fact>
+    Public Sub TagConfig_AddsTheColumnsOfAnSQLiteSourceAndLeavesNoOleDbToFinalize()
+        AldeBexUi.Prepare()
+        Dim strSource As String = ZalnoLix.modDeclaration.strDBPath & "Readings.db"
+        File.Copy(ZalnoLix.modDeclaration.strDBPath & "Config_DB.db", strSource)
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE Readings (DateTime TEXT, Flow REAL, Temp REAL); " &
+            "INSERT INTO Readings VALUES ('2024-01-05 10:00:00', 12.5, 20.25)", strSource, False)
+        AldeBexUi.Query("Insert Into Source_Config (SourceType, SourceAlias, SourceServer, DataTable) Values ('SQL LITE', 'Readings', '" & strSource & "', 'Readings')")
+        AldeBexUi.Login()
+        Dim frmTags As AldeBex.Tag_Config = AldeBexUi.OpenMenu("Tag_Config")
+        AldeBexUi.Pump()
+        frmTags.cmbSourceType.SelectedIndex = frmTags.cmbSourceType.FindStringExact("Readings")
+        frmTags.cmbReportType.SelectedValue = "DL"
+        ZalnoLix.modDeclaration.strSQlConnectionString = "untouched"
+        frmTags.cmdPopulateTags.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal({"DateTime", "Flow", "Temp"}, frmTags.trvSource.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        For Each tnTag As TreeNode In frmTags.trvSource.Nodes(0).Nodes
+            tnTag.Checked = True
+        Next
+        frmTags.cmdAddTags.PerformClick()
+        AldeBexUi.Pump()
+        DesignerUi.AssertMessage("TAGS ADDED SUCESSFULLY")
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Assert.Equal("untouched", ZalnoLix.modDeclaration.strSQlConnectionString)
+        Assert.Equal({"DateTime", "Flow", "Temp"}, AldeBexUi.Query("Select TagPath From Tag_Configuration Where SourceType='SQL LITE' And TagGroup='DL' Order By TagPath").AsEnumerable.Select(Function(r) r(0).ToString))
+        frmTags.Close()
+    End Sub
+
     <Fact>
     Public Sub TagConfigManage_AddsFindsEditsAndDeletesATag()
         AldeBexUi.Prepare()
@@ -63,6 +99,7 @@ Public Class DesignerTagTests
     Public Sub TagGrouping_SavesTheTagsPickedForAUnitAndShowsThemAgain()
         AldeBexUi.Prepare()
         AldeBexUi.Query("Insert Into Units (UnitName, GroupLevel, UnitGroupId) Values ('Reactor', 0, 0)")
+        AldeBexUi.Query("Insert Into Units (UnitName, GroupLevel, UnitGroupId) Select 'Agitator', 1, UnitId From Units Where UnitName='Reactor' Union All Select 'Jacket', 1, UnitId From Units Where UnitName='Reactor'")
         AldeBexUi.Query("Insert Into Tag_Configuration (SourceId, SourceType, TagGroup, TagName, TagPath) Values (1, 'OPC HDA', 'DL', 'Temperature', 'TT101'), (1, 'OPC HDA', 'DL', 'Pressure', 'PT102')")
         AldeBexUi.Login()
         Dim frmGroup As AldeBex.Tag_Grouping = AldeBexUi.OpenMenu("Tag_Grouping")
@@ -72,19 +109,35 @@ Public Class DesignerTagTests
         frmGroup.cmbUnit.SelectedIndex = 1
         Dim cmbTag As ComboBox = frmGroup.frmTagSelection.Controls.Find("cmbTag", True)(0)
         Dim cmdAddTag As Button = frmGroup.frmTagSelection.Controls.Find("cmdAddTag", True)(0)
+        Dim lstTags As ListBox = frmGroup.frmTagSelection.Controls.Find("lstTags", True)(0)
+        Dim strShown() As String = {"Temperature (TT101)", "Pressure (PT102)"}
         For Each strTag As String In {"Temperature", "Pressure"}
             cmbTag.SelectedIndex = cmbTag.FindString(strTag)
             cmdAddTag.PerformClick()
         Next
+        Assert.Equal(strShown, lstTags.Items.Cast(Of Object).Select(Function(o) lstTags.GetItemText(o)))
         ucBar.cmdSave.PerformClick()
         AldeBexUi.Pump()
         DesignerUi.AssertMessage("NEW RECORD ADDED SUCESSFULLY")
         Assert.Equal("1,2", AldeBexUi.Query("Select TagConfigIds From Tag_Grouping").Rows(0)(0))
-        ucBar.cmdAdd.PerformClick()
-        DesignerUi.PickOnSearch("Reactor")
-        ucBar.cmdFind.PerformClick()
-        AldeBexUi.Pump()
-        Assert.Equal("1,2", frmGroup.frmTagSelection.strTagConfigIds)
+        ' Found through Search_Form, the grouping shows its unit and its tag names and saves again: on the unit, moved
+        ' to its sub-unit Jacket, then found on that sub-unit.
+        For Each strUnit As String In {"Reactor", "Jacket"}
+            ucBar.cmdAdd.PerformClick()
+            DesignerUi.PickOnSearch(strUnit)
+            ucBar.cmdFind.PerformClick()
+            AldeBexUi.Pump()
+            Assert.Equal("1,2", frmGroup.frmTagSelection.strTagConfigIds)
+            Assert.Equal("Reactor", frmGroup.cmbUnit.Text)
+            Assert.Equal(If(strUnit = "Jacket", strUnit, "Select Sub Unit"), frmGroup.cmbSubUnit.Text)
+            Assert.Equal(strShown, lstTags.Items.Cast(Of Object).Select(Function(o) lstTags.GetItemText(o)))
+            If strUnit = "Reactor" Then frmGroup.cmbSubUnit.SelectedIndex = frmGroup.cmbSubUnit.FindStringExact("Jacket")
+            AldeBexUi.Messages.Clear()
+            ucBar.cmdSave.PerformClick()
+            AldeBexUi.Pump()
+            DesignerUi.AssertMessage("RECORD UPDATED SUCESSFULLY")
+            Assert.Equal("Jacket", AldeBexUi.Query("Select UnitName From Tag_Grouping TG Join Units U On U.UnitId=TG.UnitId").Rows(0)(0))
+        Next
         ucBar.cmdDelete.PerformClick()
         AldeBexUi.Pump()
         Assert.Equal(0, AldeBexUi.Query("Select * From Tag_Grouping").Rows.Count)
