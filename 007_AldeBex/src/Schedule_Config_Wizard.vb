@@ -95,8 +95,10 @@ Public Class Schedule_Config_Wizard
     End Sub
 
     Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles cmdDelete.Click
-        For Each grdRow As DataGridViewRow In grdDetails.SelectedRows
-            grdDetails.Rows.Remove(grdRow)
+        ' The bound DataRows are deleted, so that Save leaves them out (under Mono, Rows.Remove only took
+        ' the row off the screen).
+        For Each grdRow As DataGridViewRow In grdDetails.SelectedRows.Cast(Of DataGridViewRow).ToList()
+            CType(grdRow.DataBoundItem, DataRowView).Row.Delete()
         Next
     End Sub
 

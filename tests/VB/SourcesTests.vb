@@ -145,14 +145,20 @@ Public Class SourcesTests
                        Dim frmWizard = TryCast(frmOpen, AldeBex.Schedule_Config_Wizard)
                        If frmWizard Is Nothing Then Return False
                        frmWizard.cmbUnit.SelectedIndex = 1
+                       frmWizard.txtLogInterval.Text = "60"
                        frmWizard.cmdAdd.PerformClick()
+                       frmWizard.txtLogInterval.Text = "30"
+                       frmWizard.cmdAdd.PerformClick()
+                       frmWizard.grdDetails.ClearSelection()
+                       frmWizard.grdDetails.Rows(1).Selected = True
+                       frmWizard.cmdDelete.PerformClick()
                        frmWizard.cmdSave.PerformClick()
                        Return True
                    End Function
         Save(frmSchedule)
         Dim strId As String = AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleName='Sources Daily' And ReportType='DL' And ReportIds='1' And ScheduleType='D'").Rows(0)(0).ToString
         Dim dtDetails As DataTable = AldeBexUi.Query("Select UnitId,LogIntervalType,LogInterval From Reports_Schedule_Details Where ScheduleId=" & strId)
-        Assert.Equal({"1", "M", "1"}, dtDetails.Rows(0).ItemArray.Select(Function(o) o.ToString))
+        Assert.Equal({"1|M|60"}, dtDetails.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
         Dim objTask As Object = New AldeBex.clsScheduleTask().GetTask("Sources Daily")
         Assert.EndsWith("Schedular.exe", objTask.Definition.Actions(0).Path)
         Assert.Equal(strId, objTask.Definition.Actions(0).Arguments)
