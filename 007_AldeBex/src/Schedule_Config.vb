@@ -428,6 +428,7 @@ Public Class Schedule_Config
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
         txtScheduleName.Focus()
+        ClearControls(Me)
         ClearLocalControls()
         cmdSetting.Visible = False
     End Sub
@@ -838,5 +839,6 @@ Public Class Schedule_Config
         Dim ScheduleConfig As New Schedule_Config_Wizard
         ScheduleConfig.BindData(MyReportDataTable, strReportIds, txtRecordId.Text, cmbReportType.SelectedValue)
         ScheduleConfig.ShowDialog()
+        ScheduleConfig.Dispose()
     End Sub
 End Class

@@ -173,6 +173,33 @@ Public Class SourcesTests
     End Sub
 
     <Fact>
+    Public Sub ScheduleConfig_AddAfterAFoundSchedule_SavesANewScheduleAndLeavesTheFoundOne()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0)", "Config_DB.db", False)
+        AldeBex.modDeclaration.strSchedularFilePath = Application.StartupPath & "\DataProcessing.exe"
+        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
+        For Each strName As String In {"Sources Found", "Sources Added"}
+            frmSchedule.txtScheduleName.Text = strName
+            frmSchedule.cmbReportType.SelectedValue = "DL"
+            frmSchedule.chkReports.SetItemChecked(0, True)
+            frmSchedule.txtFolderPath.Text = Path.GetTempPath()
+            OnDialog = Function(frmOpen)
+                           If Not TypeOf frmOpen Is AldeBex.Schedule_Config_Wizard Then Return False
+                           frmOpen.Close()
+                           Return True
+                       End Function
+            Save(frmSchedule)
+            If strName = "Sources Found" Then
+                frmSchedule.DisplayOperation(AldeBexUi.Query("Select Max(ScheduleId) From Reports_Schedule").Rows(0)(0), Nothing, 0)
+                AldeBexUi.ToolBar(frmSchedule).cmdAdd.PerformClick()
+            End If
+            Call New AldeBex.clsScheduleTask().DeleteTask(strName)
+        Next
+        Assert.Equal({"Sources Found", "Sources Added"}, AldeBexUi.Query("Select ScheduleName From Reports_Schedule Order By ScheduleId").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        frmSchedule.Close()
+    End Sub
+
+    <Fact>
     Public Sub CSVConfig_SavesTheSourceItsFolderAndItsPollingTask()
         Start()
         Dim strSample As String = Path.Combine(Path.GetTempPath(), "Sources_" & Guid.NewGuid.ToString("N") & ".csv")
