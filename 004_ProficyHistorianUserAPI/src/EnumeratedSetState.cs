@@ -107,14 +107,19 @@ namespace Proficy.Historian.UserAPI
         public IntPtr Description;  // State description (80 characters)
 
         /// <summary>Initializes a new instance of the ihuEnumeratedSetState struct.</summary>
-        public ihuEnumeratedSetState(EnumeratedSetState InState)
+        public ihuEnumeratedSetState(EnumeratedSetState InState) : this(InState, ihuDataType.DoubleFloat)
+        {
+        }
+
+        /// <summary>Initializes a new instance of the ihuEnumeratedSetState struct with the given raw value data type.</summary>
+        public ihuEnumeratedSetState(EnumeratedSetState InState, ihuDataType dataType)
         {
             this = new ihuEnumeratedSetState();
             this.NumStatesNames = InState.NumStatesNames;
             if (InState.StateLowRawValue != null)
-                this.StateLowRawValue.Assign(InState.StateLowRawValue, ihuDataType.DoubleFloat);
+                this.StateLowRawValue.Assign(InState.StateLowRawValue, dataType);
             if (InState.StateHighRawValue != null)
-                this.StateHighRawValue.Assign(InState.StateHighRawValue, ihuDataType.DoubleFloat);
+                this.StateHighRawValue.Assign(InState.StateHighRawValue, dataType);
             this.AssignEnumeratedSetStateNames(InState.StatesNames);
             this.Description = Marshal.StringToCoTaskMemAnsi(InState.Description);
         }
@@ -261,7 +266,7 @@ namespace Proficy.Historian.UserAPI
                 IntPtr ptr = this.EnumeratedState;
                 foreach (EnumeratedSetState State in InStates)
                 {
-                    ihuEnumeratedSetState unamangedState = new ihuEnumeratedSetState(State);
+                    ihuEnumeratedSetState unamangedState = new ihuEnumeratedSetState(State, this.StateRawValueDataType);
                     Marshal.StructureToPtr(unamangedState, ptr, true);
                     ptr = IntPtr.Add(ptr, Marshal.SizeOf(unamangedState));
                 }
