@@ -14,7 +14,7 @@ namespace Proficy.Historian.UserAPI
 		{
 			this = new IHU_CONNECTION_PARAMETERS();
 
-			this.Size = Marshal.SizeOf(Marshal.SizeOf(this));
+			this.Size = Marshal.SizeOf(typeof(IHU_CONNECTION_PARAMETERS));
 			this.TCPConnectionWindow = tcpConnectionWindow;
 		}
 	}
