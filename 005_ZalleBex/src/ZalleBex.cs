@@ -19,6 +19,7 @@ namespace ZalleBex
                 args[1] = dtOutput;
                 if (theMethod != null)
                     theMethod.Invoke(this, args);
+                dtOutput = (DataTable)args[1];
             }
             catch (Exception ex)
             {

@@ -12,6 +12,9 @@ public class ZalleBexTests
         var output = dt;
         new ZalleBex.ZalleBex("Controller_Description", dt, ref output);
         Assert.Equal("pH Controller", dt.Rows[0]["Controller_Desc"]);
+        DataTable fresh = null;
+        new ZalleBex.ZalleBex("Controller_Description", dt, ref fresh);
+        Assert.Equal("pH Controller", fresh.Rows[0]["Controller_Desc"]);
     }
     [Fact]
     public void EndConditionTable_WritesTheConditionOfEachStep()
