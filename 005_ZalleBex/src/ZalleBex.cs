@@ -24,9 +24,8 @@ namespace ZalleBex
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception eX = ex;
                 modGeneralFunctions.WriteErrorLogFileXml("Report Processing", string.Empty, "Customize Business Logic",
-                    string.Empty, string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), eX.Message);
+                    string.Empty, string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), ex.Message);
                 ProjectData.ClearProjectError();
             }
         }
@@ -36,48 +35,47 @@ namespace ZalleBex
             dtOutput = null;
             try
             {
-                string str3;
+                string strEndCondition;
                 int i = 1;
                 do
                 {
-                    str3 = string.Empty;
-                    if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0][Conversions.ToString("ITag20" + Conversions.ToString(i))], "1", false)))
-                        str3 = dtSource.Rows[0]["ITag206"].ToString() + ":" + dtSource.Rows[0]["ITag207"].ToString() + ":" + dtSource.Rows[0]["ITag208"].ToString() + " HH:MM:SS";
-                    else if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0][Conversions.ToString("ITag20" + Conversions.ToString(i))], "2", false)))
+                    strEndCondition = string.Empty;
+                    if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "1", false))
+                        strEndCondition = dtSource.Rows[0]["ITag206"].ToString() + ":" + dtSource.Rows[0]["ITag207"].ToString() + ":" + dtSource.Rows[0]["ITag208"].ToString() + " HH:MM:SS";
+                    else if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "2", false))
                     {
-                        str3 = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag257"].ToString(), "0", false) == 0, "<= ", ">= "));
-                        str3 = str3 + dtSource.Rows[0]["FTag57"].ToString() + " Kg";
+                        strEndCondition = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag257"].ToString(), "0", false) == 0, "<= ", ">= "));
+                        strEndCondition = strEndCondition + dtSource.Rows[0]["FTag57"].ToString() + " Kg";
                     }
-                    else if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "3", false)))
+                    else if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "3", false))
                     {
-                        str3 = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag258"].ToString(), "0", false) == 0, "<= ", ">= "));
-                        str3 = str3 + dtSource.Rows[0]["FTag58"].ToString() + " pH";
+                        strEndCondition = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag258"].ToString(), "0", false) == 0, "<= ", ">= "));
+                        strEndCondition = strEndCondition + dtSource.Rows[0]["FTag58"].ToString() + " pH";
                     }
-                    else if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "4", false)))
+                    else if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "4", false))
                     {
-                        str3 = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag259"].ToString(), "0", false) == 0, "<= ", ">= "));
-                        str3 = str3 + dtSource.Rows[0]["FTag59"].ToString() + " mS/cm";
+                        strEndCondition = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag259"].ToString(), "0", false) == 0, "<= ", ">= "));
+                        strEndCondition = strEndCondition + dtSource.Rows[0]["FTag59"].ToString() + " mS/cm";
                     }
-                    else if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "5", false)))
+                    else if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "5", false))
                     {
-                        str3 = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag260"].ToString(), "0", false) == 0, "<= ", ">= "));
-                        str3 = str3 + dtSource.Rows[0]["FTag60"].ToString() + " °C";
+                        strEndCondition = Conversions.ToString(Interaction.IIf(Operators.CompareString(dtSource.Rows[0]["BTag260"].ToString(), "0", false) == 0, "<= ", ">= "));
+                        strEndCondition = strEndCondition + dtSource.Rows[0]["FTag60"].ToString() + " °C";
                     }
-                    else if (System.Convert.ToBoolean(Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "20", false)))
-                        str3 += dtSource.Rows[0]["STag1"].ToString();
-                    dtSource.Rows[0]["TValue" + Conversions.ToString(i)] = str3;
+                    else if (Operators.ConditionalCompareObjectEqual(dtSource.Rows[0]["ITag20" + Conversions.ToString(i)], "20", false))
+                        strEndCondition += dtSource.Rows[0]["STag1"].ToString();
+                    dtSource.Rows[0]["TValue" + Conversions.ToString(i)] = strEndCondition;
                     i++;
                 }
                 while (i <= 3);
                 dtSource.AcceptChanges();
                 dtOutput = dtSource.Copy();
             }
-            catch (Exception exception1)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exception1);
-                Exception exception = exception1;
+                ProjectData.SetProjectError(ex);
                 modGeneralFunctions.WriteErrorLogFileXml("Report Processing", string.Empty, "Customize Business Logic(End_Condition_Table)",
-                    string.Empty, string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), exception.Message);
+                    string.Empty, string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), ex.Message);
                 dtOutput = dtSource.Copy();
                 ProjectData.ClearProjectError();
             }
@@ -89,27 +87,26 @@ namespace ZalleBex
             dtOutput = null;
             try
             {
-                string text2 = string.Empty;
+                string strControllerDesc = string.Empty;
                 if (Operators.CompareString(dtSource.Rows[0]["BTag237"].ToString(), "0", false) == 0
                     && Operators.CompareString(dtSource.Rows[0]["BTag202"].ToString(), "0", false) == 0)
-                    text2 = "Disable";
+                    strControllerDesc = "Disable";
                 else if (Operators.CompareString(dtSource.Rows[0]["BTag237"].ToString(), "1", false) == 0
                     && Operators.CompareString(dtSource.Rows[0]["BTag202"].ToString(), "0", false) == 0)
-                    text2 = "pH Controller";
+                    strControllerDesc = "pH Controller";
                 else if (Operators.CompareString(dtSource.Rows[0]["BTag237"].ToString(), "0", false) == 0
                     && Operators.CompareString(dtSource.Rows[0]["BTag202"].ToString(), "1", false) == 0)
-                    text2 = "pH controller fixed speed";
-                dtSource.Rows[0]["Controller_Desc"] = (object)text2;
+                    strControllerDesc = "pH controller fixed speed";
+                dtSource.Rows[0]["Controller_Desc"] = strControllerDesc;
                 dtSource.AcceptChanges();
                 dtOutput = dtSource.Copy();
             }
-            catch (Exception exception1)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exception1);
-                Exception exception = exception1;
+                ProjectData.SetProjectError(ex);
                 modGeneralFunctions.WriteErrorLogFileXml(
                 "Report Processing", string.Empty, "Customize Business Logic(Controller_Description)", string.Empty,
-                    string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), exception.Message
+                    string.Empty, modGeneralFunctions.TranslateDateTime(DateAndTime.Now), ex.Message
                 );
                 dtOutput = dtSource.Copy();
                 ProjectData.ClearProjectError();
