@@ -27,8 +27,7 @@ namespace BradaRo
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex1 = ex;
-                modGeneralFunctions.UpdateScheduleLog("Backup Custom Class: " + ex1.Message, "Schedule");
+                modGeneralFunctions.UpdateScheduleLog("Backup Custom Class: " + ex.Message, "Schedule");
                 ProjectData.ClearProjectError();
             }
         }
@@ -49,8 +48,7 @@ namespace BradaRo
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception ex1 = ex;
-                modGeneralFunctions.UpdateScheduleLog("Backup Custom Method: " + ex1.Message, "Schedule");
+                modGeneralFunctions.UpdateScheduleLog("Backup Custom Method: " + ex.Message, "Schedule");
                 ProjectData.ClearProjectError();
             }
         }
