@@ -26,8 +26,8 @@ namespace Proficy.Historian.UserAPI
         {
             StatesNames = new List<EnumeratedSetStateName>();
             NumStatesNames = 0;
-            StateLowRawValue = (object)0;
-            StateHighRawValue = (object)0;
+            StateLowRawValue = 0;
+            StateHighRawValue = 0;
         }
     }
     /// <summary>Managed class representing EnumeratedSet</summary>
