@@ -149,7 +149,8 @@ Public NotInheritable Class Report_Schedule
                 Reports_Tag_DataTable = GetSQLiteDataTable(strSQL, strConfigDBName)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, "GETTING TAG DETAILS")
+            UpdateScheduleLog("GETTING TAG DETAILS: -" & ex.Message, "Schedule")
+            Throw
         End Try
     End Sub
 
@@ -199,7 +200,7 @@ Public NotInheritable Class Report_Schedule
                             ' value from the previous row cannot carry over.
                             For intLoop = 0 To Reports_Schedule_Details_DT.Rows.Count - 1
                                 ReportFormDataTable.Rows(0)("UnitId") = String.Empty : ReportFormDataTable.Rows(0)("Unit_Name") = String.Empty : ReportFormDataTable.Rows(0)("Unit_Code") = String.Empty : ReportFormDataTable.Rows(0)("Unit_Desc") = String.Empty
-                                If (Reports_Schedule_Details_DT.Rows(0)("UnitId") & "") <> String.Empty Then
+                                If (Reports_Schedule_Details_DT.Rows(intLoop)("UnitId") & "") <> String.Empty Then
                                     ReportFormDataTable.Rows(0)("UnitId") = Reports_Schedule_Details_DT.Rows(intLoop)("UnitId") & ""
 
                                     Temp_DT = GetSQLiteDataTable("SELECT * FROM Units WHERE UnitId=" & Reports_Schedule_Details_DT.Rows(intLoop)("UnitId"), strConfigDBName)
@@ -212,7 +213,7 @@ Public NotInheritable Class Report_Schedule
                                 End If
 
                                 ReportFormDataTable.Rows(0)("Sub_UnitId") = String.Empty : ReportFormDataTable.Rows(0)("Sub_Unit_Name") = String.Empty : ReportFormDataTable.Rows(0)("Sub_Unit_Code") = String.Empty : ReportFormDataTable.Rows(0)("Sub_Unit_Desc") = String.Empty
-                                If (Reports_Schedule_Details_DT.Rows(0)("Sub_UnitId") & "") <> String.Empty Then
+                                If (Reports_Schedule_Details_DT.Rows(intLoop)("Sub_UnitId") & "") <> String.Empty Then
                                     ReportFormDataTable.Rows(0)("Sub_UnitId") = Reports_Schedule_Details_DT.Rows(intLoop)("Sub_UnitId") & ""
 
                                     Temp_DT = GetSQLiteDataTable("SELECT * FROM Units WHERE UnitId=" & Reports_Schedule_Details_DT.Rows(intLoop)("Sub_UnitId"), strConfigDBName)
@@ -250,16 +251,16 @@ Public NotInheritable Class Report_Schedule
                                 End Try
 
                                 If strArguments(0) <> "ES" Then
-                                    If Reports_Schedule_Details_DT.Rows(0)("LogIntervalType") & "" = "M" Then
-                                        ReportFormDataTable.Rows(0)("LogIntervalType") = Reports_Schedule_Details_DT.Rows(0)("LogIntervalType").ToString
-                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(0)("LogInterval") & " (In Min)"
+                                    If Reports_Schedule_Details_DT.Rows(intLoop)("LogIntervalType") & "" = "M" Then
+                                        ReportFormDataTable.Rows(0)("LogIntervalType") = Reports_Schedule_Details_DT.Rows(intLoop)("LogIntervalType").ToString
+                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval") & " (In Min)"
                                         ' The interval is kept in seconds: type "M" with
                                         ' LogInterval 5 gives 300.
-                                        intLogInterval = Val(Reports_Schedule_Details_DT.Rows(0)("LogInterval")) * 60
-                                    ElseIf Reports_Schedule_Details_DT.Rows(0)("LogIntervalType") & "" = "S" Then
-                                        ReportFormDataTable.Rows(0)("LogIntervalType") = Reports_Schedule_Details_DT.Rows(0)("LogIntervalType").ToString
-                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(0)("LogInterval") & " (In Sec)"
-                                        intLogInterval = Reports_Schedule_Details_DT.Rows(0)("LogInterval")
+                                        intLogInterval = Val(Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval")) * 60
+                                    ElseIf Reports_Schedule_Details_DT.Rows(intLoop)("LogIntervalType") & "" = "S" Then
+                                        ReportFormDataTable.Rows(0)("LogIntervalType") = Reports_Schedule_Details_DT.Rows(intLoop)("LogIntervalType").ToString
+                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval") & " (In Sec)"
+                                        intLogInterval = Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval")
                                     Else
                                         ' An unknown interval type defaults to 1 second.
                                         ReportFormDataTable.Rows(0)("LogIntervalType") = "S" : ReportFormDataTable.Rows(0)("LogInterval") = 1 : intLogInterval = 1
@@ -267,21 +268,21 @@ Public NotInheritable Class Report_Schedule
                                 Else
                                     ' In ES mode the stored text already carries its unit. Val
                                     ' reads the leading number, so "5 (In Min)" gives 300 seconds.
-                                    If Reports_Schedule_Details_DT.Rows(0)("LogInterval").ToString.Contains("Min") Then
+                                    If Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval").ToString.Contains("Min") Then
                                         ReportFormDataTable.Rows(0)("LogIntervalType") = "M"
-                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(0)("LogInterval") & " (In Min)"
-                                        intLogInterval = Val(Reports_Schedule_Details_DT.Rows(0)("LogInterval")) * 60
-                                    ElseIf Reports_Schedule_Details_DT.Rows(0)("LogInterval").ToString.Contains("Sec") Then
+                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval") & " (In Min)"
+                                        intLogInterval = Val(Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval")) * 60
+                                    ElseIf Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval").ToString.Contains("Sec") Then
                                         ReportFormDataTable.Rows(0)("LogIntervalType") = "S"
-                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(0)("LogInterval") & " (In Sec)"
-                                        intLogInterval = Reports_Schedule_Details_DT.Rows(0)("LogInterval")
+                                        ReportFormDataTable.Rows(0)("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval") & " (In Sec)"
+                                        intLogInterval = Val(Reports_Schedule_Details_DT.Rows(intLoop)("LogInterval"))
                                     Else
                                         ReportFormDataTable.Rows(0)("LogIntervalType") = "S" : ReportFormDataTable.Rows(0)("LogInterval") = 1 : intLogInterval = 1
                                     End If
                                 End If
 
-                                ReportFormDataTable.Rows(0)("CurrentUser") = "Auto Schedule" : ReportFormDataTable.Rows(0)("GraphFilterOption") = Reports_Schedule_Details_DT.Rows(0)("GraphFilterOption") & "" : ReportFormDataTable.Rows(0)("AddOn1") = Reports_Schedule_Details_DT.Rows(0)("AddOn1") & ""
-                                ReportFormDataTable.Rows(0)("AddOn2") = Reports_Schedule_Details_DT.Rows(0)("AddOn2") & "" : ReportFormDataTable.Rows(0)("AddOn3") = Reports_Schedule_Details_DT.Rows(0)("AddOn3") & "" : ReportFormDataTable.Rows(0)("AddOn4") = Reports_Schedule_Details_DT.Rows(0)("AddOn4") & "" : ReportFormDataTable.Rows(0)("AddOn5") = Reports_Schedule_Details_DT.Rows(0)("AddOn5") & "" : ReportFormDataTable.Rows(0)("AddOn6") = Reports_Schedule_Details_DT.Rows(0)("AddOn6") & "" : ReportFormDataTable.Rows(0)("AddOn7") = Reports_Schedule_Details_DT.Rows(0)("AddOn7") & ""
+                                ReportFormDataTable.Rows(0)("CurrentUser") = "Auto Schedule" : ReportFormDataTable.Rows(0)("GraphFilterOption") = Reports_Schedule_Details_DT.Rows(intLoop)("GraphFilterOption") & "" : ReportFormDataTable.Rows(0)("AddOn1") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn1") & ""
+                                ReportFormDataTable.Rows(0)("AddOn2") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn2") & "" : ReportFormDataTable.Rows(0)("AddOn3") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn3") & "" : ReportFormDataTable.Rows(0)("AddOn4") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn4") & "" : ReportFormDataTable.Rows(0)("AddOn5") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn5") & "" : ReportFormDataTable.Rows(0)("AddOn6") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn6") & "" : ReportFormDataTable.Rows(0)("AddOn7") = Reports_Schedule_Details_DT.Rows(intLoop)("AddOn7") & ""
                                 ReportFormDataTable.Rows(0)("LotNo") = String.Empty : ReportFormDataTable.Rows(0)("LotId") = String.Empty
                                 ReportFormDataTable.Rows(0)("PrintDateTime") = TranslateDateTime(Now.ToString)
                                 PopulateTagDataTable()
@@ -444,9 +445,6 @@ Public NotInheritable Class Report_Schedule
     ''' Failures are logged and not rethrown, so report generation continues.
     ''' </summary>
     Private Sub SendEmail(strEmailFilePath As String)
-        SmtpServer = New Net.Mail.SmtpClient
-        mail = New Net.Mail.MailMessage
-
         If SMTP_Config_DT Is Nothing Then
             UpdateScheduleLog("SMTP CONFIG NOT DEFINED", "Schedule")
             Exit Sub
@@ -456,22 +454,24 @@ Public NotInheritable Class Report_Schedule
             UpdateScheduleLog("SMTP CONFIG NOT CONFIGURED", "Schedule")
             Exit Sub
         End If
-        ' Credentials are set only when SMTPAuthentication is "1"; otherwise the client sends
-        ' without them.
-        If SMTP_Config_DT.Rows(0)("SMTPAuthentication").ToString = "1" Then
-            SmtpServer.Credentials = New System.Net.NetworkCredential(SMTP_Config_DT.Rows(0)("SMTPUserName").ToString, SMTP_Config_DT.Rows(0)("SMTPPassword").ToString)
-        End If
-        SmtpServer.Port = SMTP_Config_DT.Rows(0)("SMTPPort") : SmtpServer.Host = SMTP_Config_DT.Rows(0)("SMTPAddress")
-
-        If SMTP_Config_DT.Rows(0)("SMTPSSL").ToString = "1" Then
-            SmtpServer.EnableSsl = True
-        Else
-            SmtpServer.EnableSsl = False
-        End If
-
-        Emailaddr = Reports_Schedule_DT.Rows(0)("EmailAddress").ToString.Split(",")
-
+        SmtpServer = New Net.Mail.SmtpClient
+        mail = New Net.Mail.MailMessage
         Try
+            ' Credentials are set only when SMTPAuthentication is "1"; otherwise the client sends
+            ' without them.
+            If SMTP_Config_DT.Rows(0)("SMTPAuthentication").ToString = "1" Then
+                SmtpServer.Credentials = New System.Net.NetworkCredential(SMTP_Config_DT.Rows(0)("SMTPUserName").ToString, SMTP_Config_DT.Rows(0)("SMTPPassword").ToString)
+            End If
+            SmtpServer.Port = SMTP_Config_DT.Rows(0)("SMTPPort") : SmtpServer.Host = SMTP_Config_DT.Rows(0)("SMTPAddress")
+
+            If SMTP_Config_DT.Rows(0)("SMTPSSL").ToString = "1" Then
+                SmtpServer.EnableSsl = True
+            Else
+                SmtpServer.EnableSsl = False
+            End If
+
+            Emailaddr = Reports_Schedule_DT.Rows(0)("EmailAddress").ToString.Split(",")
+
             mail.From = New System.Net.Mail.MailAddress(SMTP_Config_DT.Rows(0)("SMTPEmail"), "System Email", System.Text.Encoding.UTF8)
             For intLoop As Integer = 0 To Emailaddr.Length - 1
                 mail.To.Add(Emailaddr(intLoop))
@@ -639,8 +639,8 @@ Public NotInheritable Class Report_Schedule
         Dim strOldFileName As String = String.Empty
         Try
             If strScheduleType = "D" Or strScheduleType = "W" Then
-                ' Daily and weekly schedules both step back two days.
-                strOldFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.Day, -2, Now())), "DDMMYYYY")
+                ' Daily schedules step back two days and weekly schedules two weeks.
+                strOldFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.Day, If(strScheduleType = "W", -14, -2), Now())), "DDMMYYYY")
             ElseIf strScheduleType = "M" Then
                 strOldFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.Month, -2, Now())), "MMYYYY")
             ElseIf strScheduleType = "Y" Then
@@ -716,8 +716,8 @@ Public NotInheritable Class Report_Schedule
                 UpdateScheduleLog("SCHEDULE LOG STARTED FOR " & Reports_Schedule_DT.Rows(0)("ScheduleName"), "Schedule")
                 strReportIds = Reports_Schedule_DT.Rows(0)("ReportIds").ToString.Split(",")
                 ' The stored date is joined to the time of day of ScheduleDateTime. When
-                ' LastScheduleExecDate is empty the variable is left unset.
-                If Not Reports_Schedule_DT.Rows(0)("LastScheduleExecDate") & "" = String.Empty Then strLastScheduleExecDate = TranslateDate(Reports_Schedule_DT.Rows(0)("LastScheduleExecDate")) & " " & TranslateTime(Reports_Schedule_DT.Rows(0)("ScheduleDateTime"))
+                ' LastScheduleExecDate is empty ScheduleDateTime itself is used.
+                If Not Reports_Schedule_DT.Rows(0)("LastScheduleExecDate") & "" = String.Empty Then strLastScheduleExecDate = TranslateDate(Reports_Schedule_DT.Rows(0)("LastScheduleExecDate")) & " " & TranslateTime(Reports_Schedule_DT.Rows(0)("ScheduleDateTime")) Else strLastScheduleExecDate = TranslateDate(Reports_Schedule_DT.Rows(0)("ScheduleDateTime")) & " " & TranslateTime(Reports_Schedule_DT.Rows(0)("ScheduleDateTime"))
                 UpdateScheduleLog("GET LastScheduleExecDate:- " & strLastScheduleExecDate.ToString, "Schedule")
 
                 ' The lag is the number of whole periods since the last run and sets how many
@@ -768,12 +768,12 @@ Public NotInheritable Class Report_Schedule
                             strReportFilterToDateTime = TranslateDateTime(DateAdd(DateInterval.Day, 7, Convert.ToDateTime(strReportFilterFromDateTime)))
                         ElseIf Reports_Schedule_DT.Rows(0)("ScheduleType") = "M" Then
                             ' Monthly reports cover the whole calendar month before the start
-                            ' date. Example: start 05 Apr gives 01 Mar to 31 Mar. The end is built
-                            ' with New DateTime, so its time is 00:00 on the last day.
+                            ' date. Example: start 05 Apr gives 01 Mar 00:00 to 31 Mar 23:59:59, the
+                            ' last second of the last day, as Report_Builder's month window.
                             If Not Reports_Schedule_DT.Rows(0)("ReportType").ToString.Contains("DB") Then
                                 strReportFilterToDateTime = TranslateDateTime(DateAdd(DateInterval.Month, -1, Convert.ToDateTime(strReportFilterFromDateTime)))
                                 strReportFilterFromDateTime = TranslateDateTime(New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, 1))
-                                strReportFilterToDateTime = TranslateDateTime(New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, DateTime.DaysInMonth(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month)))
+                                strReportFilterToDateTime = TranslateDateTime(New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, DateTime.DaysInMonth(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month)).AddDays(1).AddSeconds(-1))
                             Else
                                 ' For monthly backups the period is a single instant; the end
                                 ' equals the start.
@@ -802,8 +802,12 @@ Public NotInheritable Class Report_Schedule
                         ' The next period starts one minute after this one ends, keeps only the
                         ' date and re-attaches the scheduled time. Example, daily with DataDays 1:
                         ' 02 Mar 06:00 to 03 Mar 06:00 gives 03 Mar 06:01, then 03 Mar 06:00 as
-                        ' the next start.
-                        strLastScheduleExecDate = DateAdd(DateInterval.Minute, 1, Convert.ToDateTime(strReportFilterToDateTime))
+                        ' the next start. Monthly reports instead move the start forward one month.
+                        If Reports_Schedule_DT.Rows(0)("ScheduleType") = "M" AndAlso Not Reports_Schedule_DT.Rows(0)("ReportType").ToString.Contains("DB") Then
+                            strLastScheduleExecDate = DateAdd(DateInterval.Month, 1, Convert.ToDateTime(TranslateDateTime(strLastScheduleExecDate)))
+                        Else
+                            strLastScheduleExecDate = DateAdd(DateInterval.Minute, 1, Convert.ToDateTime(strReportFilterToDateTime))
+                        End If
                         strLastScheduleExecDate = TranslateDateTime(strLastScheduleExecDate)
                         ' DBT schedules restart at the end of the day instead of at the scheduled
                         ' time of day.
