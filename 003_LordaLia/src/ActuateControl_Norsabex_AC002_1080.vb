@@ -194,7 +194,7 @@ Public Class ActuateControl_Norsabex_AC002_1080
                 Recipe_DT.AcceptChanges()
 
                 ' This table holds the collection rows of the current step. GetCollectionValues
-                ' fills it through ds.Tables(0), and it is cleared after each written step.
+                ' fills it through ds.Tables(0), and it is cleared after each step.
                 Collection_DT = New DataTable
                 Collection_DT.Columns.Add("CollectionValve", GetType(String))
                 Collection_DT.Columns.Add("CollectionTrigger", GetType(String))
@@ -277,10 +277,10 @@ Public Class ActuateControl_Norsabex_AC002_1080
                                 dr = Nothing
                             End If
                         Next
-                        ' The collection rows are cleared so the next step does not inherit them.
-                        If ds IsNot Nothing Then
-                            ds.Tables(0).Rows.Clear()
-                        End If
+                    End If
+                    ' The collection rows are cleared so the next step does not inherit them.
+                    If ds IsNot Nothing Then
+                        ds.Tables(0).Rows.Clear()
                     End If
                 Next
 
@@ -498,7 +498,7 @@ Public Class ActuateControl_Norsabex_AC002_1080
             End If
 
         Catch Ex As Exception
-            MsgBox(Ex.Message, vbInformation, "GETTING TAG DETAILS")
+            UpdateScheduleLog("GETTING TAG DETAILS : " & Ex.Message, "Schedule")
         End Try
     End Sub
 
@@ -526,6 +526,7 @@ Public Class ActuateControl_Norsabex_AC002_1080
                     ' throw, which is logged. MonthName follows the machine's culture.
                     strFileName = Reports_Schedule_DT.Rows(0)("FolderPath") & "\" & RemoveIllegalFileNameChars(ReportFormDataTable.Rows(0)("ReportTypeTitle").ToString().Replace(" ", "_")) & "\" & dtpDate.Year & "\" & MonthName(dtpDate.Month) & "\BatchNo_" & strFileName.Substring(strFileName.IndexOf(strQuery), strFileName.Length - strFileName.IndexOf(strQuery)).TrimStart("_")
 
+                    Directory.CreateDirectory(Path.GetDirectoryName(strFileName))
                     If File.Exists(strFileName) Then
                         File.Delete(strFileName)
                     End If

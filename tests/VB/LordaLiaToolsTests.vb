@@ -147,15 +147,19 @@ Public Class LordaLiaToolsTests
 
     ''' <summary>
     ''' The batch's recipe rows go to the SQL Server of source 1; the schedule's report of the batch
-    ''' period is filed as FolderPath\Data_Log\2024\January\BatchNo_B12_...
+    ''' period is filed as FolderPath\Data_Log\2024\January\BatchNo_B12_... (also with a database
+    ''' before 1.1.12.1, whose saved report has no year and month folders).
     ''' </summary>
     <Theory>
     <InlineData(GetType(LordaLia.ActuateControl_Norsabex_AC002_1076))>
     <InlineData(GetType(LordaLia.ActuateControl_Norsabex_AC002_1080))>
-    Public Sub ActuateControl_SendsTheRecipeToSqlServerAndFilesTheBatchReport(ByVal objForm As Type)
+    <InlineData(GetType(LordaLia.ActuateControl_Norsabex_AC002_1076), "1.1.0.0")>
+    <InlineData(GetType(LordaLia.ActuateControl_Norsabex_AC002_1080), "1.1.0.0")>
+    Public Sub ActuateControl_SendsTheRecipeToSqlServerAndFilesTheBatchReport(ByVal objForm As Type, Optional ByVal strDBVersion As String = Nothing)
         AldeBexUi.Prepare()
         Using objServer As New SqlServerPort
             Dim strFolder As String = DefineReport()
+            If strDBVersion IsNot Nothing Then Config("UPDATE ApplicationSetup SET App_DBVersion='" & strDBVersion & "'")
             SqlSource(1, "SQL", objServer)
             Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, FolderPath) VALUES (3, 'Recipe', 'DL', '9', '" & strFolder & "')")
             DisposeOpenForms()
