@@ -145,7 +145,7 @@ Partial Class AutoReportViewer
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 45.0!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 10.0!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 45.0!))
-        Me.TableLayoutPanel1.Controls.Add(Me.btnClose, 0, 1)
+        Me.TableLayoutPanel1.Controls.Add(Me.btnClose, 1, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.GroupBox1, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.GroupBox2, 2, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.btnDelete, 2, 1)
