@@ -71,7 +71,8 @@ Public Class CSV_Schedular
                         System.IO.Directory.CreateDirectory(Application.StartupPath & "\CSV_FILE")
                     End If
                 Catch ex As Exception
-
+                    UpdateScheduleLog(Application.StartupPath & "\CSV_FILE UNABLE TO CREATE:- " & ex.Message, FileName)
+                    Continue For
                 End Try
                 DownloadFtpDirectory(MySource_Config_Files_DataTable.Rows(r).Item("FTP_URL").ToString() & MySource_Config_Files_DataTable.Rows(r).Item("FilePath").ToString(), credentials,
                                     Application.StartupPath & "\CSV_FILE")
@@ -140,7 +141,7 @@ Public Class CSV_Schedular
                 End If
 
                 Call GetSqlconnectionString(MySource_Config_DataTable.Rows(0).Item("SourceId").ToString, False, Nothing)
-                strQuery = "Select column_name from information_schema.columns where table_name='" & "CSV_Data" & "'"
+                strQuery = "Select column_name from information_schema.columns where table_name='" & "CSV_Data" & "' order by ordinal_position"
                 MyDataTable = GetSQLDataTable(strQuery, strSQlConnectionString, True, Nothing)
                 If MyDataTable Is Nothing Then
                     UpdateScheduleLog("UNABLE TO GET CSV_Data COL COUNT", FileName)
@@ -166,6 +167,7 @@ Public Class CSV_Schedular
 
                 strColString = "INSERT INTO CSV_Data (" & strColString & ")"
                 For intDataLogLoopIndex = 0 To MyCSVLogData.Rows.Count - 1
+                    Dim strPrevLogDatetime As String = strLastLogDatetime
                     Try
                         strValueString = String.Empty
                         strStep = "1"
@@ -203,7 +205,10 @@ Public Class CSV_Schedular
                         strStep = strStep & "-5-"
                         strQuery = strColString & strValueString
                         strStep = strStep & "-6-"
-                        modSQL.InsertSQLRecordQuery(strQuery, strSQlConnectionString, False)
+                        If modSQL.InsertSQLRecordQuery(strQuery, strSQlConnectionString, False) <> 1 Then
+                            strLastLogDatetime = strPrevLogDatetime
+                            Exit For
+                        End If
                     Catch ex As Exception
                         UpdateScheduleLog("DATA LOG LOOP " & strStep & vbNewLine & strQuery & vbNewLine & ex.Message, FileName)
                     End Try
@@ -212,6 +217,7 @@ LineSkip:
 
                 strQuery = "Update Source_Config_Files SET LastDataLogDateTime='" & strLastLogDatetime & "' WHERE SourceFileId=" & MySource_Config_Files_DataTable.Rows(r)("SourceFileId")
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, False)
+                If strLastLogDatetime <> String.Empty Then MySource_Config_Files_DataTable.Rows(r)("LastDataLogDateTime") = strLastLogDatetime
 NextFile:
             Next
             If Not MyDataTable Is Nothing Then MyDataTable.Dispose()
@@ -270,7 +276,7 @@ NextFile:
                 Dim tokens As String() = line.Split(New Char() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
                 CurFile = tokens(8)
 
-                If url.Contains(CurFile) Then
+                If url.EndsWith("/" & CurFile) Then
                     listRequest = CType(System.Net.WebRequest.Create(url), FtpWebRequest)
                 Else
                     listRequest = CType(System.Net.WebRequest.Create(url & CurFile), FtpWebRequest)
