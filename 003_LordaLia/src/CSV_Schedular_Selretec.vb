@@ -80,7 +80,8 @@ Public Class CSV_Schedular_Selretec
                         Directory.CreateDirectory(Application.StartupPath & "\CSV_FILE\" & MySource_Config_Files_DataTable.Rows(intFile)("SourceFileId").ToString())
                     End If
                 Catch ex As Exception
-
+                    UpdateScheduleLog(Application.StartupPath & "\CSV_FILE\" & MySource_Config_Files_DataTable.Rows(intFile)("SourceFileId").ToString() & " UNABLE TO CREATE:- " & ex.Message, FileName)
+                    Continue For
                 End Try
 
                 Call DownloadFtpDirectory(MySource_Config_Files_DataTable.Rows(intFile)("FTP_URL").ToString() & MySource_Config_Files_DataTable.Rows(intFile)("FilePath").ToString(), myCreds, Application.StartupPath & "\CSV_FILE\" & MySource_Config_Files_DataTable.Rows(intFile)("SourceFileId").ToString())
@@ -157,13 +158,17 @@ Public Class CSV_Schedular_Selretec
                             Continue For
                         End Try
                     Else
-                        MyCSVLogData = MyCSVDataTable
+                        MyCSVLogData = FormatData(MyCSVDataTable)
+                        If MyCSVLogData Is Nothing Then
+                            UpdateScheduleLog(strFile.ToString() & " UNABLE TO FORMAT", FileName)
+                            Continue For
+                        End If
                     End If
 
                     ' DYNAMIC CONECTION STRING
                     GetSqlconnectionString(MySource_Config_DataTable.Rows(0)("SourceId").ToString(), False, Nothing)
                     ' GET STRUTURE NAME
-                    strQuery = "Select column_name from information_schema.columns where table_name='CSV_Data'"
+                    strQuery = "Select column_name from information_schema.columns where table_name='CSV_Data' order by ordinal_position"
                     MyDataTable = GetSQLDataTable(strQuery, strSQlConnectionString, True, Nothing)
                     If MyDataTable Is Nothing Then
                         UpdateScheduleLog("UNABLE TO GET CSV_Data COL COUNT", FileName)
@@ -208,6 +213,7 @@ Public Class CSV_Schedular_Selretec
                     strColString = "INSERT INTO CSV_Data (" & strColString & ")"
 
                     For intDataLogLoopIndex = 0 To MyCSVLogData.Rows.Count() - 1
+                        Dim strPrevLogDatetime As String = strLastLogDatetime
                         Try
                             strValueString = String.Empty
                             Dim lstInsertParams As New List(Of SqlParameter)
@@ -279,6 +285,8 @@ Public Class CSV_Schedular_Selretec
                             End Using
                         Catch ex As Exception
                             UpdateScheduleLog("DATA LOG LOOP " & strStep & vbCrLf & strQuery & vbCrLf & ex.Message, FileName)
+                            strLastLogDatetime = strPrevLogDatetime
+                            Exit For
                         End Try
 NextSameDataLoop:
                     Next
@@ -286,6 +294,7 @@ NextSameDataLoop:
                     strQuery = "Update Source_Config_Files SET LastDataLogDateTime='" & strLastLogDatetime & "' WHERE SourceFileId=" & MySource_Config_Files_DataTable.Rows(intFile)("SourceFileId")
 
                     UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, False)
+                    If strLastLogDatetime <> String.Empty Then MySource_Config_Files_DataTable.Rows(intFile)("LastDataLogDateTime") = strLastLogDatetime
                 End If
 
             Next
@@ -350,7 +359,7 @@ NextSameDataLoop:
                 fields = line.Split(New [Char]() {" "c}, 9, StringSplitOptions.RemoveEmptyEntries)
                 name = fields(8)
                 ' Build up the request for the file on the current line.
-                If url.Contains(name) Then
+                If url.EndsWith("/" & name) Then
                     downloadRequest = System.Net.WebRequest.Create(url)
                 Else
                     downloadRequest = System.Net.WebRequest.Create(url & name)
@@ -405,6 +414,7 @@ NextSameDataLoop:
                 dtCopy.AcceptChanges()
 
                 For Each dr In dtCopy.Rows
+                    Try
                     'CONCATENATED DATE AND TIME COL
                     If Split(CStr(dr(dtCopy.Columns(1).ColumnName.ToString())), " ").Length > 1 Then
                         dr("LogDateTime") = TranslateDateTime(Split(CStr(dr(dtCopy.Columns(0).ColumnName.ToString())), " ")(0) & " " & Split(CStr(dr(dtCopy.Columns(1).ColumnName.ToString())), " ")(1))
@@ -412,12 +422,16 @@ NextSameDataLoop:
                         dr("LogDateTime") = TranslateDateTime(Split(CStr(dr(dtCopy.Columns(0).ColumnName.ToString())), " ")(0) & " " & Split(CStr(dr(dtCopy.Columns(1).ColumnName.ToString())), " ")(0))
 
                     End If
-
+                    Catch exRow As Exception
+                        ' Only this row is left without LogDateTime; the others are still formatted.
+                        UpdateScheduleLog("FORMAT CSV DATA " & exRow.Message, "Schedule")
+                    End Try
                 Next
                 dtCopy.AcceptChanges()
             End If
         Catch ex As Exception
             UpdateScheduleLog("FORMAT CSV DATA " & ex.Message, "Schedule")
+            dtCopy = Nothing
         End Try
 
         Return dtCopy
