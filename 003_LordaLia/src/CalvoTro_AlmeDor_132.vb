@@ -110,7 +110,7 @@ Public Class CalvoTro_AlmeDor_132
 
         ' UnitId in Reports holds a comma-separated list. The column is wrapped in commas so
         ' entries at either end of the list are compared the same way as those in the middle.
-        strQuery = "Select * FROM Reports Where ',' || UnitId || ',' like '%" & Units_DT.Rows(0)("UnitId") & ",%'"
+        strQuery = "Select * FROM Reports Where ',' || UnitId || ',' like '%," & Units_DT.Rows(0)("UnitId") & ",%'"
         Reports_DT = GetSQLiteDataTable(strQuery, strConfigDBName, True)
         If Reports_DT Is Nothing Then
             ZalnoLix.modGeneralFunctions.UpdateScheduleLog("UNABLE TO GET REPORT DETAILS:- " & Units_DT.Rows(0)("UnitId").ToString & " UnitCode:- " & strUnitCode, "Schedule")
@@ -126,6 +126,10 @@ Public Class CalvoTro_AlmeDor_132
             where UnitId=" & Units_DT.Rows(0)("UnitId") & " AND RTCCT.TagConfigId > 0", strConfigDBName, True)
         ' Every historian read uses the connection of the source on the first tag row of this
         ' unit, so that row must exist.
+        If Reports_Tables_Cells_Controls_Tags_DT Is Nothing OrElse Reports_Tables_Cells_Controls_Tags_DT.Rows.Count = 0 Then
+            ZalnoLix.modGeneralFunctions.UpdateScheduleLog("UNABLE TO GET TAG DETAILS UnitCode:- " & strUnitCode, "Schedule")
+            End
+        End If
         strSQlConnectionString = GetSqlconnectionString(Reports_Tables_Cells_Controls_Tags_DT.Rows(0)("SourceId").ToString)
         If strSQlConnectionString Is Nothing OrElse strSQlConnectionString = String.Empty Then
             ZalnoLix.modGeneralFunctions.UpdateScheduleLog("UNABLE GETTING CONNECTION STRING UnitCode:- " & strUnitCode, "Schedule")
@@ -216,13 +220,13 @@ Public Class CalvoTro_AlmeDor_132
 
         ' Same latch for the end time. Both latches can fill in the same poll when the whole cycle
         ' fits inside the three-minute window.
-        If strToTime = String.Empty Then
+        If strToTime = String.Empty AndAlso Not strFromTime = String.Empty Then
             If Senitization_Mode = "2" Then
                 dr = TableDataTable.Select("ValueID='" & strUnitDesc(1) & "' AND RealValue in (" & strEndIds_TankSanitisation & ")").LastOrDefault
             Else
                 dr = TableDataTable.Select("ValueID='" & strUnitDesc(1) & "' AND RealValue in (" & strEndIds_LoopSanitisation & ")").LastOrDefault
             End If
-            If Not dr Is Nothing Then
+            If Not dr Is Nothing AndAlso Convert.ToDateTime(dr("TimeStamp")) >= Convert.ToDateTime(strFromTime) Then
                 strToTime = dr("TimeStamp")
                 TagStatusValue = dr("RealValue")
                 ZalnoLix.modGeneralFunctions.UpdateScheduleLog("strToTime:- " & strToTime & "TagStatusValue:- " & strUnitDesc(1) & ":- " & TagStatusValue & " UnitCode:- " & strUnitCode, "Schedule")
@@ -236,7 +240,7 @@ Public Class CalvoTro_AlmeDor_132
             Try
                 If Senitization_Mode = "2" Then
                     ' Narrows Reports_DT to the single tank or loop report. CopyToDataTable throws
-                    ' when nothing matches; that is only logged here, and GenerateReport checks
+                    ' when nothing matches; the table is then cleared, and GenerateReport checks
                     ' that exactly one row remains.
                     Reports_DT = Reports_DT.Select("ReportName like '%Tank%'").CopyToDataTable
                 ElseIf Senitization_Mode = "4" Then
@@ -245,6 +249,7 @@ Public Class CalvoTro_AlmeDor_132
                 Senitization_Report_Id = Reports_DT.Rows(0)("ReportId")
             Catch ex As Exception
                 ZalnoLix.modGeneralFunctions.UpdateScheduleLog("Senitization Mode:" & Senitization_Mode & vbCrLf & "ReportName:" & ex.Message & " UnitCode:- " & strUnitCode, "Schedule")
+                Reports_DT = Nothing
             End Try
 
             ' Timestamps read from the historian carry the source offset. Subtracting it turns
@@ -406,6 +411,7 @@ Public Class CalvoTro_AlmeDor_132
         If Reports_DT Is Nothing OrElse Not Reports_DT.Rows.Count = 1 Then
             ZalnoLix.modGeneralFunctions.UpdateScheduleLog("Reports_DT: - is not configured or not filtered", "Schedule")
             Application.Exit()
+            Exit Sub
         End If
 
         Reports_Tables_DT = GetSQLiteDataTable("Select * FROM Reports_Tables where ReportId=" & Senitization_Report_Id, strConfigDBName, True)
@@ -584,7 +590,7 @@ Public Class CalvoTro_AlmeDor_132
                 Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & strUnitSQlQuery & " UNION ALL " & strSQL & strGraphUnitSQlQuery & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, "GETTING TAG DETAILS")
+            ZalnoLix.modGeneralFunctions.UpdateScheduleLog("GETTING TAG DETAILS " & ex.Message, "Schedule")
         End Try
     End Sub
     ''' <summary>
