@@ -179,12 +179,13 @@ Partial Public Class Report_Builder
                     MsgBox("UNABLE To Get BATCH DETAILS For THE DEFINED TAG " & vbCrLf & MyDataTable.Rows(0)("TagPath"), MsgBoxStyle.Information)
                     Exit Sub
                 End If
-                ' Samples with an empty value are dropped. If none are left, CopyToDataTable
-                ' throws and the outer catch reports it.
-                MyTagDataTable = MyTagDataTable.Select("TagValue IS NOT NULL AND TagValue <> ''").CopyToDataTable
+                ' Samples with an empty value are dropped. If none are left, an empty table with
+                ' the same columns is kept so the no-batches message below is shown.
+                Dim drBatchRows() As System.Data.DataRow = MyTagDataTable.Select("TagValue IS NOT NULL AND TagValue <> ''")
+                MyTagDataTable = If(drBatchRows.Length > 0, drBatchRows.CopyToDataTable, MyTagDataTable.Clone)
                 ' A batch number that repeats across samples appears once in the list.
                 MyBatchDataTable = MyTagDataTable.DefaultView.ToTable(True, "TagValue")
-                If MyBatchDataTable Is Nothing Then
+                If MyBatchDataTable Is Nothing OrElse MyBatchDataTable.Rows.Count = 0 Then
                     Call DisplayPleaseWaitControl(frmWait, False)
                     MsgBox("NO BATCHES FOUND FOR THE SELECTED FILTER", MsgBoxStyle.Information)
                     cmdSearchBatch.Focus()
@@ -257,9 +258,10 @@ Partial Public Class Report_Builder
                     Exit Sub
                 End If
                 ' Proficy results carry the batch number in the Value column rather than TagValue.
-                MyTagDataTable = MyTagDataTable.Select("Value IS NOT NULL AND Value <> ''").CopyToDataTable
+                Dim drBatchRows() As System.Data.DataRow = MyTagDataTable.Select("Value IS NOT NULL AND Value <> ''")
+                MyTagDataTable = If(drBatchRows.Length > 0, drBatchRows.CopyToDataTable, MyTagDataTable.Clone)
                 MyBatchDataTable = MyTagDataTable.DefaultView.ToTable(True, "Value")
-                If MyBatchDataTable Is Nothing Then
+                If MyBatchDataTable Is Nothing OrElse MyBatchDataTable.Rows.Count = 0 Then
                     Call DisplayPleaseWaitControl(frmWait, False)
                     MsgBox("NO BATCHES FOUND FOR THE SELECTED FILTER", MsgBoxStyle.Information)
                     cmdSearchBatch.Focus()

@@ -81,6 +81,10 @@ Public Class LordaLiaTests
             Dim strSaved As String = frmViewer.SaveReport()
             Assert.Equal(Path.Combine(strReports, "Data_Log", "Line_1", "2024", MonthName(1), "Plant_Log_Line_1_05012024_1000_05012024_1010.pdf"), strSaved.Replace("\", Path.DirectorySeparatorChar))
             Assert.True(File.Exists(strSaved))
+            ' A shift of half an hour ends on its own day.
+            ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("INSERT INTO Shifts (ShiftName, FromTime, ToTime) VALUES ('Changeover', '10:00', '10:30')", "Config_DB.db", False)
+            frmBuilder.cmdShiftReport.PerformClick()
+            Assert.Equal(frmBuilder.dtpFD.Value.ToString("yyyy-MM-dd") & " 10:30:00", frmBuilder.dtpET.Text)
         Finally
             CloseForms()
         End Try
@@ -120,6 +124,11 @@ Public Class LordaLiaTests
             Dim dtStart As Date = New Date(2024, 1, 5, 10, intStartMinute, 0)
             If intStartMinute > 0 Then dtStart = dtStart.ToUniversalTime.AddMinutes(330)
             Assert.Equal(dtStart.ToString("yyyy-MM-dd HH:mm:ss"), frmBuilder.dtpST.Text)
+            ' A range before the first sample holds no batch, and is told so.
+            frmBuilder.dtpFD.Value = New Date(2024, 1, 4, 10, 0, 0)
+            frmBuilder.dtpTD.Value = New Date(2024, 1, 4, 10, 10, 0)
+            frmBuilder.cmdSearchBatch.PerformClick()
+            Assert.True(AldeBexUi.Messages.Contains("NO BATCHES FOUND FOR THE SELECTED FILTER"), String.Join("|", AldeBexUi.Messages))
         Finally
             CloseForms()
         End Try
