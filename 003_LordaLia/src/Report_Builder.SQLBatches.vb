@@ -230,6 +230,10 @@ Partial Public Class Report_Builder
                 End If
             End If
             strTempString = String.Empty
+            ' The ORDER BY is taken off before MultipleDBQuery copies strQuery, and put back after
+            ' the UNION ALL so that it sorts the combined rows.
+            Dim strOrderBy As String = If(strQuery.EndsWith(" ORDER BY BatchEndTime DESC"), " ORDER BY BatchEndTime DESC", String.Empty)
+            strQuery = strQuery.Substring(0, strQuery.Length - strOrderBy.Length)
             'Check If DB is part of Similar DB Source
             If MySourceDataRow("PollSimilarDB") = 0 Then
                 strTempString = MultipleDBQuery(MySourceDataRow)
@@ -237,6 +241,7 @@ Partial Public Class Report_Builder
             If strTempString <> String.Empty Then
                 strQuery = (strQuery + ControlChars.NewLine + " UNION ALL " + strTempString)
             End If
+            strQuery &= strOrderBy
             'Get Batch Information
             MyBatchDataTable = GetSQLDataTable(strQuery, strSQlConnectionString, True, OutEx)
             If OutEx IsNot Nothing Then
