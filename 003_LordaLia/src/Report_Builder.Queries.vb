@@ -48,7 +48,9 @@ Partial Public Class Report_Builder
             'Return...
             Return strTempString
         Catch ex As Exception
-
+            'CREATE ERROR LOG FILE
+            WriteErrorLogFileXml("Batch", MySourceDataRow("SourceAlias").ToString, "BatchNo MultipleDB", ZalnoLix.clsCryptography.Encrypt(strSQlConnectionString), ZalnoLix.clsCryptography.Encrypt(strTempString), String.Empty, ex.Message)
+            Return String.Empty
         End Try
     End Function
 
@@ -278,7 +280,7 @@ Partial Public Class Report_Builder
                 System.IO.Directory.CreateDirectory(strTemppath)
             End If
             'SET PDF PATH
-            pdfPath = strTemppath & Format("{0}.pdf", dtFileCreationDate.ToString("yyyyMMdd") & "_" & dtFileCreationDate.ToString("HHmmss")) & ".pdf"
+            pdfPath = strTemppath & String.Format("{0}.pdf", dtFileCreationDate.ToString("yyyyMMdd") & "_" & dtFileCreationDate.ToString("HHmmss"))
             'DELETE XML FILES WITHIN PATH IF ANY
             For Each file As String In System.IO.Directory.GetFiles(strTemppath, "*.xml*", System.IO.SearchOption.TopDirectoryOnly)
                 System.IO.File.Delete(file)

@@ -69,7 +69,7 @@ Public Module modReportFunctions
                 Directory.CreateDirectory(PdfReportPath)
             End If
 
-            pdfPath = PdfReportPath & Format("{0}.pdf", FileDateTime.ToString("yyyyMMdd") & "_" & FileDateTime.ToString("HHmmss")) & ".pdf"
+            pdfPath = PdfReportPath & String.Format("{0}.pdf", FileDateTime.ToString("yyyyMMdd") & "_" & FileDateTime.ToString("HHmmss"))
 
             ' Enumerate Directory - No SubDirectory - All Files
             Dim fNames() As String = Directory.GetFiles(PdfReportPath, "*.*", SearchOption.TopDirectoryOnly)
