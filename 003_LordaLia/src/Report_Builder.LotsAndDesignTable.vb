@@ -327,7 +327,7 @@ Partial Public Class Report_Builder
                 Dim tdiff As TimeSpan = ts2.Subtract(ts1)
                 ' An end time at or before the start is taken as the next day. With 22:00 to
                 ' 06:00, -8h becomes 16h, and the end is set 960 minutes after the start.
-                If tdiff.Hours <= 0 Then
+                If tdiff.TotalMinutes <= 0 Then
 
                     tdiff = tdiff + New TimeSpan(0, 24, 0, 0, 0)
 
