@@ -9,6 +9,8 @@ Partial Public Class Report_Builder
     Private Sub cmbUnit_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbU.SelectedIndexChanged
         'If no unit is selected exit the sub(fix for message showing up when user selects slect and if lblU.tag is Y,and u pnl disabled)
         If cmbU.SelectedIndex <= 0 And lblU.Tag = "Y" Then Exit Sub
+        ' A cleared list (-1) has no unit to load anything for.
+        If cmbU.SelectedIndex < 0 Then Exit Sub
 
         'Check if Sub Units Panel is visible
         If tblControls.Controls.Find("pnlSU", True)(0).Visible Then
@@ -24,7 +26,7 @@ Partial Public Class Report_Builder
                 End If
             End If
             ' When lblU.Tag is "N", report names are not filtered by unit.
-            PopulateReportName(IIf(lblU.Tag = "N", String.Empty, cmbU.SelectedItem.Value))
+            PopulateReportName(If(lblU.Tag = "N", String.Empty, cmbU.SelectedItem.Value))
         End If
     End Sub
 
@@ -83,8 +85,12 @@ Partial Public Class Report_Builder
 
                 End If
             End If
-        Catch
-            'nothing
+        Catch ex As Exception
+            If Not ApplicationSetup_DT Is Nothing Then ApplicationSetup_DT.RejectChanges()
+            If Not MyDataTable Is Nothing Then MyDataTable.Dispose()
+            MessageBox.Show(ex.Message)
+            cmbRN.SelectedIndex = 0
+            Exit Sub
         End Try
 
         If Not MyDataTable Is Nothing Then MyDataTable.Dispose()
@@ -128,7 +134,7 @@ Partial Public Class Report_Builder
         If cmbPR.SelectedIndex <= 0 Then Exit Sub
 
         If tblControls.Controls.Find("pnlSU", True)(0).Visible Then
-            PopulateReportName(IIf(lblSU.Tag = "N", cmbSU.SelectedItem.Value, String.Empty), IIf(lblPR.Tag = "N", String.Empty, cmbPR.SelectedItem.Value))
+            PopulateReportName(If(lblSU.Tag = "N", String.Empty, cmbSU.SelectedItem.Value), IIf(lblPR.Tag = "N", String.Empty, cmbPR.SelectedItem.Value))
         Else
             PopulateReportName(IIf(lblU.Tag = "N", String.Empty, cmbU.SelectedItem.Value), IIf(lblPR.Tag = "N", String.Empty, cmbPR.SelectedItem.Value))
         End If
@@ -149,7 +155,7 @@ Partial Public Class Report_Builder
                 ' day is added. For example "22:00^06:00" gives 06:00 - 22:00 = -16 hours,
                 ' plus 24 = 8 hours, while "06:00^14:00" stays at 8 hours. Equal start and end
                 ' times become a 24 hour shift.
-                If Not dtDifference.Hours > 0 Then dtDifference = dtDifference + New TimeSpan(0, 24, 0, 0, 0)
+                If dtDifference <= TimeSpan.Zero Then dtDifference = dtDifference + New TimeSpan(0, 24, 0, 0, 0)
                 ' The end is the start plus the shift length, so it can fall on the day after
                 ' the from date.
                 dtpET.Text = AldeBex_Functions.modGeneralFunctions.TranslateDateTime(DateAdd(DateInterval.Minute, dtDifference.TotalMinutes, Convert.ToDateTime(dtpST.Text)))
@@ -481,7 +487,9 @@ Partial Public Class Report_Builder
             EnableESignatureControls(True)
 
         Catch ex As Exception
-            'do nothing
+            tblControls.Visible = False
+            pnlNoSelection.Visible = True
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
