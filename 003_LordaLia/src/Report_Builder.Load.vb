@@ -218,11 +218,11 @@ Partial Public Class Report_Builder
             SetDefaultControls()
             tmrFocus.Enabled = True
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         Finally
             DisplayPleaseWaitControl(frmWait, False)
         End Try
-        If ApplicationSetup_DT.Rows(0).Item("AllowResize") & "" = "N" Then
+        If ApplicationSetup_DT IsNot Nothing AndAlso ApplicationSetup_DT.Rows(0).Item("AllowResize") & "" = "N" Then
             Me.TopMost = True
         End If
     End Sub
