@@ -110,13 +110,16 @@ Partial Public Class Report_Builder
                         ' fails.
                         If Not strTempString = String.Empty Then strQuery &= vbCrLf & " UNION ALL " & strTempString
 
+                        ' DESC puts the greatest end value in row 0.
+                        strQuery &= " ORDER BY BatchEndDateTime DESC"
+
                         ' A failed query is only logged; the times keep their previous values.
                         MyTempDataTable = GetSQLDataTable(strQuery, strSQlConnectionString, True, OutEx)
 
                         If Not OutEx Is Nothing Then
                             If sender.name.ToString.ToUpper.Contains("BHN") Then
                                 WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "BatchNo Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), String.Empty, OutEx.Message)
-                            ElseIf sender.name.ToString.ToUpper.Contains("LOT") Then
+                            ElseIf sender.name.ToString.ToUpper.Contains("LN") Then
                                 WriteErrorLogFileXml("Lot", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "LotNo Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), String.Empty, OutEx.Message)
                             End If
                             OutEx = Nothing
@@ -125,7 +128,7 @@ Partial Public Class Report_Builder
                             ' message.
                             If sender.name.ToString.ToUpper.Contains("BHN") Then
                                 WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "BatchNo Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), String.Empty, String.Empty)
-                            ElseIf sender.name.ToString.ToUpper.Contains("LOT") Then
+                            ElseIf sender.name.ToString.ToUpper.Contains("LN") Then
                                 WriteErrorLogFileXml("Lot", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "LotNo Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), String.Empty, String.Empty)
                             End If
                         End If
@@ -133,7 +136,7 @@ Partial Public Class Report_Builder
                         If Not MyTempDataTable Is Nothing Then
                             If MyTempDataTable.Rows.Count > 0 Then
                                 ' The start comes from the item's Tag and the end from the first
-                                ' row returned. This query has no ORDER BY.
+                                ' row returned, which holds the greatest end value.
                                 dtpST.Text = TranslateDateTime(cmbBHN.SelectedItem.Tag.ToString & "")
                                 dtpET.Text = TranslateDateTime(MyTempDataTable.Rows(0).Item("BatchEndDateTime") & "")
                             End If
@@ -174,11 +177,11 @@ Partial Public Class Report_Builder
                 MyTempDataTable = GetSQLDataTable(strQuery, strSQlConnectionString, True, OutEx)
 
                 If Not OutEx Is Nothing Then
-                    WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "Batch Selection Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), TranslateDateTime(cmbBHN.SelectedItem.Tag.ToString & "") & "," & TranslateDateTime(MyTempDataTable.Rows(0).Item("BatchEndDateTime") & ""), OutEx.Message)
+                    WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "Batch Selection Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), TranslateDateTime(cmbBHN.SelectedItem.Tag.ToString & "") & "," & If(Not MyTempDataTable Is Nothing AndAlso MyTempDataTable.Rows.Count > 0, TranslateDateTime(MyTempDataTable.Rows(0).Item("BatchEndDateTime") & ""), String.Empty), OutEx.Message)
 
                     OutEx = Nothing
                 Else
-                    WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "Batch Selection Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), TranslateDateTime(cmbBHN.SelectedItem.Tag.ToString & "") & "," & TranslateDateTime(MyTempDataTable.Rows(0).Item("BatchEndDateTime") & ""), String.Empty)
+                    WriteErrorLogFileXml("Batch", MySourceTypeDataTable.Rows(0).Item("SourceAlias").ToString, "Batch Selection Change", Encrypt(strSQlConnectionString), Encrypt(strQuery), TranslateDateTime(cmbBHN.SelectedItem.Tag.ToString & "") & "," & If(Not MyTempDataTable Is Nothing AndAlso MyTempDataTable.Rows.Count > 0, TranslateDateTime(MyTempDataTable.Rows(0).Item("BatchEndDateTime") & ""), String.Empty), String.Empty)
                 End If
 
 
@@ -210,7 +213,7 @@ Partial Public Class Report_Builder
         ElseIf (MySourceTypeDataTable.Rows(0).Item("SourceType") = "SQL" Or MySourceTypeDataTable.Rows(0).Item("SourceType") = "SQL_CSV") Then
             ' Min and max of the same column give the start and the end. The filter uses the
             ' sender, so it works for both the batch and the lot combo.
-            If ((MySourceTypeDataTable.Rows(0).Item("StringDataTable") & "" = MySourceTypeDataTable.Rows(0).Item("DigitalDataTable") & "") And MySourceTypeDataTable.Rows(0).Item("StringDataTable").ToString <> String.Empty) AndAlso (MySourceTypeDataTable.Rows(0).Item("CustomQuery") & "" = String.Empty) Then
+            If ((MySourceTypeDataTable.Rows(0).Item("StringDataTable") & "" = MySourceTypeDataTable.Rows(0).Item("DigitalDataTable") & "") And MySourceTypeDataTable.Rows(0).Item("StringDataTable").ToString <> String.Empty) AndAlso (MySourceTypeDataTable.Rows(0).Item("CustomQuery") & "" = String.Empty) AndAlso sender.SelectedIndex >= 0 Then
                 strQuery = " SELECT Min(" & MySourceTypeDataTable.Rows(0).Item("StringDataTable") & ") As BatchStartDateTime, Max(" & MySourceTypeDataTable.Rows(0).Item("StringDataTable") & ") As BatchEndDateTime  FROM " & MySourceTypeDataTable.Rows(0).Item("DataTable")
                 If MySourceTypeDataTable.Rows(0).Item("TagIdValueCol") & "" <> String.Empty Then
                     strQuery &= " WHERE " & MySourceTypeDataTable.Rows(0).Item("TagIdValueCol") & " ='" & Replace(sender.SelectedItem.Value & "", "'", "''") & "'"
@@ -259,7 +262,7 @@ Partial Public Class Report_Builder
 
                 ' The start comes from the item's Tag, or from the current time when there is no
                 ' Tag.
-                If Not sender.Items(sender.SelectedIndex).Tag Is Nothing Then
+                If sender.SelectedIndex >= 0 AndAlso Not sender.Items(sender.SelectedIndex).Tag Is Nothing Then
                     dtpST.Text = TranslateDateTime(sender.Items(sender.SelectedIndex).Tag.ToString)
                 Else
                     dtpST.Text = TranslateDateTime(Now)
