@@ -239,15 +239,15 @@ Partial Public Class Report_Builder
             ' An "All" entry in any report row shows every top-level unit, whatever the other rows
             ' list.
             If strUnitid.Contains("All") = True Then
-                strQuery = "SELECT UnitId,UnitName,UnitCode,UnitDesc From Units Where GroupLevel =0"
+                strQuery = "SELECT UnitId,UnitName,UnitCode,UnitDesc,UnitSrNo From Units Where GroupLevel =0"
             Else
                 ' This part returns listed units that are top-level. The union below adds the
                 ' parent group of each listed sub-unit, so a user given only a sub-unit can still
                 ' reach its parent.
-                strQuery = "SELECT UnitId,UnitName,UnitCode,UnitDesc From Units Where (UnitId in (" & strUnitid & ") And GroupLevel =0)"
-                strQuery += " UNION ALL "
+                strQuery = "SELECT UnitId,UnitName,UnitCode,UnitDesc,UnitSrNo From Units Where (UnitId in (" & strUnitid & ") And GroupLevel =0)"
+                strQuery += " UNION "
 
-                strQuery = strQuery & " SELECT DISTINCT U.UnitId,U.UnitName,U.UnitCode,U.UnitDesc From Units U 
+                strQuery = strQuery & " SELECT DISTINCT U.UnitId,U.UnitName,U.UnitCode,U.UnitDesc,U.UnitSrNo From Units U 
                     INNER JOIN Units SU ON U.UnitId = SU.UnitGroupId WHERE (SU.UnitId in (" & strUnitid & "))"
             End If
             ' Wrapping the union lets one ORDER BY apply to the combined rows.
@@ -396,8 +396,8 @@ Partial Public Class Report_Builder
             End If
             Try
                 ' If no tag row has this CustomFunction, FirstOrDefault returns Nothing and the
-                ' next line throws. The empty Catch then leaves the interval form hidden without a
-                ' message.
+                ' next line throws. The Catch then shows the error message and the interval form
+                ' stays hidden.
                 myCustomParamRow = Reports_Tag_DataTable.Select("CustomFunction = 'Quadano_Process_RMG'").FirstOrDefault()
                 frmSolbebex_Log_Interval_RMG.strCustomparameter = myCustomParamRow("CustomFunction_Parameter").ToString
                 frmSolbebex_Log_Interval_RMG.strBatchStartDateTime = dtpST.Text.ToString
@@ -410,6 +410,7 @@ Partial Public Class Report_Builder
                 frmSolbebex_Log_Interval_RMG.BringToFront()
                 frmSolbebex_Log_Interval_RMG.Visible = True
             Catch ex As Exception
+                MsgBox(ex.Message, vbInformation, strApplicationName)
             End Try
 
         End If
