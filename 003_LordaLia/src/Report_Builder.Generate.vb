@@ -372,7 +372,7 @@ Partial Public Class Report_Builder
         End If
         If pnlU.Visible Then
             ' Index 0 ("none") is stored as empty strings, matching the validation above.
-            If cmbU.SelectedIndex = 0 Then
+            If cmbU.SelectedIndex <= 0 Then
                 ReportFormDataTable.Rows(0)("UnitId") = String.Empty
                 ReportFormDataTable.Rows(0)("Unit_Name") = String.Empty
             Else
@@ -381,7 +381,7 @@ Partial Public Class Report_Builder
             End If
             ' The item Tag holds code and description separated by "^". It needs at least one "^",
             ' or strStringArray(1) is out of range.
-            strString = IIf(cmbU.Items.Item(cmbU.SelectedIndex).Tag Is Nothing, String.Empty, cmbU.Items.Item(cmbU.SelectedIndex).Tag)
+            strString = If(cmbU.SelectedIndex < 0 OrElse cmbU.Items.Item(cmbU.SelectedIndex).Tag Is Nothing, String.Empty, cmbU.Items.Item(cmbU.SelectedIndex).Tag)
             If strString <> String.Empty Then
                 strStringArray = strString.Split("^")
                 ReportFormDataTable.Rows(0)("Unit_Code") = strStringArray(0)
@@ -397,14 +397,14 @@ Partial Public Class Report_Builder
             ReportFormDataTable.Rows(0)("Unit_Desc") = String.Empty
         End If
         If pnlSU.Visible Then
-            If cmbSU.SelectedIndex = 0 Then
+            If cmbSU.SelectedIndex <= 0 Then
                 ReportFormDataTable.Rows(0)("Sub_UnitId") = String.Empty
                 ReportFormDataTable.Rows(0)("Sub_Unit_Name") = String.Empty
             Else
                 ReportFormDataTable.Rows(0)("Sub_UnitId") = cmbSU.SelectedItem.Value
                 ReportFormDataTable.Rows(0)("Sub_Unit_Name") = cmbSU.Text
             End If
-            If cmbSU.Items.Item(cmbSU.SelectedIndex).Tag Is Nothing Then
+            If cmbSU.SelectedIndex < 0 OrElse cmbSU.Items.Item(cmbSU.SelectedIndex).Tag Is Nothing Then
                 strString = String.Empty
             Else
                 strString = cmbSU.Items.Item(cmbSU.SelectedIndex).Tag
@@ -424,14 +424,14 @@ Partial Public Class Report_Builder
             ReportFormDataTable.Rows(0)("Sub_Unit_Desc") = String.Empty
         End If
         If pnlPR.Visible Then
-            If cmbPR.SelectedIndex = 0 Then
+            If cmbPR.SelectedIndex <= 0 Then
                 ReportFormDataTable.Rows(0)("ProductId") = String.Empty
                 ReportFormDataTable.Rows(0)("ProductName") = String.Empty
             Else
                 ReportFormDataTable.Rows(0)("ProductId") = cmbPR.SelectedItem.Value
                 ReportFormDataTable.Rows(0)("ProductName") = cmbPR.Text
             End If
-            ReportFormDataTable.Rows(0)("ProductCode") = IIf(cmbPR.Items.Item(cmbPR.SelectedIndex).Tag Is Nothing, String.Empty, cmbPR.Items.Item(cmbPR.SelectedIndex).Tag)
+            ReportFormDataTable.Rows(0)("ProductCode") = If(cmbPR.SelectedIndex < 0 OrElse cmbPR.Items.Item(cmbPR.SelectedIndex).Tag Is Nothing, String.Empty, cmbPR.Items.Item(cmbPR.SelectedIndex).Tag)
         Else
             ReportFormDataTable.Rows(0)("ProductId") = String.Empty
             ReportFormDataTable.Rows(0)("ProductName") = String.Empty
@@ -497,7 +497,11 @@ Partial Public Class Report_Builder
         End If
         If pnlSH.Visible Then
             ' Shift start and end reuse the same dtpST/dtpET pickers as the batch times.
-            ReportFormDataTable.Rows(0)("ShiftId") = cmbSH.SelectedItem.Value
+            If cmbSH.SelectedItem Is Nothing Then
+                ReportFormDataTable.Rows(0)("ShiftId") = String.Empty
+            Else
+                ReportFormDataTable.Rows(0)("ShiftId") = cmbSH.SelectedItem.Value
+            End If
             ReportFormDataTable.Rows(0)("ShiftName") = cmbSH.Text
             ReportFormDataTable.Rows(0)("ShiftStartTime") = TranslateDateTime(dtpST.Text)
             ReportFormDataTable.Rows(0)("ShiftEndTime") = TranslateDateTime(dtpET.Text)
