@@ -76,7 +76,7 @@ Public NotInheritable Class Report_Schedule
     ''' <summary>
     ''' Loads the report's tag cells and graph series tags into Reports_Tag_DataTable, ordered by
     ''' table, row and column. A sub unit takes precedence over a unit, and unit-less tags are
-    ''' always included. Errors are shown in a message box, not the schedule log.
+    ''' always included. Errors are logged and rethrown, so GenerateReport skips the report.
     ''' </summary>
     Private Sub PopulateTagDataTable()
         Try
@@ -137,7 +137,8 @@ Public NotInheritable Class Report_Schedule
                 Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & strWhereCondition & " UNION ALL " & strTotalizerGraphQuery & strTotalizerGraphQueryWhereCondition & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Information, "GETTING TAG DETAILS")
+            UpdateScheduleLog("GETTING TAG DETAILS: " & ex.Message, "Schedule")
+            Throw
         End Try
     End Sub
 #End Region
@@ -214,7 +215,7 @@ Public NotInheritable Class Report_Schedule
                             ReportFormDataTable.Rows(0).Item("Unit_Desc") = String.Empty
 
 
-                            If Reports_Schedule_Details_DT.Rows(0).Item("UnitId") & "" <> String.Empty Then
+                            If Reports_Schedule_Details_DT.Rows(intLoop).Item("UnitId") & "" <> String.Empty Then
                                 ReportFormDataTable.Rows(0).Item("UnitId") = Reports_Schedule_Details_DT.Rows(intLoop).Item("UnitId") & ""
                                 Temp_DT = GetSQLiteDataTable("SELECT * FROM Units WHERE UnitId=" & Reports_Schedule_Details_DT.Rows(intLoop).Item("UnitId"), strConfigDBName, True)
                                 If Not Temp_DT Is Nothing Then
@@ -234,7 +235,7 @@ Public NotInheritable Class Report_Schedule
                             ReportFormDataTable.Rows(0).Item("Sub_Unit_Name") = String.Empty
                             ReportFormDataTable.Rows(0).Item("Sub_Unit_Code") = String.Empty
                             ReportFormDataTable.Rows(0).Item("Sub_Unit_Desc") = String.Empty
-                            If Reports_Schedule_Details_DT.Rows(0).Item("Sub_UnitId") & "" <> String.Empty Then
+                            If Reports_Schedule_Details_DT.Rows(intLoop).Item("Sub_UnitId") & "" <> String.Empty Then
                                 ReportFormDataTable.Rows(0).Item("Sub_UnitId") = Reports_Schedule_Details_DT.Rows(intLoop).Item("Sub_UnitId") & ""
                                 Temp_DT = GetSQLiteDataTable("SELECT * FROM Units WHERE UnitId=" & Reports_Schedule_Details_DT.Rows(intLoop).Item("Sub_UnitId"), strConfigDBName, True)
                                 If Not Temp_DT Is Nothing Then
@@ -297,33 +298,33 @@ Public NotInheritable Class Report_Schedule
                             End Try
 #End Region
 
-                            ' Log interval, graph filter and AddOn values always come from the
-                            ' first detail row and are shared by every pass.
-                            If Reports_Schedule_Details_DT.Rows(0).Item("LogIntervalType") & "" = "M" Then
-                                ReportFormDataTable.Rows(0).Item("LogIntervalType") = Reports_Schedule_Details_DT.Rows(0).Item("LogIntervalType").ToString
-                                ReportFormDataTable.Rows(0).Item("LogInterval") = Reports_Schedule_Details_DT.Rows(0).Item("LogInterval") & " (In Min)"
+                            ' Log interval, graph filter and AddOn values come from the current
+                            ' detail row.
+                            If Reports_Schedule_Details_DT.Rows(intLoop).Item("LogIntervalType") & "" = "M" Then
+                                ReportFormDataTable.Rows(0).Item("LogIntervalType") = Reports_Schedule_Details_DT.Rows(intLoop).Item("LogIntervalType").ToString
+                                ReportFormDataTable.Rows(0).Item("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop).Item("LogInterval") & " (In Min)"
                                 ' intLogInterval is in seconds. Example: "M" with LogInterval 5
                                 ' gives 300. Val gives 0 for non-numeric text, and an unknown type
                                 ' falls back to 1 second.
-                                intLogInterval = Val(Reports_Schedule_Details_DT.Rows(0).Item("LogInterval")) * 60
-                            ElseIf Reports_Schedule_Details_DT.Rows(0).Item("LogIntervalType") & "" = "S" Then
-                                ReportFormDataTable.Rows(0).Item("LogIntervalType") = Reports_Schedule_Details_DT.Rows(0).Item("LogIntervalType").ToString
-                                ReportFormDataTable.Rows(0).Item("LogInterval") = Reports_Schedule_Details_DT.Rows(0).Item("LogInterval") & " (In Sec)"
-                                intLogInterval = Reports_Schedule_Details_DT.Rows(0).Item("LogInterval")
+                                intLogInterval = Val(Reports_Schedule_Details_DT.Rows(intLoop).Item("LogInterval")) * 60
+                            ElseIf Reports_Schedule_Details_DT.Rows(intLoop).Item("LogIntervalType") & "" = "S" Then
+                                ReportFormDataTable.Rows(0).Item("LogIntervalType") = Reports_Schedule_Details_DT.Rows(intLoop).Item("LogIntervalType").ToString
+                                ReportFormDataTable.Rows(0).Item("LogInterval") = Reports_Schedule_Details_DT.Rows(intLoop).Item("LogInterval") & " (In Sec)"
+                                intLogInterval = Reports_Schedule_Details_DT.Rows(intLoop).Item("LogInterval")
                             Else
                                 ReportFormDataTable.Rows(0).Item("LogIntervalType") = "S"
                                 ReportFormDataTable.Rows(0).Item("LogInterval") = 1
                                 intLogInterval = 1
                             End If
                             ReportFormDataTable.Rows(0).Item("CurrentUser") = "Auto Schedule"
-                            ReportFormDataTable.Rows(0).Item("GraphFilterOption") = Reports_Schedule_Details_DT.Rows(0).Item("GraphFilterOption") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn1") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn1") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn2") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn2") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn3") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn3") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn4") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn4") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn5") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn5") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn6") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn6") & ""
-                            ReportFormDataTable.Rows(0).Item("AddOn7") = Reports_Schedule_Details_DT.Rows(0).Item("AddOn7") & ""
+                            ReportFormDataTable.Rows(0).Item("GraphFilterOption") = Reports_Schedule_Details_DT.Rows(intLoop).Item("GraphFilterOption") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn1") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn1") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn2") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn2") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn3") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn3") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn4") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn4") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn5") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn5") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn6") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn6") & ""
+                            ReportFormDataTable.Rows(0).Item("AddOn7") = Reports_Schedule_Details_DT.Rows(intLoop).Item("AddOn7") & ""
 
                             ReportFormDataTable.Rows(0).Item("LotNo") = String.Empty
                             ReportFormDataTable.Rows(0).Item("LotId") = String.Empty
@@ -541,8 +542,6 @@ Public NotInheritable Class Report_Schedule
     ''' their flags are "1".
     ''' </summary>
     Private Sub SendEmail(strEmailFilePath As String)
-        SmtpServer = New SmtpClient()
-        mail = New MailMessage()
         If SMTP_Config_DT Is Nothing Then
             UpdateScheduleLog("SMTP CONFIG NOT DEFINED", "Schedule")
             Exit Sub
@@ -551,26 +550,27 @@ Public NotInheritable Class Report_Schedule
             UpdateScheduleLog("SMTP CONFIG NOT CONFIGURED", "Schedule")
             Exit Sub
         Else
+            SmtpServer = New SmtpClient()
+            mail = New MailMessage()
 
             If Not SMTP_Config_DT.Rows(0).Item("SMTPAuthentication").ToString = "1" Then
                 'do nothing
             Else
                 SmtpServer.Credentials = New System.Net.NetworkCredential(SMTP_Config_DT.Rows(0).Item("SMTPUserName").ToString, SMTP_Config_DT.Rows(0).Item("SMTPPassword").ToString)
             End If
-            ' Port and host are set outside the Try, so a bad value propagates to MoveFile and is
-            ' logged as a copy failure.
-            SmtpServer.Port = SMTP_Config_DT.Rows(0).Item("SMTPPort")
-            SmtpServer.Host = SMTP_Config_DT.Rows(0).Item("SMTPAddress")
-            If SMTP_Config_DT.Rows(0).Item("SMTPSSL").ToString = "1" Then
-                SmtpServer.EnableSsl = True
-            Else
-                SmtpServer.EnableSsl = False
-            End If
-
-            ' Recipients are comma separated. An empty entry, for example from a trailing comma,
-            ' makes To.Add throw, so the error is logged and nothing is sent.
-            Emailaddr = Reports_Schedule_DT.Rows(0).Item("EmailAddress").ToString.Split(",")
             Try
+                ' Port and host are set inside the Try, so a bad value is logged as a mail error.
+                SmtpServer.Port = SMTP_Config_DT.Rows(0).Item("SMTPPort")
+                SmtpServer.Host = SMTP_Config_DT.Rows(0).Item("SMTPAddress")
+                If SMTP_Config_DT.Rows(0).Item("SMTPSSL").ToString = "1" Then
+                    SmtpServer.EnableSsl = True
+                Else
+                    SmtpServer.EnableSsl = False
+                End If
+
+                ' Recipients are comma separated. An empty entry, for example from a trailing comma,
+                ' makes To.Add throw, so the error is logged and nothing is sent.
+                Emailaddr = Reports_Schedule_DT.Rows(0).Item("EmailAddress").ToString.Split(",")
                 mail.From = New MailAddress(SMTP_Config_DT.Rows(0).Item("SMTPEmail"), "System Email", System.Text.Encoding.UTF8)
                 For to_send As Integer = 0 To Emailaddr.Length - 1
                     mail.To.Add(Emailaddr(to_send))
@@ -750,9 +750,11 @@ Public NotInheritable Class Report_Schedule
         Dim filePath As String = String.Empty
         Dim strFileName As String = String.Empty
         Try
-            If strScheduleType = "D" Or strScheduleType = "W" Then
-                ' "W" uses the daily stamp two days back, not two weeks back.
+            If strScheduleType = "D" Then
                 strFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.Day, -2, Now)), "DDMMYYYY")
+            ElseIf strScheduleType = "W" Then
+                ' "W" uses the daily stamp two weeks back.
+                strFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.WeekOfYear, -2, Now)), "DDMMYYYY")
             ElseIf strScheduleType = "M" Then
                 strFileName = TranslateDate(Convert.ToDateTime(DateAdd(DateInterval.Month, -2, Now)), "MMYYYY")
             ElseIf strScheduleType = "Y" Then
@@ -800,9 +802,12 @@ Public NotInheritable Class Report_Schedule
 
         UpdateScheduleLog("SCHEDULE LOG STARTED FOR " & Reports_Schedule_DT.Rows(0).Item("ScheduleName"), "Schedule")
         strReportIds = Reports_Schedule_DT.Rows(0).Item("ReportIds").ToString.Split(",")
-        ' The resume point is the date of the last run plus the time of day from ScheduleDateTime.
+        ' The resume point is the date of the last run plus the time of day from ScheduleDateTime,
+        ' or ScheduleDateTime itself when no run is stored yet.
         If Reports_Schedule_DT.Rows(0).Item("LastScheduleExecDate") & "" <> "" Then
             strLastScheduleExecDate = TranslateDate(Reports_Schedule_DT.Rows(0).Item("LastScheduleExecDate")) & " " & TranslateTime(Reports_Schedule_DT.Rows(0).Item("ScheduleDateTime"))
+        Else
+            strLastScheduleExecDate = TranslateDate(Reports_Schedule_DT.Rows(0).Item("ScheduleDateTime")) & " " & TranslateTime(Reports_Schedule_DT.Rows(0).Item("ScheduleDateTime"))
         End If
         UpdateScheduleLog("GET LastScheduleExecDate:- " & strLastScheduleExecDate.ToString, "Schedule")
 
@@ -851,12 +856,12 @@ Public NotInheritable Class Report_Schedule
                 ElseIf Reports_Schedule_DT.Rows(0).Item("ScheduleType") = "M" Then
                     ' Monthly reports cover the whole calendar month before the start date.
                     ' Example: a start of day 5 of March at 06:00 goes back to day 5 of February,
-                    ' then becomes 1 February 00:00 to 28 February 00:00. New DateTime carries no
-                    ' time, so the window ends at midnight at the start of the last day.
+                    ' then becomes 1 February 00:00 to 28 February 23:59:59, the last second of
+                    ' the last day, as Report_Builder's month window.
                     If Not Reports_Schedule_DT.Rows(0).Item("ReportType").ToString.Contains("DB") Then
                         strReportFilterToDateTime = TranslateDateTime(DateAdd(DateInterval.Month, -1, Convert.ToDateTime(strReportFilterFromDateTime)))
                         strReportFilterFromDateTime = TranslateDateTime(New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, 1))
-                        strReportFilterToDateTime = TranslateDateTime((New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, DateTime.DaysInMonth(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month))))
+                        strReportFilterToDateTime = TranslateDateTime((New DateTime(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month, DateTime.DaysInMonth(Convert.ToDateTime(strReportFilterToDateTime).Year, Convert.ToDateTime(strReportFilterToDateTime).Month))).AddDays(1).AddSeconds(-1))
                     Else
                         ' Monthly backups get a zero-length window. For "DBT", BackupDatabase
                         ' deletes rows up to this end value.
@@ -888,8 +893,13 @@ Public NotInheritable Class Report_Schedule
                 End If
                 ' The next pass starts on the date of the window end plus one minute, at the
                 ' schedule's time of day. Example: daily with DataDays 1, a window of day 10 06:00
-                ' to day 11 06:00 gives 11 06:01, so the next start is day 11 06:00.
-                strLastScheduleExecDate = DateAdd(DateInterval.Minute, 1, Convert.ToDateTime(strReportFilterToDateTime))
+                ' to day 11 06:00 gives 11 06:01, so the next start is day 11 06:00. Monthly
+                ' reports instead move the start forward one month.
+                If Reports_Schedule_DT.Rows(0).Item("ScheduleType") = "M" AndAlso Not Reports_Schedule_DT.Rows(0).Item("ReportType").ToString.Contains("DB") Then
+                    strLastScheduleExecDate = DateAdd(DateInterval.Month, 1, Convert.ToDateTime(TranslateDateTime(strLastScheduleExecDate)))
+                Else
+                    strLastScheduleExecDate = DateAdd(DateInterval.Minute, 1, Convert.ToDateTime(strReportFilterToDateTime))
+                End If
                 strLastScheduleExecDate = TranslateDateTime(strLastScheduleExecDate)
                 If Reports_Schedule_DT.Rows(0).Item("ReportType").ToString.Contains("DBT") Then
                     strLastScheduleExecDate = TranslateDate(strLastScheduleExecDate) & " 23:59:59"

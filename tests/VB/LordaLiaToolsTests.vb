@@ -88,6 +88,49 @@ Public Class LordaLiaToolsTests
         End Using
     End Sub
 
+    ''' <summary>Schedular.exe's run in the test host, on schedule strId.</summary>
+    Private Shared Sub RunSchedule(ByVal strId As String)
+        Dim frmSchedule As New LordaLia.Report_Schedule
+        Dim objFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        frmSchedule.GetType.GetField("strArgumentsParameter", objFlags).SetValue(frmSchedule, strId)
+        frmSchedule.GetType.GetMethod("BackgroundWorker1_DoWork", objFlags).Invoke(frmSchedule, {Nothing, Nothing})
+    End Sub
+
+    <Fact>
+    Public Sub ReportSchedule_BacksUpOnTheFirstRunOfAScheduleWithoutALastRun()
+        AldeBexUi.Prepare()
+        Using objServer As New SqlServerPort
+            SqlSource(36, "SQL", objServer)
+            Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, CreateDate) " &
+                "VALUES (7, 'First Backup', 'DB', '36', 'D', '" & Today.ToString("yyyy-MM-dd") & " 01:00:00', 1, '" & Root("Backup") & "', '0', '" & Today.ToString("yyyy-MM-dd") & "')")
+            RunSchedule("7")
+            Assert.True(objServer.PreLogins > 0)
+        End Using
+    End Sub
+
+    ''' <summary>A monthly schedule two months behind makes its passes and stores the run two months on.</summary>
+    <Fact>
+    Public Sub ReportSchedule_MonthlyRunMovesTheLastRunForward()
+        AldeBexUi.Prepare()
+        Dim dtLast As Date = Today.AddMonths(-2)
+        Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, LastScheduleExecDate, CreateDate) " &
+            "VALUES (8, 'Monthly Log', 'DL', '9', 'M', '2024-01-01 06:00:00', 1, '" & DefineReport() & "', '0', '" & dtLast.ToString("yyyy-MM-dd") & "', '" & Today.ToString("yyyy-MM-dd") & "')")
+        RunSchedule("8")
+        Assert.Equal(dtLast.AddMonths(1).AddMonths(1).AddHours(6), CDate(AldeBexUi.Query("SELECT LastScheduleExecDate FROM Reports_Schedule WHERE ScheduleId=8").Rows(0)(0)))
+    End Sub
+
+    ''' <summary>A daily schedule whose second detail row names Line 1 files that row's report under Line 1.</summary>
+    <Fact>
+    Public Sub ReportSchedule_FilesEachDetailRowUnderItsOwnUnit()
+        AldeBexUi.Prepare()
+        Dim strFolder As String = DefineReport()
+        Config("INSERT INTO Reports_Schedule (ScheduleId, ScheduleName, ReportType, ReportIds, ScheduleType, ScheduleDateTime, DataDays, FolderPath, EmailOption, LastScheduleExecDate, CreateDate) " &
+            "VALUES (9, 'Unit Logs', 'DL', '9', 'D', '2024-01-01 06:00:00', 1, '" & strFolder & "', '0', '" & Today.AddDays(-1).ToString("yyyy-MM-dd") & "', '" & Today.ToString("yyyy-MM-dd") & "');" &
+            "INSERT INTO Reports_Schedule_Details (ScheduleId, UnitId, LogIntervalType, LogInterval) VALUES (9, NULL, 'M', '60'), (9, '5', 'M', '60')")
+        RunSchedule("9")
+        Assert.Contains(Directory.GetFiles(strFolder, "*.pdf", SearchOption.AllDirectories), Function(f) Path.GetFileName(f).Contains("_Line_1_"))
+    End Sub
+
     <Fact>
     Public Sub ReportSchedule_UnlicensedDeletesTheTaskOfAScheduleOlderThanSevenDays()
         AldeBexUi.Prepare()
