@@ -163,7 +163,7 @@ Partial Class Restore_DataBase
         '
         Me.txtFilePath.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!)
         Me.txtFilePath.Location = New System.Drawing.Point(164, 11)
-        Me.txtFilePath.MaxLength = 25
+        Me.txtFilePath.MaxLength = Integer.MaxValue
         Me.txtFilePath.Multiline = False
         Me.txtFilePath.Name = "txtFilePath"
         Me.txtFilePath.Size = New System.Drawing.Size(368, 22)
@@ -359,7 +359,7 @@ Partial Class Restore_DataBase
         Me.txtPort.Cursor = System.Windows.Forms.Cursors.Hand
         Me.txtPort.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtPort.Location = New System.Drawing.Point(386, 141)
-        Me.txtPort.MaxLength = 4
+        Me.txtPort.MaxLength = 5
         Me.txtPort.Name = "txtPort"
         Me.txtPort.Size = New System.Drawing.Size(102, 22)
         Me.txtPort.TabIndex = 96
