@@ -121,7 +121,7 @@ Public Class Restore_DataBase
         End If
 
         If MsgBox("ARE YOU SURE YOU WANT TO RESTORE DATABASE?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        ' Restoring as active needs two more confirmations, because it drops and replaces the
+        ' Restoring as active needs two more confirmations, because it overwrites the
         ' database of the same name.
         If optActive.Checked = True Then
             If MsgBox("ARE YOU SURE YOU WANT TO RESTORE DATABASE AS ACTIVE DATABASE?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
@@ -182,14 +182,15 @@ Public Class Restore_DataBase
 
             If Not MyDataTable Is Nothing AndAlso MyDataTable.Rows.Count > 0 Then
                 ' SINGLE_USER WITH ROLLBACK IMMEDIATE disconnects other sessions and rolls back
-                ' their open transactions, so the DROP is not blocked by open connections.
+                ' their open transactions, so the RESTORE ... REPLACE is not blocked by open connections.
                 strQuery = "ALTER DATABASE [" & SQLName(strDataBaseName) & "] SET SINGLE_USER WITH
-                ROLLBACK IMMEDIATE;Drop DATABASE [" & SQLName(strDataBaseName) & "]"
+                ROLLBACK IMMEDIATE;"
                 strQuery = UpdateSQLTabelQuery(strQuery, strSQlConnectionString, True)
-                ' Failure is read from strSQlError, where empty means success. A failed drop stops
-                ' the restore before the backup is touched.
+                ' Failure is read from strSQlError, where empty means success. A failed switch to
+                ' single-user mode stops the restore before the backup is touched.
                 If Not strSQlError = String.Empty Then
                     MsgBox(strSQlError, MsgBoxStyle.Information, "CHECK IF DATABASE EXSIT")
+                    SQLConnection.Close()
                     cmdRestoreDB.Text = "&Restore Database"
                     cmdRestoreDB.Enabled = True
                     pnlWait.Visible = False
@@ -250,6 +251,9 @@ Public Class Restore_DataBase
 
                 If Not strSQlError = String.Empty Then
                     MsgBox(strSQlError, MsgBoxStyle.Information, "RESTORE DATABASE")
+                    ' The database kept by a failed restore is opened to its users again.
+                    UpdateSQLTabelQuery("ALTER DATABASE [" & SQLName(strDataBaseName) & "] SET MULTI_USER", strSQlConnectionString, False)
+                    SQLConnection.Close()
                     cmdRestoreDB.Text = "&Restore Database"
                     cmdRestoreDB.Enabled = True
                     pnlWait.Visible = False
@@ -284,12 +288,13 @@ Public Class Restore_DataBase
 
                         If Source_Config_DT Is Nothing OrElse Source_Config_DT.Rows.Count = 0 Then
                             WriteErrorLogFile("UNABLE TO FIND SOURCE ID:- " & Reports_Schedule_DT.Rows(0)("ReportIds").ToString.Split(",")(0).Trim)
-                        End If
+                        Else
 
                         ' This replaces the shared connection string with the one for the
                         ' scheduled source.
                         strSQlConnectionString = GetSqlconnectionString(Source_Config_DT.Rows(0)("SourceId"), False, Nothing)
                         Dim CallCustomFunction As New BradaRo.clsBackup_Custom(Reports_Schedule_DT.Rows(0)("CustomFunction"), "Database Restored Successfully.", strSQlConnectionString, intTimeOffSet)
+                        End If
 
                     End If
                 End If
