@@ -28,7 +28,7 @@ Public Class Solbebex_Log_Interval_RMG
             If grdCustomParameter.Rows.Count > 0 Then
                 For irow As Integer = 0 To grdCustomParameter.Rows.Count - 1
                     ' One empty or non-positive interval cancels the whole save. Text that CInt
-                    ' cannot parse throws, and the outer Catch ends the save silently.
+                    ' cannot parse throws, and the outer Catch ends the save with a message.
                     If IsDBNull(grdCustomParameter.Rows(irow).Cells(2).Value) OrElse CInt(grdCustomParameter.Rows(irow).Cells(2).Value) <= 0 Then
                         MsgBox("Interval Should Be Greater Than 0.", MsgBoxStyle.Information)
                         Exit Sub
@@ -41,15 +41,15 @@ Public Class Solbebex_Log_Interval_RMG
                 strProcess = strCustomparameter.Split("@")
                 ' Only the middle "@" segment is replaced. Example: "101@3#10@Z" with grid rows
                 ' 3/30 and 5/60 becomes "101@3#30,5#60@Z". Fewer than two "@" throws, and the
-                ' outer Catch drops the save without a message.
+                ' outer Catch drops the save with a message.
                 sIntervaloption = strProcess(0) + "@" + sIntervaloption + "@" + strProcess(2)
 
                 Dim irowcount As Integer
                 For irowcount = 0 To Reports_Tag_DataTable.Rows.Count - 1
                     Try
-                        If Reports_Tag_DataTable.Rows(irowcount).Item("CustomFunction") = "Quadano_Process_RMG" Then
-                            ' Every row with this custom function gets the same parameter, not
-                            ' just the tag whose id heads it.
+                        If Reports_Tag_DataTable.Rows(irowcount).Item("CustomFunction") = "Quadano_Process_RMG" AndAlso Reports_Tag_DataTable.Rows(irowcount).Item("CustomFunction_Parameter").ToString() = strCustomparameter Then
+                            ' The parameter belongs to the table, so every tag row of the table
+                            ' that carried the edited parameter gets it; other tables keep theirs.
                             Reports_Tag_DataTable.Rows(irowcount).Item("CustomFunction_Parameter") = sIntervaloption
                         End If
                     Catch ex As Exception
@@ -67,7 +67,7 @@ Public Class Solbebex_Log_Interval_RMG
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
     Private Sub btnGetProcess_Click(sender As Object, e As EventArgs) Handles btnGetProcess.Click
@@ -94,12 +94,12 @@ Public Class Solbebex_Log_Interval_RMG
         Dim argds As New DataSet
         Dim argTable As DataTable = Nothing
         ' In VB a Nothing string also equals String.Empty, so an unset parameter stops here too.
-        If strCustomparameter = String.Empty Then
+        If strCustomparameter = String.Empty OrElse strCustomparameter.Split("|")(0).Split("@").Length < 3 Then
             MsgBox("PLEASE CHECK CUSTOM PARAMETER ENTERED PROPERLY OR NOT!", MsgBoxStyle.Information)
             Exit Sub
         End If
 
-        ' The parameter must contain "@". Without one, Substring throws before the Try below.
+        ' The parameter must contain "@". The check above stops here before Substring runs.
         strItemID = strCustomparameter.Substring(0, strCustomparameter.IndexOf("@"))
         ' Only the text before the first "|" is split. Index 1 holds the "value#interval" pairs,
         ' e.g. "3#30,5#60".
@@ -181,9 +181,8 @@ Public Class Solbebex_Log_Interval_RMG
                                     ' message.
                                     argTable = argds.Tables(0).Select("ContinuousProcess='Y' or ContinuousProcess='y'").CopyToDataTable.Copy
                                     ' The leading comma lets Contains match a value at the start
-                                    ' of the list. It is a prefix test, so state 1 passes when
-                                    ' only 12 is listed, and the exact lookup below then returns
-                                    ' -1.
+                                    ' of the list. The test below adds a trailing comma, so only
+                                    ' whole values match.
                                     strProcessValue = "," & String.Join(",", argTable.AsEnumerable.Select(Function(r) r.Field(Of String)("ProcessValue")).ToArray)
                                     strProcessText = String.Join(",", argTable.AsEnumerable.Select(Function(r) r.Field(Of String)("ProcessText")).ToArray)
                                     For icntprocessCustomvalue = 0 To strCustomParameterArray1.Length - 1
@@ -192,7 +191,7 @@ Public Class Solbebex_Log_Interval_RMG
 
                                     strParameterText = strParameterText.TrimEnd(",")
                                     For icnt = 0 To dtTagValueTable.Rows.Count - 1
-                                        If strProcessValue.Contains("," & dtTagValueTable.Rows(icnt)("Value").ToString()) Then
+                                        If (strProcessValue & ",").Contains("," & dtTagValueTable.Rows(icnt)("Value").ToString() & ",") Then
 
                                             Try
                                                 indexofprocess = Array.IndexOf(strParameterText.Split(","), dtTagValueTable.Rows(icnt)("Value").ToString())
@@ -326,6 +325,7 @@ Public Class Solbebex_Log_Interval_RMG
             ' Column 0 is hidden and column 1 is read-only, so in practice only the interval cell
             ' gets the digit filter.
             If grdCustomParameter.CurrentCell.ColumnIndex > 0 Then
+                RemoveHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
                 AddHandler DirectCast(e.Control, TextBox).KeyPress, AddressOf TextBox_keyPress
             End If
         Catch ex As Exception
