@@ -173,7 +173,7 @@ Public NotInheritable Class SplashScreen
 
         ' "All" is replaced by the ids of every GroupLevel 1 unit.
         If strSelectedUnits(0) = "All" Then
-            ReDim strSelectedUnits(Units_DT.Rows.Count)
+            ReDim strSelectedUnits(Units_DT.Rows.Count - 1)
             For intUnit As Integer = 0 To Units_DT.Rows.Count - 1
                 strSelectedUnits(intUnit) = Units_DT.Rows(intUnit)("UnitId")
             Next
@@ -227,7 +227,7 @@ Public NotInheritable Class SplashScreen
                         strHH = strHH.Replace("{HHTag}", strTagConfigHH.Rows(0)("TagName")).Replace("{HH_TagConfigId}", strTagConfigHH.Rows(0)("TagConfigId"))
 
                     ElseIf RH_DT.Rows(j)("ColumnNo") = 3 Then
-                        strColumnName = "^ReportTag^.^{ControlId}^ ^=^ ^0^,^OFF^,^FieldValue^|^ReportTag^.^{ControlTagId}^ ^=^ ^1^,^ON^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^2^,^NO COMM^,^FieldValue^"
+                        strColumnName = "^ReportTag^.^{ControlId}^ ^=^ ^0^,^OFF^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^1^,^ON^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^2^,^NO COMM^,^FieldValue^"
                         strColumnName = strColumnName.Replace("{ControlId}", RH_DT.Rows(j)("ControlId"))
                         strQuery = "Cluster1." & Temp_DT.Rows(0)("UnitName") & "_ONOFF_STS"
                         TagConfig1_DT = TagConfig_DT.Select("TagName='" & strQuery & "'").CopyToDataTable
@@ -236,12 +236,12 @@ Public NotInheritable Class SplashScreen
                         ' The on/off column inserts an empty font condition and only colours by
                         ' state.
                         strLL = "||"
-                        strHH = "^ReportTag^.^{ControlId}^ ^=^ ^0^,^Red^,^FieldValue^|^ReportTag^.^{TagConfigId}^ ^=^ ^1^,^Green^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^2^,^Black^,^FieldValue^"
+                        strHH = "^ReportTag^.^{ControlId}^ ^=^ ^0^,^Red^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^1^,^Green^,^FieldValue^|^ReportTag^.^{ControlId}^ ^=^ ^2^,^Black^,^FieldValue^"
                         strHH = strHH.Replace("{ControlId}", RH_DT.Rows(j)("ControlId"))
                     End If
                     ' Controls already bound to a unit are skipped. Only shared controls get a
                     ' per-unit row.
-                    If RH_DT.Rows(j)("UnitId") & "" <> 0 Then
+                    If Val(RH_DT.Rows(j)("UnitId") & "") <> 0 Then
                         Continue For
                     End If
                     ' Values below follow this column order: the '0'/'1' after TagConfigId is
