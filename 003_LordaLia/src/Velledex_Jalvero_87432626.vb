@@ -160,7 +160,13 @@ Public Class Velledex_Jalvero_87432626
                     strMasterConn = GetSqlconnectionString_Temp(SqlConfiguration_DT.Rows(0)("SourceId"), "M", strDBName, False, OutEx)
                     ' The archive backup is taken before the drop. If the archive file already
                     ' exists, no new backup is written.
+                    intLoop = 0
+                    strFileName = String.Empty
                     Call BackupDatabase(strMasterConn, strDBName, "Y")
+                    If intLoop <> 1 AndAlso Not File.Exists(strFileName) Then
+                        UpdateScheduleLog("DeleteSqlStructure", "Unable To Archive Database " & strDBName, "MIS_Schedule")
+                        Exit Sub
+                    End If
                     strQuery = String.Empty
                     ' SINGLE_USER WITH ROLLBACK IMMEDIATE rolls back and disconnects other
                     ' sessions, so open connections do not block the DROP.
@@ -259,10 +265,10 @@ Public Class Velledex_Jalvero_87432626
                                         ' year table during this run. The carry-over row below is
                                         ' therefore written once, on the run that created the new
                                         ' year's table.
-                                        If blnflag = True Then
+                                        If blnflag = True AndAlso LastDatalog_DT IsNot Nothing AndAlso LastDatalog_DT.Rows.Count > 0 Then
 
                                             strYear = String.Empty
-                                            strYear = TranslateDateTime(LastDatalog_DT.Rows(0)("LogDateTime").ToString()).Split("-".ToCharArray())(0).ToString()
+                                            strYear = Convert.ToDateTime(LastDatalog_DT.Rows(0)("LogDateTime")).AddMonths(Convert.ToInt32(ConfigurationManager.AppSettings.Item("OffSet"))).Year.ToString()
                                             If strYear <> strCurrentDBDate Then
 
                                                 strInsertQuery = String.Empty
@@ -320,7 +326,7 @@ Public Class Velledex_Jalvero_87432626
                         End If
 
 
-                        MyTempTagTable = MyTempDataTable.Select("TagName = '" & MyTempDataTable.Rows(i)("TagName") & "'").CopyToDataTable()
+                        MyTempTagTable = MyTempDataTable.Select("TagName = '" & MyTempDataTable.Rows(i)("TagName").ToString().Replace("'", "''") & "'").CopyToDataTable()
 
                         UpdateScheduleLog("Process Data", "For Tag " & MyTempDataTable.Rows(i)("TagName").ToString(), "MIS_Schedule")
 
@@ -428,8 +434,8 @@ Public Class Velledex_Jalvero_87432626
                     strDBName = String.Empty
                     strCurrentDateTime = Format(CDate(Date.Now.ToString()), "yyyy-MM-dd HH:mm") + ":00"
                     strTempDateTime = Format(CDate(ZalnoLix.modGeneralFunctions.TranslateDate(Date.Now.Date.ToString()) & " " & ConfigurationManager.AppSettings("BackupTime")), "yyyy-MM-dd HH:mm") + ":00"
-                    ' The backed-up year comes from the clock, not from OffSet.
-                    strYear = TranslateDateTime(strCurrentDateTime).Split("-".ToCharArray())(0).ToString()
+                    ' The backed-up year is the OffSet year of strCurrentDBDate, the database in use.
+                    strYear = strCurrentDBDate
                     strDBName = "Velledex_Jalvero_" & strYear
                     strSQlConnectionString = GetSqlconnectionString_Temp(SqlConfiguration_DT.Rows(0)("SourceId"), "M", strDBName, False, OutEx)
                     ' Backs up once the time is past today's BackupTime, and BackupDatabase skips
@@ -476,9 +482,9 @@ Public Class Velledex_Jalvero_87432626
                         strQuery = String.Empty
 
 
-                        ' The target database follows the year of the reading, not
-                        ' strCurrentDBDate.
-                        strYear = TranslateDateTime(GetRawTagDetails.Rows(i)("LogDateTime").ToString).Split("-".ToCharArray)(0).ToString()
+                        ' The target database follows the year of the reading, shifted by
+                        ' OffSet months in the same way as strCurrentDBDate.
+                        strYear = Convert.ToDateTime(GetRawTagDetails.Rows(i)("LogDateTime")).AddMonths(Convert.ToInt32(ConfigurationManager.AppSettings.Item("OffSet"))).Year.ToString()
                         strDBName = "Velledex_Jalvero_" & strYear
 
                         strSQlConnectionString = GetSqlconnectionString_Temp(SqlConfiguration_DT.Rows(0)("SourceId"), "", strDBName, False, OutEx)
@@ -610,7 +616,7 @@ NextJalvero:
         strQuery = String.Empty
         Try
 
-            strQuery = "Select column_name As name FROM information_schema.columns WHERE table_name ='" & TableName & "'"
+            strQuery = "Select column_name As name FROM information_schema.columns WHERE table_name ='" & TableName & "' order by ordinal_position"
             MyDataTable = GetSQLDataTable(strQuery, strSQlConnectionString)
             If MyDataTable IsNot Nothing Then
                 If MyDataTable.Rows.Count > 0 Then
@@ -745,6 +751,9 @@ NextJalvero:
                         SqlCommandObj.Connection.Close()
                     Catch ex As Exception
                         OutEx = ex
+                        Exit Sub
+                    Finally
+                        SqlConnectionObj.Dispose()
                     End Try
                 End If
             End If
@@ -1020,9 +1029,10 @@ NextJalvero:
     ''' </summary>
     Private Function ExcelToDataSet(ByVal storePath As String) As DataSet
         Dim ExcelDS As New DataSet()
+        Dim excelStream As FileStream = Nothing
         Try
 
-            Dim excelStream As FileStream = File.Open(storePath, FileMode.Open, FileAccess.Read)
+            excelStream = File.Open(storePath, FileMode.Open, FileAccess.Read)
             Dim excelExtension = Path.GetExtension(storePath)
             Dim reader As IExcelDataReader = Nothing
             If excelExtension = ".xls" Then
@@ -1036,6 +1046,8 @@ NextJalvero:
         Catch ex As Exception
             UpdateScheduleLog("ExcelToDataSet", "ExcelToDataSet Failed:-" & ex.Message, "MIS_Schedule")
             ExcelDS = Nothing
+        Finally
+            If excelStream IsNot Nothing Then excelStream.Dispose()
         End Try
         Return ExcelDS
     End Function
