@@ -35,8 +35,8 @@ Module modFunctions
 
     Public Sub DisplayPleaseWaitControl(ByVal ucWait As UserControl, ByVal blnDisplayStatus As Boolean)
         'displays Please wait control or hides it
-        frmWait.Visible = blnDisplayStatus
-        frmWait.BringToFront()
+        ucWait.Visible = blnDisplayStatus
+        ucWait.BringToFront()
     End Sub
     Public Function AddESignatureControl(ByVal frmActive As Form) As ucESignature
         'creates dynamic control
@@ -77,7 +77,7 @@ Module modFunctions
     ' this code used for condensed report
     Public Function GetRowColIndex(ByVal tlp As TableLayoutPanel) As Point?
         Dim result As Point? = Nothing
-        Dim x As Point = Nothing
+        Dim x As Point = tlp.PointToClient(Control.MousePosition)
         ' Define variables
         Dim totalHeight As Integer = 0
         Dim totalWidth As Integer
@@ -270,8 +270,8 @@ Module modFunctions
         Dim endTime As TimeSpan = TimeSpan.Parse(strEndTime)
         ' Subtract one time from the other to get a TimeSpan
         Dim diff As TimeSpan = endTime - startTime
-        ' If the hours are not positive, assume it means "the next day"
-        If diff.Hours <= 0 Then diff += New TimeSpan(24, 0, 0)
+        ' If the difference is not positive, assume it means "the next day"
+        If diff.Ticks <= 0 Then diff += New TimeSpan(24, 0, 0)
 
         ' strFromDateTime is parsed with the current culture, and the duration is added to it in
         ' minutes.
@@ -297,7 +297,7 @@ Module modFunctions
         Try
             Dim iMaxWidth As Integer = cmbDropDown.DropDownWidth
             Dim iTmpWidth As Integer
-            Dim gFont As Graphics = cmbDropDown.CreateGraphics
+            Using gFont As Graphics = cmbDropDown.CreateGraphics
             Dim fFont As Font = cmbDropDown.Font
             'pad the scroll width
             Dim iPad As Integer = _
@@ -314,6 +314,7 @@ Module modFunctions
                     iMaxWidth = iTmpWidth
                 End If
             Next
+            End Using
 
             cmbDropDown.DropDownWidth = iMaxWidth
 
