@@ -94,7 +94,7 @@ Public Class ucESignature
             End If
         End If
         If (intCommentCategory = 1) Or (intCommentCategory = 3) Then
-            If cmbCommentCategory.SelectedIndex < 0 Then
+            If cmbCommentCategory.SelectedIndex < 1 Then
                 MsgBox("PLEASE SELECT COMMENT.", MsgBoxStyle.Information)
                 cmbCommentCategory.Focus()
                 Exit Sub
@@ -109,15 +109,15 @@ Public Class ucESignature
         intESignatureUserLevel = 1
         If Reports_ESignature_Log IsNot Nothing AndAlso Reports_ESignature_Log.Rows.Count > 0 Then
 
-            ' Levels 2 and 3 are chosen only when a log row is loaded and setup allows more than
-            ' one level. The first empty login column picks the level and its group setting. In
+            ' Levels 2 and 3 are chosen only when a log row is loaded and setup allows that
+            ' level. The first empty login column picks the level and its group setting. In
             ' every other case, including both L2 and L3 already filled, the signer is level 1 and
             ' a new row is inserted.
             If ApplicationSetup_DT.Rows(0)("ESignatureLevel") > 1 Then
                 If Reports_ESignature_Log.Rows(0)("LoginName_L2") & "" = String.Empty Then
                     strUserGroup = ApplicationSetup_DT.Rows(0)("EsignatureGroup2") & ""
                     intESignatureUserLevel = 2
-                ElseIf Reports_ESignature_Log.Rows(0)("LoginName_L3") & "" = String.Empty Then
+                ElseIf ApplicationSetup_DT.Rows(0)("ESignatureLevel") > 2 AndAlso Reports_ESignature_Log.Rows(0)("LoginName_L3") & "" = String.Empty Then
                     strUserGroup = ApplicationSetup_DT.Rows(0)("EsignatureGroup3") & ""
                     intESignatureUserLevel = 3
                 End If
@@ -187,7 +187,7 @@ Public Class ucESignature
                                 strUserGroups = strUserGroup.Split(",")
                                 ' Groups are always looked up on this machine, even for a domain
                                 ' user. IsMemberOf then tests that user against each local group.
-                                Dim principalContextForMachine As New PrincipalContext(ContextType.Machine)
+                                Using principalContextForMachine As New PrincipalContext(ContextType.Machine)
                                 intStep = 5
                                 For intLoop = 0 To strUserGroups.Length - 1
                                     WriteErrorLogFile("Application Group:-" & strUserGroups(intLoop).ToString)
@@ -206,6 +206,7 @@ Public Class ucESignature
                                         End If
                                     End Using
                                 Next
+                                End Using
                             End If
 
                             ' Without a group match the handler stops here, before any log write.
@@ -512,8 +513,19 @@ Public Class ucESignature
         pnlWait.BringToFront()
         Delay(1)
         If Not ApplicationSetup_DT Is Nothing AndAlso ApplicationSetup_DT.Rows.Count > 0 Then
-            ' intESignCurrLevel still holds the value from the previous pass (1 at first).
-            ' PopulateCommentCategory recalculates it only after the mode has been read here.
+            ' The current level is worked out from the loaded log row before its comment mode is
+            ' read here.
+            If Reports_ESignature_Log IsNot Nothing AndAlso Reports_ESignature_Log.Rows.Count > 0 Then
+                If Reports_ESignature_Log.Rows(0)("LoginName_L1") & "" = String.Empty Then
+                    intESignCurrLevel = 1
+                ElseIf Reports_ESignature_Log.Rows(0)("LoginName_L2") & "" = String.Empty Then
+                    intESignCurrLevel = 2
+                ElseIf Reports_ESignature_Log.Rows(0)("LoginName_L3") & "" = String.Empty Then
+                    intESignCurrLevel = 3
+                End If
+            Else
+                intESignCurrLevel = 1
+            End If
             If intESignCurrLevel = 1 Then
                 intCommentCategory = ApplicationSetup_DT.Rows(0)("ESignatureComment1")
             ElseIf intESignCurrLevel = 2 Then
