@@ -35,8 +35,8 @@ Public Class ucESignature_Log
 
     Private Sub cmdReport_Click(sender As Object, e As EventArgs) Handles cmdReport.Click
         Dim strPDFFileName As String
-        ' intRowIndex starts at 0, so the first row is used if nothing was clicked. Only a header
-        ' click sets -1.
+        ' intRowIndex is set back to 0 on each load, so the first row, which the grid selects, is
+        ' used if nothing was clicked. Only a header click sets -1.
         If intRowIndex < 0 Then
             MsgBox("PLEASE SELECT RECORD TO VIEW REPORT", MsgBoxStyle.Information)
             Exit Sub
@@ -97,6 +97,7 @@ Public Class ucESignature_Log
         Dim ClassVersion As Integer
         ' Disabled first so the load runs once per enabling, not on every interval.
         Timer1.Enabled = False
+        intRowIndex = 0
         lblReportName.Text = strReportName
         ClassVersion = GetClassFileVersion.ToString.Replace(".", "")
         If ClassVersion > 2207 Then
