@@ -80,7 +80,8 @@ Public Class TorreNia
                             ' and it is renamed back afterwards.
                             Sourcedt = Rename_DataTable_ColumnName(Sourcedt, "T")
                             strColumnName = "TId_" + strColumnName.Replace("[", "").Replace("]", "")
-                            Sourcedt = (Sourcedt.Select(strColumnName + " IN (" + strProcessid + ")", "LogDateTime")).CopyToDataTable
+                            Dim drMatch As DataRow() = Sourcedt.Select(strColumnName + " IN (" + strProcessid + ")", "LogDateTime")
+                            Sourcedt = If(drMatch.Length > 0, drMatch.CopyToDataTable, Sourcedt.Clone)
                             Sourcedt = Rename_DataTable_ColumnName(Sourcedt, "A")
                             Sourcedt.AcceptChanges()
                             strColumnName = strColumnName.Replace("TId_", "[") + "]"
@@ -547,9 +548,14 @@ Public Class TorreNia
                     End If
                 Else
                     ' This path is reached when no change lies ahead or when only a comm-fail
-                    ' change does. In the second case drCommFail stays set, so the caller handles
-                    ' this sample in its comm-fail branch.
-                    drReturnRecord = (dtSourceTable.Select("LogDateTime='" + DateAdd(DateInterval.Second, intLogInterval, dtSourceTable.Rows(j)("LogDateTime")) + "'")).FirstOrDefault()
+                    ' change does. In the second case the earlier of the sample and the comm-fail
+                    ' change is returned, and drCommFail stays set only for the change itself.
+                    If Not drCommFail Is Nothing AndAlso Not (DateAdd(DateInterval.Second, intLogInterval, dtSourceTable.Rows(j)("LogDateTime")) < CDate(drCommFail("LogDateTime"))) Then
+                        drReturnRecord = drCommFail
+                    Else
+                        drReturnRecord = (dtSourceTable.Select("LogDateTime='" + DateAdd(DateInterval.Second, intLogInterval, dtSourceTable.Rows(j)("LogDateTime")) + "'")).FirstOrDefault()
+                        drCommFail = Nothing
+                    End If
                     drProcessRecord = Nothing
                     drPhaseRecord = Nothing
                 End If
@@ -618,11 +624,13 @@ Public Class TorreNia
                     dtEndTable = Sourcedt.Clone()
 
                     'Get Active Process Record
-                    dtOtherTable = (Sourcedt.Select(strColProcess + " IN  (" + strActProcess + ")")).CopyToDataTable()
+                    Dim drSelect As DataRow() = Sourcedt.Select(strColProcess + " IN  (" + strActProcess + ")")
+                    dtOtherTable = If(drSelect.Length > 0, drSelect.CopyToDataTable(), Nothing)
                     If dtOtherTable Is Nothing = False Then
                         dtProcessTable = dtOtherTable.Copy()
                     End If
-                    dtResult = (Sourcedt.Select(strColProcess + " NOT IN  (" + strActProcess + "," + strIgnoreProcess + ")")).CopyToDataTable()
+                    drSelect = Sourcedt.Select(strColProcess + " NOT IN  (" + strActProcess + "," + strIgnoreProcess + ")")
+                    dtResult = If(drSelect.Length > 0, drSelect.CopyToDataTable(), Nothing)
                     If dtResult Is Nothing = False Then
                         dtProcessTable.Merge(dtResult)
                     End If
@@ -650,8 +658,8 @@ Public Class TorreNia
                                 End Try
                             End If
 
-                            If strActProcess.Contains("," + dtProcessTable.Rows(lngIndex)(strColProcess).ToString()) Or strActProcess.Contains(dtProcessTable.Rows(lngIndex)(strColProcess).ToString() + ",") Then
-                                If lngIndex > 0 AndAlso intLogInterval > 0 AndAlso (strActProcess.Contains("," + dtProcessTable.Rows(lngIndex - 1)(strColProcess).ToString()) Or strActProcess.Contains(dtProcessTable.Rows(lngIndex - 1)(strColProcess).ToString() + ",")) Then
+                            If Array.IndexOf(strActProcess.Split(","), dtProcessTable.Rows(lngIndex)(strColProcess).ToString()) >= 0 Then
+                                If lngIndex > 0 AndAlso intLogInterval > 0 AndAlso Array.IndexOf(strActProcess.Split(","), dtProcessTable.Rows(lngIndex - 1)(strColProcess).ToString()) >= 0 Then
                                     If dtRowSearch Is Nothing = False Then
                                         dtRowSearch = Nothing
                                     End If
@@ -1118,7 +1126,7 @@ Public Class TorreNia
                         drPhaseRecord = Nothing
                     Else
                         drReturnRecord = drPhaseRecord
-                        drPhaseRecord = Nothing
+                        drProcessRecord = Nothing
                     End If
                     drCommFail = Nothing
                 Else
@@ -1251,7 +1259,7 @@ Public Class TorreNia
                                                 drProcess = Nothing
                                                 drProcess = (Sourcedt.Select("LogDateTime>'" & Sourcedt.Rows(lt)("LogDateTime") & "' AND " & strColProcess & "<>'*' AND " & strColProcess & "<>'" & Sourcedt.Rows(lt)(strColProcess) & "'")).FirstOrDefault()
                                                 If Not drProcess Is Nothing Then
-                                                    If Not Check_Process_Or_Phase_Change(Sourcedt, drProcessRecord, drProcess, FuncEx) Then
+                                                    If Not Check_Process_Or_Phase_Change(Sourcedt, drProcessRecord, Sourcedt.Rows(Sourcedt.Rows.IndexOf(drProcess) - 1), FuncEx) Then
                                                         Targetdt.ImportRow(drProcess)
                                                         If drProcess(strColProcess) = strColumnName.Split("|")(0).Split(",")(1).ToString Then
                                                             drCurrRow = drProcess
@@ -2104,12 +2112,12 @@ Public Class TorreNia
                                             ' The prefix is added now because the name is only
                                             ' used after the rename below.
                                             strColProcess = "TId_" + strColumnName.Split("|")(splt).Split("@")(0)
-                                            ' The leading comma lets each value be matched as ","
-                                            ' plus the value. Example: values 1,3 give ,1,3.
+                                            ' The leading comma stays; values are matched whole
+                                            ' after splitting. Example: values 1,3 give ,1,3.
                                             strActProcess = "," + strColumnName.Split("|")(splt).Split("@")(1)
 
                                         Else
-                                            If Not strColumnName.Split("|")(splt).Split(",")(strColumnName.Split("|")(splt).Length - 1).Trim().ToUpper = "CF" Then
+                                            If Not strColumnName.Split("|")(splt).Split(",")(strColumnName.Split("|")(splt).Split(",").Length - 1).Trim().ToUpper = "CF" Then
                                                 ErrorDesc = strColumnName.Split("|")(splt).Split(",")(0)
                                             End If
                                         End If
@@ -2204,7 +2212,7 @@ Public Class TorreNia
                                             ' An active value is reported and the loop continues
                                             ' from it. Any other value is reported together with
                                             ' the next change after it.
-                                            If strActProcess.Contains("," + drProcessRecord(strColProcess).ToString()) Then
+                                            If Array.IndexOf(strActProcess.Split(","), drProcessRecord(strColProcess).ToString()) >= 0 Then
                                                 Targetdt.ImportRow(drProcessRecord)
                                                 drCurrRecord = drProcessRecord
                                             Else
@@ -2231,7 +2239,7 @@ Public Class TorreNia
                                             ' always is.
                                             If strColumnName.Trim().ToUpper().Contains("@PR") Then
                                                 If lt > 0 Then
-                                                    If strActProcess.Contains("," + drCurrRecord(strColProcess).ToString()) Then
+                                                    If Array.IndexOf(strActProcess.Split(","), drCurrRecord(strColProcess).ToString()) >= 0 Then
                                                         Targetdt.ImportRow(drCurrRecord)
                                                     End If
 
@@ -2291,7 +2299,8 @@ Public Class TorreNia
             If blnIgnoreSecond Then
                 ' The target time is cut to the whole minute. Example: 10:04:37 plus 30 seconds is
                 ' 10:05:07, which is looked up as 10:05:00.
-                strLogDateTime = CDate(Format(DateAdd(DateInterval.Second, intInterval, CDate(dt.Rows(lngCurrRow)("LogDateTime"))), "dd-MM-yyyy HH:mm") & ":00")
+                Dim dtTarget As Date = DateAdd(DateInterval.Second, intInterval, CDate(dt.Rows(lngCurrRow)("LogDateTime")))
+                strLogDateTime = New Date(dtTarget.Year, dtTarget.Month, dtTarget.Day, dtTarget.Hour, dtTarget.Minute, 0)
             Else
                 strLogDateTime = DateAdd(DateInterval.Second, intInterval, CDate(dt.Rows(lngCurrRow)("LogDateTime")))
             End If

@@ -62,6 +62,11 @@ Public Class TorreNiaTests
     End Sub
 
     <Fact>
+    Public Sub GetRMGProcessTable_KeepsTheRowsWhenEveryValueIsActiveOrIgnored()
+        Assert.Equal("1,2,3,4,5,6", Minutes(TorreNia.TorreNia.GetRMGProcessTable(ProcessTable("0112211000"), "1@1#60,2#0@0|3", 120)))
+    End Sub
+
+    <Fact>
     Public Sub GetBlenderProcessTable_StartsAtThePhaseAndJumpsIdleRows()
         Assert.Equal("2,4,5,7,9", Minutes(TorreNia.TorreNia.GetBlenderProcessTable(ProcessTable("0111100111", "0011110111"), "1|2|3", 120)))
     End Sub
