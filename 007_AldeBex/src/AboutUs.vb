@@ -47,6 +47,7 @@ Public NotInheritable Class AboutUs
         If Not dtApplicationSetup Is Nothing Then dtApplicationSetup.Dispose()
         ' Both the application name and the version come from the assembly information.
         lblApplicationVersion.Text = "Application Version" & vbNewLine & My.Application.Info.ProductName.ToString() & vbNewLine & " ( " & My.Application.Info.Version.ToString() & ")"
+        If dtApplicationSetup Is Nothing OrElse dtApplicationSetup.Rows.Count = 0 Then Exit Sub
         strVersion = If(dtApplicationSetup.Rows(0)("App_DBVersion").ToString(), "")
         lblApplicationVersion.Text &= vbNewLine + vbNewLine + "DB Version:- " + strVersion
         NewDBVersion = New Version(My.Application.Info.Version.ToString())
@@ -96,6 +97,7 @@ Public NotInheritable Class AboutUs
             End If
             strVersion = "2.0.0.0"
         End If
+        Dim strStartVersion As String = strVersion
         ' This comparison is repeated because the first-time branch may have changed strVersion.
         NewDBVersion = New Version(My.Application.Info.Version.ToString())
         CurrentDBversion = New Version(strVersion)
@@ -362,7 +364,7 @@ Public NotInheritable Class AboutUs
                 strQuery &= ";UPDATE Project_Menu set MenuSno=5 WHERE Menucode=100004"
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
 
-                strQuery = "INSERT INTO Project_Menu (MenuCode,ModuleCode,MenuSno,MenuName,MenuLock,MenuCommand,MenuLevel,ImageName,MenuType,MenuGroup) VALUES ('100004','100000',4,'Esignature Comment','N','Esignature_Comment','1','','VE',NULL);"
+                strQuery = "INSERT INTO Project_Menu (MenuCode,ModuleCode,MenuSno,MenuName,MenuLock,MenuCommand,MenuLevel,ImageName,MenuType,MenuGroup) VALUES ('100008','100000',4,'Esignature Comment','N','Esignature_Comment','1','','VE',NULL);"
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, False)
                 strQuery = "INSERT INTO Users_Access (MenuCode,UserGroupId,MenuShowRight,MenuAddRight,MenuEditRight,MenuDeleteRight,MenuShowPrint) VALUES ('100008',1,1,1,1,1,1);"
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, False)
@@ -463,7 +465,11 @@ Public NotInheritable Class AboutUs
             ' The wait control is hidden only after the last step has run.
             Call DisplayPleaseWaitControl(frmWait, False)
         End If
-        MsgBox("VERSION UPDATED SCUSSFULLY", MsgBoxStyle.Information)
+        If strVersion <> strStartVersion AndAlso strVersion = "2.1.0.3" Then
+            MsgBox("VERSION UPDATED SCUSSFULLY", MsgBoxStyle.Information)
+        Else
+            MsgBox("VERSION UPDATE NOT COMPLETED", MsgBoxStyle.Exclamation)
+        End If
     End Sub
 
 End Class
