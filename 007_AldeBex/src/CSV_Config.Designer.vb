@@ -290,7 +290,7 @@ Partial Class CSV_Config
         Me.txtSQLUserName.Cursor = System.Windows.Forms.Cursors.Hand
         Me.txtSQLUserName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtSQLUserName.Location = New System.Drawing.Point(133, 57)
-        Me.txtSQLUserName.MaxLength = 5
+        Me.txtSQLUserName.MaxLength = 128
         Me.txtSQLUserName.Name = "txtSQLUserName"
         Me.txtSQLUserName.Size = New System.Drawing.Size(243, 22)
         Me.txtSQLUserName.TabIndex = 4
