@@ -158,6 +158,8 @@ Public Class CopySection
                     strValueQuery = strValueQuery & lngParentFieldId & ","
                 ElseIf strSplit_Values(i).Contains("ControlTagId") = True Then
                     strValueQuery = strValueQuery & lngValue2 & ","
+                ElseIf IsDBNull(drValueRow(strSplit_Values(i).ToString)) Then
+                    strValueQuery = strValueQuery & "NULL,"
                 Else
                     ' Every other column is written as quoted text with single quotes doubled;
                     ' prefixing "" turns the value into a string first.
