@@ -148,7 +148,7 @@ Public Class ESignature_Config
             If cmbESignatureComment3.SelectedIndex <> dt.Rows(0)("ESignatureComment3") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "E-Signature Level 3 - Comment ", dt.Rows(0)("ESignatureComment3"), cmbESignatureComment3.SelectedIndex, "")
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbOKOnly + vbInformation)
         End Try
 
     End Sub
