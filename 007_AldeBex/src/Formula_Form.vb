@@ -103,21 +103,21 @@ Public Class Formula_Form
             txtReplaceTextCondition.Text = String.Empty
             txtReplaceFontCondition.Text = String.Empty
             txtReplaceColorCondition.Text = String.Empty
-            ' Rows are joined with | into one string per kind. A separator is added only before a
-            ' non-empty cell, so an empty cell leaves no empty slot between bars.
+            ' Rows are joined with | into one string per kind. A separator is added before every
+            ' row after the first, so an empty cell keeps its own slot between bars.
             For intCount = 0 To grdReplaceCondition.Rows.Count - 1
                 If intCount > 0 Then
-                    If grdReplaceCondition.Rows(intCount).Cells(0).Value.ToString.Trim & "" <> String.Empty Then txtReplaceTextCondition.Text &= "|"
+                    txtReplaceTextCondition.Text &= "|"
                 End If
                 txtReplaceTextCondition.Text &= (grdReplaceCondition.Rows(intCount).Cells(0).Value.ToString) & ""
 
                 If intCount > 0 Then
-                    If grdReplaceCondition.Rows(intCount).Cells(1).Value.ToString.Trim & "" <> String.Empty Then txtReplaceFontCondition.Text &= "|"
+                    txtReplaceFontCondition.Text &= "|"
                 End If
                 txtReplaceFontCondition.Text &= (grdReplaceCondition.Rows(intCount).Cells(1).Value.ToString)
 
                 If intCount > 0 Then
-                    If grdReplaceCondition.Rows(intCount).Cells(2).Value.ToString.Trim & "" <> String.Empty Then txtReplaceColorCondition.Text &= "|"
+                    txtReplaceColorCondition.Text &= "|"
                 End If
                 txtReplaceColorCondition.Text &= (grdReplaceCondition.Rows(intCount).Cells(2).Value.ToString)
             Next
@@ -166,7 +166,7 @@ Public Class Formula_Form
                 strReplaceTextCondition = String.Empty
                 If txtNewTagValue.Text.Trim <> String.Empty Then
                     ' Each rule string is ^-delimited, e.g. ^Category^.^5^ ^=^
-                    ' ^ABC^,^Red^,^FieldValue^,^12^. Split on ^ with empty entries removed, it
+                    ' ^ABC^,^Red^,^FieldValue^,^12^. Split on ^ after the outer ^ are trimmed, it
                     ' gives 13 parts: 0 field name, 2 field value, 4 condition, 6 tag value, 8 new
                     ' text, font or colour, 12 tag id. A ^ inside the tag value or the new value
                     ' changes that count.
@@ -367,19 +367,20 @@ Public Class Formula_Form
         End If
         ' Each item's text is a colour name, and the same text is drawn as the label next to a
         ' 30-pixel swatch.
-        Dim fillBrush As Brush = New SolidBrush(Color.FromName(CStr(cmbFontColors.Items.Item(e.Index))))
-        ' Draw the rectangle and fill it with the brush (with border & margin).
-        e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
-        e.Graphics.FillRectangle(fillBrush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
-        ' Draw the string.
-        e.Graphics.DrawString(CStr(cmbFontColors.Items.Item(e.Index)), cmbFontColors.Font, Brushes.Black, 35, e.Bounds.Top + 2)
+        Using fillBrush As Brush = New SolidBrush(Color.FromName(CStr(cmbFontColors.Items.Item(e.Index)))), borderPen As New Pen(Brushes.Black)
+            ' Draw the rectangle and fill it with the brush (with border & margin).
+            e.Graphics.DrawRectangle(borderPen, e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+            e.Graphics.FillRectangle(fillBrush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
+            ' Draw the string.
+            e.Graphics.DrawString(CStr(cmbFontColors.Items.Item(e.Index)), cmbFontColors.Font, Brushes.Black, 35, e.Bounds.Top + 2)
+        End Using
     End Sub
     Private Sub grdReplaceCondition_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles grdReplaceCondition.CellMouseClick
         ClearRecords()
         If e.RowIndex < 0 Then Exit Sub
         If grdReplaceCondition.Rows(e.RowIndex).Cells(0).Value <> String.Empty Then
             strFormulaString = grdReplaceCondition.Rows(e.RowIndex).Cells(0).Value
-            strFormulaArray = strFormulaString.Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+            strFormulaArray = strFormulaString.Trim("^"c).Split("^"c)
             ' Only rule strings that split into exactly 13 parts are loaded back into the editor;
             ' anything else stops here and leaves the controls cleared.
             If strFormulaArray.Length <> 13 Then
@@ -399,14 +400,14 @@ Public Class Formula_Form
         End If
         If grdReplaceCondition.Rows(e.RowIndex).Cells(1).Value <> String.Empty Then
             strFormulaString = grdReplaceCondition.Rows(e.RowIndex).Cells(1).Value
-            strFormulaArray = strFormulaString.Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+            strFormulaArray = strFormulaString.Trim("^"c).Split("^"c)
             If strFormulaArray.Length <> 13 Then
                 MsgBox("INVALID FORMULA FORMAT, PLEASE DELETE AND RECREATE FORMULA OR NEW VALUE OF TAG VALUE CONTAINS ^", MsgBoxStyle.Information)
                 txtTagValue.Focus()
                 Exit Sub
             End If
             If strFormulaString.Trim <> String.Empty Then
-                strFormulaArray = strFormulaString.Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+                strFormulaArray = strFormulaString.Trim("^"c).Split("^"c)
                 txtFonts.Text = strFormulaArray(8)
                 ' When several cells hold rules, the later cell's field, condition and tag value
                 ' overwrite the earlier ones in the editor.
@@ -420,14 +421,14 @@ Public Class Formula_Form
 
         If grdReplaceCondition.Rows(e.RowIndex).Cells(2).Value <> String.Empty Then
             strFormulaString = grdReplaceCondition.Rows(e.RowIndex).Cells(2).Value
-            strFormulaArray = strFormulaString.Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+            strFormulaArray = strFormulaString.Trim("^"c).Split("^"c)
             If strFormulaArray.Length <> 13 Then
                 MsgBox("INVALID FORMULA FORMAT, PLEASE DELETE AND RECREATE FORMULA OR NEW VALUE OF TAG VALUE CONTAINS ^", MsgBoxStyle.Information)
                 txtTagValue.Focus()
                 Exit Sub
             End If
             If strFormulaString.Trim <> String.Empty Then
-                strFormulaArray = strFormulaString.Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+                strFormulaArray = strFormulaString.Trim("^"c).Split("^"c)
                 cmbFontColors.SelectedIndex = cmbFontColors.FindStringExact(strFormulaArray(8))
                 cmbField.SelectedIndex = cmbField.FindString(strFormulaArray(0))
                 cmbCondition.SelectedIndex = cmbCondition.FindStringExact(strFormulaArray(4))
@@ -467,7 +468,7 @@ Public Class Formula_Form
         Dim maxWidth As Integer = 0, temp As Integer = 0
         Try
             maxWidth = cmbDropDown.DropDownWidth
-            Dim g As Graphics = cmbDropDown.CreateGraphics()
+            Using g As Graphics = cmbDropDown.CreateGraphics()
             Dim f As Font = cmbDropDown.Font
             ' The scrollbar takes width only when there are more items than fit in the drop-down.
             Dim vertScrollBarWidth As Integer = If((cmbDropDown.Items.Count > cmbDropDown.MaxDropDownItems), SystemInformation.VerticalScrollBarWidth, 0)
@@ -479,6 +480,7 @@ Public Class Formula_Form
                     maxWidth = temp
                 End If
             Next
+            End Using
             cmbDropDown.DropDownWidth = maxWidth
         Catch ex As Exception
 
