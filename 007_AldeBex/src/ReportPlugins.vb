@@ -100,7 +100,7 @@ Public Class ReportPlugins
 
     End Sub
     Sub ResizeImage(ByVal originalPath As String, ByVal originalFileName As String, ByVal newPath As String, ByVal newFileName As String, ByVal maximumWidth As Integer, ByVal maximumHeight As Integer, ByVal enforceRatio As Boolean, ByVal addPadding As Boolean)
-        Dim processedImage As Bitmap
+        Dim processedImage As Bitmap = Nothing
         Dim renderedGraphic As Graphics
         Dim originalImage As Image = Image.FromFile(originalPath)
         Dim encoders As System.Drawing.Imaging.ImageCodecInfo()
@@ -154,13 +154,15 @@ Public Class ReportPlugins
             processedImage.Save(newPath + "\" + newFileName, encoders(1), ratioEncoder)
 
             renderedGraphic.Dispose()
-            originalImage.Dispose()
 
         Catch exx As Exception
             MsgBox(exx.Message, MsgBoxStyle.Information)
 
         Finally
-
+            If processedImage IsNot Nothing Then
+                processedImage.Dispose()
+            End If
+            originalImage.Dispose()
         End Try
 
     End Sub
@@ -174,7 +176,7 @@ Public Class ReportPlugins
             MyDisplayDataTable = GetSQLiteDataTable("Select * from ApplicationSetup", strConfigDBName, True, Nothing)
 
             If IsNothing(MyDisplayDataTable) Then
-                MyDisplayDataTable.Dispose()
+                DisplayPleaseWaitControl(frmWait, False)
                 Exit Sub
             End If
 
