@@ -277,8 +277,9 @@ Partial Public Class Report_Config
                 ' cell. Each case resolves control to the cell panel and tblLayout to its table.
                 If sender.Name.ToString.Contains("tbl_") Then
                     tblLayout = sender
-                    cellPos = GetRowColIndex(tblLayout)
-                    control = tblLayout.GetControlFromPosition(cellPos.Y, cellPos.X)
+                    Dim cellPosHit As Point? = GetRowColIndex(tblLayout)
+                    cellPos = cellPosHit.GetValueOrDefault()
+                    control = If(cellPosHit.HasValue, tblLayout.GetControlFromPosition(cellPos.Y, cellPos.X), Nothing)
                 ElseIf sender.Name.ToString.Contains("flp_") Then
                     control = sender
                     tblLayout = sender.Parent
@@ -337,6 +338,7 @@ Partial Public Class Report_Config
                         ' An exception while building one control's items drops that item and lets
                         ' the rest of the menu build.
                         Try
+                            ControlType = MyDataTable.Rows(intCtr)("ControlType")
                             ObjSubMenuItem = New ToolStripMenuItem
                             ' The name prefix tells mnuTableProperties_Click the control type: 1
                             ' al_, 2 au_, 120 gl_, 342 tag_, anything else ctl_.
@@ -359,7 +361,6 @@ Partial Public Class Report_Config
                             ObjSubMenuItem.Tag = MyDataTable.Rows(intCtr)("ControlType").ToString
                             AddHandler ObjSubMenuItem.Click, AddressOf Me.mnuTableProperties_Click
                             ObjToolStripMenuItem.DropDownItems.Add(ObjSubMenuItem)
-                            ControlType = MyDataTable.Rows(intCtr)("ControlType")
 
                             ObjSubMenuItem = New ToolStripMenuItem
                             ObjSubMenuItem.Text = "Delete Control"
