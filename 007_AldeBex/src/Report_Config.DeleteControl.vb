@@ -88,6 +88,7 @@ Partial Public Class Report_Config
                 ' one batch.
                 strQuery = "DELETE FROM Reports_Tables_Cells_Controls_Tags_Graph WHERE ControlId in (" & strControlIds & ")"
                 strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells_Controls_Tags WHERE ControlId in (" & strControlIds & ")"
+                strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells_Controls WHERE ControlId in (" & strControlIds & ")"
                 strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells WHERE CellId In ( " & strCellIds & ")"
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
 
@@ -143,6 +144,7 @@ Partial Public Class Report_Config
                 If MyDataTable IsNot Nothing Then MyDataTable.Dispose()
                 strQuery = "DELETE FROM Reports_Tables_Cells_Controls_Tags_Graph WHERE ControlId in (" & strControlIds & ")"
                 strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells_Controls_Tags WHERE ControlId in (" & strControlIds & ")"
+                strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells_Controls WHERE ControlId in (" & strControlIds & ")"
                 strQuery = strQuery & ";DELETE FROM Reports_Tables_Cells WHERE CellId In ( " & strCellIds & ")"
                 UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
 

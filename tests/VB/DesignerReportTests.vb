@@ -173,6 +173,7 @@ Public Class DesignerReportTests
         Dim drTable As DataRow = AldeBexUi.Query("Select * From Reports_Tables").Rows(0)
         Assert.Equal({"1", "1"}, {drTable("TableRows").ToString, drTable("TableCols").ToString})
         Assert.Equal("A", AldeBexUi.Query("Select ControlText From Reports_Tables_Cells_Controls_Tags").Rows.Cast(Of DataRow).Single()(0))
+        Assert.Equal(1, AldeBexUi.Query("Select * From Reports_Tables_Cells_Controls").Rows.Count)
 
         ' Ctrl+M moves the selected table to the Report Header; Del deletes it there.
         frmConfig.GetType.GetMethod("tblLayout_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmConfig, {tblStd, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
@@ -277,6 +278,11 @@ Public Class DesignerReportTests
                               frmForm.txtTagValue.Text = "22"
                               frmForm.txtNewTagValue.Text = "HIGH"
                               frmForm.cmdAddFormula.PerformClick()
+                              ' A second rule without a font and a third with one: each row keeps its own slot.
+                              frmForm.txtTagValue.Text = "500" : frmForm.txtNewTagValue.Text = "X"
+                              frmForm.cmdAddFormula.PerformClick()
+                              frmForm.txtTagValue.Text = "1000" : frmForm.txtFonts.Text = "Arial, 9pt"
+                              frmForm.cmdAddFormula.PerformClick()
                               frmForm.cmdSave.PerformClick()
                           End Sub)
         ucTag.cmdReplceText.PerformClick()
@@ -284,6 +290,7 @@ Public Class DesignerReportTests
         ucTag.cmdSave.PerformClick()
         AldeBexUi.Pump()
         Assert.StartsWith("^TT101", AldeBexUi.Query("Select ReplaceTextCondition From Reports_Tables_Cells_Controls_Tags Where ControlId=" & lngControlId).Rows(0)(0).ToString)
+        Assert.Contains("^1000^,^Arial, 9pt^", AldeBexUi.Query("Select ReplaceFontCondition From Reports_Tables_Cells_Controls_Tags Where ControlId=" & lngControlId).Rows(0)(0).ToString.Split("|"c)(2))
 
         Dim objReader As New iTextSharp.text.pdf.PdfReader(DesignerRender.Render(lngReportId, "2024-01-05 10:00:00", "2024-01-05 10:01:00", "PDF"))
         Dim strPage As String = Text.Encoding.ASCII.GetString(objReader.GetPageContent(1))
