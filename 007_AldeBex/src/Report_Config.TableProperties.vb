@@ -150,12 +150,13 @@ Partial Public Class Report_Config
 
                     Else
 
-                        ' Assigning the nullable result to a Point throws when mouseDownLocation
-                        ' is outside every cell.
-                        cellPos = GetRowColIndex(tblLayout)
+                        ' The result is Nothing when mouseDownLocation is outside every cell, and
+                        ' then no control is looked up.
+                        Dim cellPosHit As Point? = GetRowColIndex(tblLayout)
+                        cellPos = cellPosHit.GetValueOrDefault()
                         objPropertiesClass.RowNo = cellPos.X
                         objPropertiesClass.ColumnNo = cellPos.Y
-                        control = tblLayout.GetControlFromPosition(cellPos.Y, cellPos.X)
+                        control = If(cellPosHit.HasValue, tblLayout.GetControlFromPosition(cellPos.Y, cellPos.X), Nothing)
 
                         If control IsNot Nothing Then
 
@@ -356,8 +357,8 @@ Partial Public Class Report_Config
 
             End If
 
-            ' RunWorkerAsync throws if the worker is still busy from an earlier preview.
-            bgPreviewReport.RunWorkerAsync()
+            ' A preview still being built from an earlier selection is left to finish.
+            If Not bgPreviewReport.IsBusy Then bgPreviewReport.RunWorkerAsync()
 
         Else
             'Remove the Highlight of the table Selected if and the table is unselected.
@@ -425,13 +426,14 @@ Partial Public Class Report_Config
         Else
 
             DisplayPleaseWaitControl(frmWait, False)
+            pnlWait.Visible = False
             MsgBox("UNABLE TO OPEN REPORT", MsgBoxStyle.Information)
             Exit Sub
         End If
 
         objWebBrowser.Focus()
-        ' The wait panel is hidden only after navigation starts. The missing-file path exits above
-        ' without reaching this line.
+        ' The wait panel is hidden only after navigation starts. The missing-file path hides it
+        ' above and exits without reaching this line.
         pnlWait.Visible = False
 
 
