@@ -3,16 +3,23 @@ Imports AldeBex_Class
 Partial Public Class Report_Config
     Inherits System.Windows.Forms.Form
 
+    Private Sub ClearAndDispose(ByVal panel As Control)
+        For i As Integer = panel.Controls.Count - 1 To 0 Step -1
+            panel.Controls(i).Dispose()
+        Next
+        panel.Controls.Clear()
+    End Sub
+
     Public Sub DisplayOperation(Optional ByVal intActivePageIndex As Integer = 0)
         ' Every section panel is emptied first, so a redisplay rebuilds from the database instead
         ' of adding duplicate tables.
-        flpPH.Controls.Clear()
-        flpPHL.Controls.Clear()
-        flpPHR.Controls.Clear()
-        flpRH.Controls.Clear()
-        flpDS.Controls.Clear()
-        flpRF.Controls.Clear()
-        flpPF.Controls.Clear()
+        ClearAndDispose(flpPH)
+        ClearAndDispose(flpPHL)
+        ClearAndDispose(flpPHR)
+        ClearAndDispose(flpRH)
+        ClearAndDispose(flpDS)
+        ClearAndDispose(flpRF)
+        ClearAndDispose(flpPF)
         strTableIds = String.Empty
         ReportFormDataTable = Nothing
 
@@ -227,9 +234,9 @@ Partial Public Class Report_Config
     End Sub
 
     Private Sub flpPH_MouseDown(sender As Object, e As MouseEventArgs) Handles flpPH.MouseDown
-        ' The start point is the cursor position converted to the form's client area, not
-        ' e.Location.
-        selectionStart = PointToClient(Control.MousePosition)
+        ' The start point is the cursor position converted to the panel's client area, not
+        ' e.Location, so it matches the table bounds and the panel's paint.
+        selectionStart = flpPH.PointToClient(Control.MousePosition)
         blnmouseDown = True
     End Sub
 
@@ -237,6 +244,7 @@ Partial Public Class Report_Config
         blnmouseDown = False
         SetSelectionRect()
         Invalidate()
+        flpPH.Invalidate()
 
         ' Selection is collected only on mouse up, after the final rectangle has been set.
         GetSelectedTextBoxes()
@@ -244,9 +252,10 @@ Partial Public Class Report_Config
 
     Private Sub flpPH_MouseMove(sender As Object, e As MouseEventArgs) Handles flpPH.MouseMove
         If blnmouseDown Then
-            selectionEnd = PointToClient(Control.MousePosition)
+            selectionEnd = flpPH.PointToClient(Control.MousePosition)
             SetSelectionRect()
             Invalidate()
+            flpPH.Invalidate()
         End If
     End Sub
 
