@@ -225,7 +225,7 @@ Public Class Application_Setup
             MyDisplayDataTable = GetSQLiteDataTable("Select * from ApplicationSetup", strConfigDBName, True)
 
             If IsNothing(MyDisplayDataTable) Then
-                MyDisplayDataTable.Dispose()
+                DisplayPleaseWaitControl(frmWait, False)
                 Exit Sub
             End If
 

@@ -173,7 +173,7 @@ Public Class Report_Module_Setup
             ApplicationSetup_DT = myDatatable
 
             If IsNothing(myDatatable) Then
-                myDatatable.Dispose()
+                DisplayPleaseWaitControl(frmWait, False)
                 Exit Sub
             End If
 
@@ -321,7 +321,7 @@ Public Class Report_Module_Setup
             myDatatable = GetSQLiteDataTable("Select * from Project_Menu Where MenuCommand In ('Units','Units_Sub','Products')", modDeclaration.strConfigDBName, True, Nothing)
 
             If IsNothing(myDatatable) Then
-                myDatatable.Dispose()
+                DisplayPleaseWaitControl(frmWait, False)
                 Exit Sub
             End If
 

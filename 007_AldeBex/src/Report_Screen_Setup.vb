@@ -52,7 +52,7 @@ Public Class Report_Screen_Setup
             MyDatatable = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
 
 
-            If MyDatatable IsNot Nothing And MyDatatable.Rows.Count > 0 Then
+            If MyDatatable IsNot Nothing AndAlso MyDatatable.Rows.Count > 0 Then
                 strQuery = "Update Reports_Screen SET ControlText=" & "'" & ReplaceStr1(txtSectionText.Text.Trim()) & "'"
                 strQuery &= ",ControlTypeText='" & cmbControlType.SelectedValue & "'"
                 strQuery &= ",ControlVisibleText=" & "'" & IIf(optYes.Checked = True, "Y", "N") & "'"
@@ -101,7 +101,7 @@ Public Class Report_Screen_Setup
             MyDatatable = GetSQLiteDataTable("Select * from ApplicationSetup", strConfigDBName, True, Nothing)
 
             If IsNothing(MyDatatable) Then
-                MyDatatable.Dispose()
+                DisplayPleaseWaitControl(frmWait, False)
                 Exit Sub
             End If
             cmbControlSectionColor.SelectedIndex = cmbControlSectionColor.FindStringExact(MyDatatable.Rows(0)("ControlSectionColor"))
@@ -186,6 +186,7 @@ Public Class Report_Screen_Setup
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
@@ -223,7 +224,7 @@ Public Class Report_Screen_Setup
                 MyDatatable.Dispose()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
 
     End Sub
@@ -326,7 +327,7 @@ Public Class Report_Screen_Setup
                     optNo.Checked = True
                 End If
             Else
-                If MyReports_Screen IsNot Nothing AndAlso MyReports_Screen.Rows.Count > 0 AndAlso MyReports_Screen.Rows(0)("ControlVisible") = "Y" Then
+                If MyReports_Screen_Lookup.Rows(0)("ControlVisible") & "" = "Y" Then
                     optYes.Checked = True
                     optNo.Checked = False
                 Else
@@ -380,9 +381,10 @@ Public Class Report_Screen_Setup
         ' Fill Rectangle with dynamic color
         Dim brush As New System.Drawing.SolidBrush(Color.FromName(cmbLogoSectionColor.Items(e.Index)))
 
-        e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+        e.Graphics.DrawRectangle(Pens.Black, e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
         e.Graphics.FillRectangle(brush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
         e.Graphics.DrawString(cmbLogoSectionColor.Items(e.Index), Me.cmbLogoSectionColor.Font, Brushes.Black, 35, e.Bounds.Top + 2)
+        brush.Dispose()
 
     End Sub
 End Class

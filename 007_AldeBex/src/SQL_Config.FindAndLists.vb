@@ -189,7 +189,6 @@ Partial Public Class SQL_Config
         Try
             Dim myDataSet As DataSet = GetSQLLiteDataSet("Select * from Source_Config", strConfigDBName)
             If IsNothing(myDataSet) Then
-                myDataSet.Dispose()
                 Return
             End If
 
