@@ -45,6 +45,8 @@ Public Class SMTP_Config
             If ReplaceStr1(txtSMTPSignature.Text.Trim) <> myDatatable.Rows(0)("SMTPSignature") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "SMTP Signature", myDatatable.Rows(0)("SMTPSignature") & "", ReplaceStr1(txtSMTPSignature.Text.Trim), strRecordUpdate)
             If IIf(optAuthenticationYes.Checked, 1, 0) <> myDatatable.Rows(0)("SMTPAuthentication") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "SMTP Authentication", myDatatable.Rows(0)("SMTPAuthentication") & "", IIf(optAuthenticationYes.Checked, 1, 0), strRecordUpdate)
             If IIf(optSSLYes.Checked, 1, 0) <> myDatatable.Rows(0)("SMTPSSL") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "SMTP SSL", myDatatable.Rows(0)("SMTPSSL") & "", IIf(optSSLYes.Checked, 1, 0), strRecordUpdate)
+            Dim dtReloaded As DataTable = GetSQLiteDataTable("Select * from SMTP_Config", strConfigDBName, True, Nothing)
+            If Not IsNothing(dtReloaded) Then myDatatable = dtReloaded
             MsgBox("RECORD UPDATED SUCESSFULLY", MsgBoxStyle.Information, Nothing)
         End If
     End Sub
@@ -93,7 +95,7 @@ Public Class SMTP_Config
         Delay(1.0)
         Try
             myDatatable = GetSQLiteDataTable("Select * from SMTP_Config", strConfigDBName, True, Nothing)
-            If IsNothing(myDatatable) Then myDatatable.Dispose() : Exit Sub
+            If IsNothing(myDatatable) Then frmWait.Visible = False : Exit Sub
             For intRows As Integer = 0 To myDatatable.Rows.Count - 1
                 lblLastModification.Text = "Last Modifed By: - " & myDatatable.Rows(0)("ModifedBy") & " on " & myDatatable.Rows(0)("ModifedDate")
                 txtSMTPEmail.Text = myDatatable.Rows(0)("SMTPEmail") & String.Empty
@@ -147,38 +149,44 @@ Public Class SMTP_Config
         End If
         strEmailError = String.Empty
         frmWait.Visible = True
-        BackgroundWorker1.RunWorkerAsync()
+        BackgroundWorker1.RunWorkerAsync(New String() {txtSMTPUserName.Text, txtSMTPPassword.Text, txtSMTPPort.Text, txtSMTPAddress.Text, txtEmailAddress.Text, txtSMTPEmail.Text, txtSMTPSignature.Text, optAuthenticationYes.Checked.ToString, optSSLYes.Checked.ToString})
     End Sub
     Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim mailMsg As New MailMessage
         Dim smtpMail As New SmtpClient
-        If optAuthenticationYes.Checked = True Then smtpMail.Credentials = New System.Net.NetworkCredential(txtSMTPUserName.Text, txtSMTPPassword.Text)
-        smtpMail.Port = txtSMTPPort.Text
-        smtpMail.Host = txtSMTPAddress.Text
-        If optSSLYes.Checked = True Then
+        Dim args As String() = DirectCast(e.Argument, String())
+        If CBool(args(7)) = True Then smtpMail.Credentials = New System.Net.NetworkCredential(args(0), args(1))
+        smtpMail.Port = args(2)
+        smtpMail.Host = args(3)
+        If CBool(args(8)) = True Then
             smtpMail.EnableSsl = True
         Else
             smtpMail.EnableSsl = False
         End If
-        Dim strEmail As String() = txtEmailAddress.Text.Split(",")
+        Dim strEmail As String() = args(4).Split(",")
         Try
-            mailMsg.From = New MailAddress(txtSMTPEmail.Text, "System Email", System.Text.Encoding.UTF8)
+            mailMsg.From = New MailAddress(args(5), "System Email", System.Text.Encoding.UTF8)
             For Cnt As Byte = 0 To strEmail.Length - 1
                 mailMsg.To.Add(strEmail(Cnt))
             Next
             mailMsg.Subject = "TEST MAIL FROM REPORTING APPLICATION"
-            mailMsg.Body = "Dear User" & vbNewLine & vbNewLine & "THIS IS A TEST MAIL FROM REPORTING APPLICATION" & vbNewLine & vbNewLine & txtSMTPSignature.Text
+            mailMsg.Body = "Dear User" & vbNewLine & vbNewLine & "THIS IS A TEST MAIL FROM REPORTING APPLICATION" & vbNewLine & vbNewLine & args(6)
             mailMsg.DeliveryNotificationOptions = DeliveryNotificationOptions.OnFailure
             smtpMail.Send(mailMsg)
         Catch ex As Exception
             strEmailError = ex.ToString
+        Finally
+            mailMsg.Dispose()
+            smtpMail.Dispose()
         End Try
 
     End Sub
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         frmWait.Visible = False
-        If strEmailError <> String.Empty Then
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.ToString, MsgBoxStyle.Information, Nothing)
+        ElseIf strEmailError <> String.Empty Then
             MsgBox(strEmailError, MsgBoxStyle.Information, Nothing)
         Else
             MsgBox("EMAIL SENT SUCESSFULLY", MsgBoxStyle.Information, Nothing)
