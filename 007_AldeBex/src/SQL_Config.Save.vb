@@ -135,7 +135,7 @@ Partial Public Class SQL_Config
                         Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Database", myDataTable.Rows(0)("SourceDataBase") & "", cmbDatabase.Text.Trim(), "")
                     End If
                     If txtDatabase_Suffix.Text.Trim() <> (myDataTable.Rows(0)("SourceDataBase_Suffix").ToString() & "") Then
-                        Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Database", myDataTable.Rows(0)("SourceDataBase_Suffix") & "", txtDatabase_Suffix.Text.Trim(), "")
+                        Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Database Suffix", myDataTable.Rows(0)("SourceDataBase_Suffix") & "", txtDatabase_Suffix.Text.Trim(), "")
                     End If
                     If cmbTableType.SelectedValue.Trim <> myDataTable.Rows(0)("TableType") Then
                         Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Table Type", myDataTable.Rows(0)("TableType") & "", cmbTableType.SelectedValue.Trim(), "")
@@ -170,7 +170,7 @@ Partial Public Class SQL_Config
 
                     If cmbDDataTable.Text <> "" Then
                         If ReplaceStr1(cmbDDataTable.Text.Trim & "") <> myDataTable.Rows(0)("DigitalDataTable") & "" Then
-                            Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Numerica Data Table", myDataTable.Rows(0)("DigitalDataTable") & "", ReplaceStr1(cmbDDataTable.Text).Trim, "")
+                            Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Digital Data Table", myDataTable.Rows(0)("DigitalDataTable") & "", ReplaceStr1(cmbDDataTable.Text).Trim, "")
                         End If
                     End If
 
@@ -201,7 +201,7 @@ Partial Public Class SQL_Config
 
                     If cmbUnitFilterCol.Text <> "" Then
                         If ReplaceStr1(cmbUnitFilterCol.Text.Trim & "") <> myDataTable.Rows(0)("UnitFilterCol") & "" Then
-                            Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "TagId Col", myDataTable.Rows(0)("UnitFilterCol") & "", ReplaceStr1(cmbUnitFilterCol.Text).Trim, "")
+                            Call AldeBex_Class.modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Unit Filter Col", myDataTable.Rows(0)("UnitFilterCol") & "", ReplaceStr1(cmbUnitFilterCol.Text).Trim, "")
                         End If
                     End If
 
@@ -233,6 +233,7 @@ Partial Public Class SQL_Config
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 End Class
