@@ -319,7 +319,7 @@ Partial Class SQL_Config
         Me.txtSQLUserName.Cursor = System.Windows.Forms.Cursors.Hand
         Me.txtSQLUserName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txtSQLUserName.Location = New System.Drawing.Point(152, 103)
-        Me.txtSQLUserName.MaxLength = 5
+        Me.txtSQLUserName.MaxLength = 128
         Me.txtSQLUserName.Name = "txtSQLUserName"
         Me.txtSQLUserName.Size = New System.Drawing.Size(217, 22)
         Me.txtSQLUserName.TabIndex = 4
