@@ -97,6 +97,7 @@ Public Class Schedule_Config
                 MsgBox(strQuery, vbInformation)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, vbInformation)
         End Try
     End Sub
     Private Sub cmdSave_Click(sender As Object, e As EventArgs)
@@ -329,7 +330,7 @@ Public Class Schedule_Config
         Else
             ' The last-run date loaded by DisplayOperation keeps its date part and takes the newly
             ' chosen time.
-            strLastScheduleExecDate = TranslateDate(strLastScheduleExecDate) & TranslateTime(dtpScheduleTime.Value)
+            If strLastScheduleExecDate <> String.Empty Then strLastScheduleExecDate = TranslateDate(strLastScheduleExecDate) & TranslateTime(dtpScheduleTime.Value)
             strQuery = "Update Reports_Schedule Set ScheduleName='" & ReplaceStr1(txtScheduleName.Text.Trim) & "',ReportType='" & cmbReportType.SelectedValue & "'," &
                                                    "ReportIds='" & strReportIds & "'," &
                                                    "ScheduleType='" & cmbScheduleType.SelectedValue & "'," &
@@ -351,7 +352,11 @@ Public Class Schedule_Config
             ' Audit entries are written whenever the row update succeeds, even if the scheduler
             ' call fails afterwards.
             If UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True) > 0 Then
+                Dim strStoredDateTime As String = strScheduleDateTime
                 strScheduleDateTime = DateAdd(DateInterval.Minute, 10, Convert.ToDateTime(strScheduleDateTime))
+                ' A renamed schedule no longer matches its old task name, so the old task is removed.
+                Dim strOldScheduleName As String = myDataTable.Rows(0)("ScheduleName").ToString
+                If strOldScheduleName <> txtScheduleName.Text AndAlso objScheduleTask.GetTask(strOldScheduleName) IsNot Nothing Then objScheduleTask.DeleteTask(strOldScheduleName)
                 If objScheduleTask.GetTask(txtScheduleName.Text) Is Nothing Then
                     strQuery = objScheduleTask.CreateTask(IIf(cmbScheduleType.SelectedValue = "Y", "M", cmbScheduleType.SelectedValue),
                                                       txtScheduleName.Text, String.Empty, txtRecordId.Text, strScheduleDateTime, blnScheduleStatus, 0)
@@ -367,8 +372,8 @@ Public Class Schedule_Config
                 If strReportIds <> myDataTable.Rows(0)("ReportIds") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Report Ids", myDataTable.Rows(0)("ReportIds") & "", strReportIds, strRecordUpdate)
                 If cmbScheduleType.SelectedValue <> myDataTable.Rows(0)("ScheduleType") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Schedule Type", myDataTable.Rows(0)("ScheduleType") & "", cmbScheduleType.SelectedValue, strRecordUpdate)
                 If IIf(blnScheduleStatus, 0, 1) <> myDataTable.Rows(0)("ScheduleStatus") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Schedule Status", myDataTable.Rows(0)("ScheduleStatus") & "", IIf(blnScheduleStatus, 0, 1), strRecordUpdate)
-                If strScheduleDateTime <> myDataTable.Rows(0)("ScheduleDateTime") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Schedule DateTime", myDataTable.Rows(0)("ScheduleDateTime") & "", strScheduleDateTime, strRecordUpdate)
-                If strLastScheduleExecDate <> myDataTable.Rows(0)("LastScheduleExecDate") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Last Schedule Exec Date", myDataTable.Rows(0)("LastScheduleExecDate") & "", strLastScheduleExecDate, strRecordUpdate)
+                If strStoredDateTime <> myDataTable.Rows(0)("ScheduleDateTime") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Schedule DateTime", myDataTable.Rows(0)("ScheduleDateTime") & "", strStoredDateTime, strRecordUpdate)
+                If strLastScheduleExecDate <> myDataTable.Rows(0)("LastScheduleExecDate") & "" Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Last Schedule Exec Date", myDataTable.Rows(0)("LastScheduleExecDate") & "", strLastScheduleExecDate, strRecordUpdate)
                 If cmbDataDays.Text <> myDataTable.Rows(0)("DataDays") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Data Days", myDataTable.Rows(0)("DataDays") & "", cmbDataDays.Text, strRecordUpdate)
                 If txtFolderPath.Text <> myDataTable.Rows(0)("FolderPath") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Folder Path", myDataTable.Rows(0)("FolderPath") & "", txtFolderPath.Text, strRecordUpdate)
                 If strScheduleDays <> myDataTable.Rows(0)("ScheduleDays") Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Schedule Days", myDataTable.Rows(0)("ScheduleDays") & "", strScheduleDays, strRecordUpdate)
@@ -469,10 +474,11 @@ Public Class Schedule_Config
         dtpScheduleTime.Value = myDataTable.Rows(0)("ScheduleDateTime")
         cmbDataDays.SelectedValue = myDataTable.Rows(0)("DataDays")
         txtFolderPath.Text = myDataTable.Rows(0)("FolderPath") & String.Empty
-        ' When the stored last-run date is null, strLastScheduleExecDate keeps whatever an earlier
-        ' record or save left in it.
+        ' When the stored last-run date is null, strLastScheduleExecDate is cleared.
         If Not IsDBNull(myDataTable.Rows(0)("LastScheduleExecDate")) Then
             strLastScheduleExecDate = TranslateDateTime(myDataTable.Rows(0)("LastScheduleExecDate"))
+        Else
+            strLastScheduleExecDate = String.Empty
         End If
         ' Contains("DB") sends both "DB" and "DBT" to the database source list.
         If myDataTable.Rows(0)("ReportType").ToString.Contains("DB") Then
@@ -514,14 +520,12 @@ Public Class Schedule_Config
         End If
         If myDataTable.Rows(0)("ScheduleDates").ToString <> String.Empty Then
             strIds = myDataTable.Rows(0)("ScheduleDates").ToString.Split(",")
-            For Each Value As String In strIds
-                For Parameter As Integer = 0 To chkScheduleDates.Items.Count - 1
-                    If Parameter.ToString = Value Then
-                        chkScheduleDates.SetItemChecked(Parameter, True)
-                    Else
-                        chkScheduleDates.SetItemChecked(Parameter, False)
-                    End If
-                Next
+            For Parameter As Integer = 0 To chkScheduleDates.Items.Count - 1
+                If strIds.Contains(Parameter.ToString) Then
+                    chkScheduleDates.SetItemChecked(Parameter, True)
+                Else
+                    chkScheduleDates.SetItemChecked(Parameter, False)
+                End If
             Next
         End If
         If myDataTable.Rows(0)("EmailOption").ToString = "1" Then
@@ -535,7 +539,7 @@ Public Class Schedule_Config
         objScheduleTask = New clsScheduleTask
         ' The next run time comes from the scheduler task with this name, not from the table.
         Dim dtxStartDate As String = objScheduleTask.GetTaskSchedule(txtScheduleName.Text).ToString
-        If dtxStartDate <> String.Empty Then lblNextSchedule.Text = "NEXT SCHEDULE DATE: - " & TranslateDateTime(dtxStartDate)
+        If dtxStartDate <> String.Empty Then lblNextSchedule.Text = "NEXT SCHEDULE DATE: - " & TranslateDateTime(dtxStartDate) Else lblNextSchedule.Text = String.Empty
         ' The toolbar dataset and index are set here so that navigation can continue from this
         ' record.
         frmtoolBar.myDataSet = myTempDataSet
@@ -833,9 +837,8 @@ Public Class Schedule_Config
         If cmbReportType.SelectedValue = "DB" Then
             Exit Sub
         End If
-        ' strReportIds is rebuilt only when it has never been set. Otherwise the ids from the last
-        ' save are passed on.
-        If strReportIds Is Nothing Then GetReportIds()
+        ' strReportIds is rebuilt from the current checks each time.
+        GetReportIds()
         Dim ScheduleConfig As New Schedule_Config_Wizard
         ScheduleConfig.BindData(MyReportDataTable, strReportIds, txtRecordId.Text, cmbReportType.SelectedValue)
         ScheduleConfig.ShowDialog()

@@ -200,6 +200,40 @@ Public Class SourcesTests
     End Sub
 
     <Fact>
+    Public Sub ScheduleConfig_ShowsEveryDateOfAMonthlySchedule_AndARenameLeavesNoOldTask()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0)", "Config_DB.db", False)
+        Dim frmSchedule As AldeBex.Schedule_Config = AldeBexUi.OpenMenu("Schedule_Config")
+        frmSchedule.txtScheduleName.Text = "Sources Monthly"
+        frmSchedule.cmbReportType.SelectedValue = "DL"
+        frmSchedule.chkReports.SetItemChecked(0, True)
+        frmSchedule.cmbScheduleType.SelectedValue = "M"
+        Dim chkList = AllControls(frmSchedule).OfType(Of CheckedListBox).ToDictionary(Function(c) c.Name)
+        chkList("chkScheduleMonths").SetItemChecked(0, True)
+        chkList("chkScheduleDates").SetItemChecked(0, True)
+        chkList("chkScheduleDates").SetItemChecked(14, True)
+        frmSchedule.txtFolderPath.Text = Path.GetTempPath()
+        Dim fnWizard As Func(Of Form, Boolean) = Function(frmOpen)
+                                                     If Not TypeOf frmOpen Is AldeBex.Schedule_Config_Wizard Then Return False
+                                                     frmOpen.Close()
+                                                     Return True
+                                                 End Function
+        OnDialog = fnWizard
+        Save(frmSchedule)
+        frmSchedule.DisplayOperation(AldeBexUi.Query("Select ScheduleId From Reports_Schedule Where ScheduleDates='0,14'").Rows(0)(0), Nothing, 0)
+        Assert.Equal({0, 14}, chkList("chkScheduleDates").CheckedIndices.Cast(Of Integer))
+
+        frmSchedule.cmbScheduleType.SelectedValue = "D" ' a monthly row's audit compares its empty DataDays with a number
+        frmSchedule.txtScheduleName.Text = "Sources Daily 2"
+        OnDialog = fnWizard
+        Save(frmSchedule)
+        Assert.Null(New AldeBex.clsScheduleTask().GetTask("Sources Monthly"))
+        Assert.NotNull(New AldeBex.clsScheduleTask().GetTask("Sources Daily 2"))
+        Call New AldeBex.clsScheduleTask().DeleteTask("Sources Daily 2")
+        frmSchedule.Close()
+    End Sub
+
+    <Fact>
     Public Sub CSVConfig_SavesTheSourceItsFolderAndItsPollingTask()
         Start()
         Dim strSample As String = Path.Combine(Path.GetTempPath(), "Sources_" & Guid.NewGuid.ToString("N") & ".csv")
