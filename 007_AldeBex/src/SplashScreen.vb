@@ -17,14 +17,18 @@ Public NotInheritable Class SplashScreen
 
         X = ConnectSQLiteDatbase()
 
-        ' An empty string means the connection succeeded. On failure the splash stays visible and
-        ' the timer stays off, so nothing retries.
+        ' An empty string means the connection succeeded. On failure the error is shown and the
+        ' user may retry (the timer is enabled again) or quit.
         If X = String.Empty Then
             'Check applicaiton setup
             CheckApplicationSetup(True)
 
             LoginForm.Show()
             Me.Hide()
+        ElseIf MessageBox.Show(X, Me.Text, MessageBoxButtons.RetryCancel, MessageBoxIcon.Error) = DialogResult.Retry Then
+            Me.tmrDatabaseConnection.Enabled = True
+        Else
+            Application.Exit()
         End If
     End Sub
 
@@ -49,9 +53,13 @@ Public NotInheritable Class SplashScreen
 
     Private Sub tblVersion_CellPaint(sender As Object, e As TableLayoutCellPaintEventArgs) Handles tblVersion.CellPaint
         If e.Column = 0 Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(0, 96, 170)), e.CellBounds)
+            Using b As New SolidBrush(Color.FromArgb(0, 96, 170))
+                e.Graphics.FillRectangle(b, e.CellBounds)
+            End Using
         Else
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(227, 30, 37)), e.CellBounds)
+            Using b As New SolidBrush(Color.FromArgb(227, 30, 37))
+                e.Graphics.FillRectangle(b, e.CellBounds)
+            End Using
         End If
     End Sub
 
