@@ -247,7 +247,7 @@ Public NotInheritable Class System_Diagnosis
     End Sub
 
     Private Sub grdErrorLog_DoubleClick(sender As Object, e As EventArgs) Handles grdErrorLog.DoubleClick
-        If grdErrorLog.CurrentRow.Index < 0 Then
+        If grdErrorLog.CurrentRow Is Nothing OrElse grdErrorLog.CurrentRow.Index < 0 Then
             Exit Sub
         End If
 
@@ -261,6 +261,7 @@ Public NotInheritable Class System_Diagnosis
         Dim BackgroundWorker1 As New BackgroundWorker
 
         Try
+            MyDataTable = Nothing
             If grdErrorLog.Rows(grdErrorLog.CurrentRow.Index).Cells("Query").Value.ToString & "" <> String.Empty Then
                 If AldeBex_Class.clsCryptography.Decrypt(grdErrorLog.Rows(grdErrorLog.CurrentRow.Index).Cells("ConnectionString").Value.ToString).Contains("Initial Catalog=") Then
                     strConnectionString = AldeBex_Class.clsCryptography.Decrypt(grdErrorLog.Rows(grdErrorLog.CurrentRow.Index).Cells("ConnectionString").Value.ToString)
@@ -282,7 +283,7 @@ Public NotInheritable Class System_Diagnosis
                     End If
                 End If
 
-                If ex Is Nothing AndAlso Not MyDataTable Is Nothing Then
+                If ex Is Nothing AndAlso Not MyDataTable Is Nothing AndAlso MyDataTable.Rows.Count > 0 Then
                     grdResult.DataSource = MyDataTable
                     tbMain.SelectedIndex = 1
                 Else
@@ -308,6 +309,7 @@ Public NotInheritable Class System_Diagnosis
             ds.ReadXml(New IO.StringReader(XML))
             table = ds.Tables(0)
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
             If Not ds Is Nothing Then
                 ds = Nothing
@@ -319,8 +321,9 @@ Public NotInheritable Class System_Diagnosis
     End Function
 
     Private Sub ExportDataToExcel()
+        Dim objWb As XLWorkbook = Nothing
         Try
-            Dim objWb As XLWorkbook = New XLWorkbook
+            objWb = New XLWorkbook
             Dim objWs As IXLWorksheet
             Dim objIxl As IXLRow
             Dim strFileName As String
@@ -336,7 +339,7 @@ Public NotInheritable Class System_Diagnosis
                 Exit Sub
             End If
 
-            MyDataTableRow = RALVIDEXDataSet.Tables("Report Processing").Copy
+            MyDataTableRow = RALVIDEXDataSet.Tables(cmbTableName.Text.Trim).Copy
             For z As Integer = 0 To MyDataTableRow.Columns.Count - 1
                 MyDataTableColumn.Columns.Add(MyDataTableRow.Columns(z).ColumnName.ToString, GetType(System.String))
             Next
@@ -372,13 +375,16 @@ Public NotInheritable Class System_Diagnosis
                 If objSvDlg.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                     objWb.SaveAs(objSvDlg.FileName)
                     System.Windows.Forms.MessageBox.Show("File Saved at " & objSvDlg.FileName)
-                    objWb.Dispose()
                 End If
             End Using
 
         Catch ex As Exception
             MsgBox("Export Error: " & ex.Message, MsgBoxStyle.Information, Application.ProductName)
             Exit Sub
+        Finally
+            If objWb IsNot Nothing Then
+                objWb.Dispose()
+            End If
         End Try
     End Sub
 
