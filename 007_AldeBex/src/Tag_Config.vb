@@ -56,6 +56,7 @@ Public Class Tag_Config
             End If
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         Finally
             frmWait.Visible = False
         End Try
@@ -443,8 +444,9 @@ Public Class Tag_Config
                     strTagId = TnChild.Name
                 End If
                 If TnChild.Checked = False Then Continue For
+                Dim strPrevAdditionError As String = strTagAdditionError
                 Call AddTags(strTagName, strTagId, strTagPath)
-                UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Tag Config", "", "Source ->" & cmbSourceType.Text & " Report-> " & cmbReportType.Text & " Tag Name-> " & ReplaceStr1(strTagName.Trim()) & " New Tag Added Successfully", String.Empty)
+                If strTagAdditionError = strPrevAdditionError Then UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Tag Config", "", "Source ->" & cmbSourceType.Text & " Report-> " & cmbReportType.Text & " Tag Name-> " & ReplaceStr1(strTagName.Trim()) & " New Tag Added Successfully", String.Empty)
             End If
         Next
     End Sub
@@ -472,7 +474,7 @@ Public Class Tag_Config
     End Sub
     Private Sub AddTag(ByVal strTagName As String, ByVal strTagId As String, ByVal strTagPath As String)
         strQuery = "Insert into Tag_Configuration (SourceId,SourceType,TagGroup,TagName,TagPath,TagId,CreatedBy,ModifedBy)"
-        strQuery = strQuery & " VALUES ('" & cmbSourceType.SelectedValue & "','" & txtSourceType.Text & "','" & cmbReportType.SelectedValue & "', '" & Replace(strTagPath, "'", "''") & "','" & Replace(strTagPath, "'", "''") & "','" & IIf(strTagId Is Nothing, DBNull.Value, Replace(strTagId, "'", "''")) & "','" & strLoginName & "','" & strLoginName & "')"
+        strQuery = strQuery & " VALUES ('" & cmbSourceType.SelectedValue & "','" & txtSourceType.Text & "','" & cmbReportType.SelectedValue & "', '" & Replace(strTagName, "'", "''") & "','" & Replace(strTagPath, "'", "''") & "','" & IIf(strTagId Is Nothing, DBNull.Value, Replace(strTagId, "'", "''")) & "','" & strLoginName & "','" & strLoginName & "')"
         lngRecordId = InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True)
         If lngRecordId > 0 Then
             MyDataRow = MyDisplayDataTable.NewRow
@@ -639,9 +641,10 @@ Public Class Tag_Config
             MyDataTable = MyDisplayDataTable.Select(strQuery).CopyToDataTable()
             If MyDataTable.Rows.Count > 0 Then
                 MsgBox("TAG PATH ALREADY EXSIST", MsgBoxStyle.Information)
-                grdReportsTags.Rows(e.RowIndex).Cells("TagPath").Value = MyDisplayDataTable.Rows(e.RowIndex)("TagPath")
-                grdReportsTags.Rows(e.RowIndex).Cells("TagName").Value = MyDisplayDataTable.Rows(e.RowIndex)("TagName")
-                grdReportsTags.Rows(e.RowIndex).Cells("TagId").Value = MyDisplayDataTable.Rows(e.RowIndex)("TagId")
+                MyDataRow = MyDisplayDataTable.Select("TagConfigId = '" & grdReportsTags.Rows(e.RowIndex).Cells("TagConfigId").Value & "'")(0)
+                grdReportsTags.Rows(e.RowIndex).Cells("TagPath").Value = MyDataRow("TagPath")
+                grdReportsTags.Rows(e.RowIndex).Cells("TagName").Value = MyDataRow("TagName")
+                grdReportsTags.Rows(e.RowIndex).Cells("TagId").Value = MyDataRow("TagId")
                 grdReportsTags.Focus()
                 MyDataTable.Dispose()
                 Exit Sub
