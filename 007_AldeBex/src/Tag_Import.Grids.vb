@@ -374,6 +374,8 @@ Partial Public Class Tag_Import
                             Exit For
                         End If
                     Catch ex2 As Exception
+                        strErrorMsg = ex2.Message
+                        Exit For
 
                     End Try
                 End If
