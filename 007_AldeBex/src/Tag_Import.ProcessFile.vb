@@ -68,7 +68,7 @@ Partial Public Class Tag_Import
                 ' The whole path is split, so only the last two parts are read, matching the
                 ' export name pattern.
                 strTempStringArray = strSourceFileName.Split(New Char() {"_"c})
-                If strTempStringArray Is Nothing AndAlso strTempStringArray.Length = 0 Then
+                If strTempStringArray Is Nothing OrElse strTempStringArray.Length < 2 Then
                     MsgBox("FILE NAME IS INVLAID", MsgBoxStyle.Information)
                     Exit Sub
                 End If
@@ -112,7 +112,7 @@ Partial Public Class Tag_Import
             frmWait.Location = New System.Drawing.Point(Me.Width - (Me.Width / 2) - (frmWait.Width / 2), Me.Height - (Me.Height / 2) - (frmWait.Height / 2))
             frmWait.Visible = False
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 
