@@ -71,7 +71,7 @@ Partial Public Class Tag_Import
             End If
             Download_Graph_Tag_Mapping = MyTagDataTable
         Catch ex As Exception
-
+            WriteErrorLogFile("Download_Graph_Tag_Mapping: " & ex.Message)
         End Try
 
     End Function
@@ -100,6 +100,7 @@ Partial Public Class Tag_Import
             MsgBox(
             "SELECTED FILE HAS NO RECORDS For IMPORTING DATA",
             MsgBoxStyle.Information)
+            Exit Sub
         End If
         'create error datatable
         MyErrorDataTable = MyExcelDataTable.Clone()
@@ -154,7 +155,7 @@ Partial Public Class Tag_Import
                 strQuery = "Select TagConfigId From Tag_Configuration WHERE " &
                "TagPath='" & MyExcelDataTable.Rows(myRowIndex).Item(3).ToString.Trim.Replace("'", "''") & "'" &
                " AND SourceId=" & Me.strSource_Report_Id
-                If (MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() <> 0) Then
+                If (MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() <> String.Empty AndAlso MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() <> 0) Then
                     strQuery = strQuery & " AND TagConfigId <> " & CLng(MyExcelDataTable.Rows(myRowIndex).Item(0))
                 End If
                 If Not (MyTempDataTable Is Nothing) Then
@@ -197,7 +198,7 @@ Partial Public Class Tag_Import
                 If (MyExcelDataTable.Rows(myRowIndex).Item(2).ToString.Trim = String.Empty) Then
                     MyExcelDataTable.Rows(myRowIndex).Item(2) = MyExcelDataTable.Rows(myRowIndex).Item(3)
                 End If
-                If (MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() = "0") Then
+                If (MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() = "0" OrElse MyExcelDataTable.Rows(myRowIndex).Item(0).ToString() = String.Empty) Then
                     WriteErrorLogFile("Insert " & MyExcelDataTable.Rows(myRowIndex).Item(2))
                     'insert
                     strQuery = "Insert into Tag_Configuration(SourceId,SourceType,TagGroup,TagName,TagPath,TagId,CreatedBy,ModifedBy)"
@@ -266,6 +267,7 @@ Partial Public Class Tag_Import
         If (strValue = String.Empty And lngDefaultValue = -1) Then
             MyExcelDataTable.Rows(lngRowIndex).Item("ImportError") = strColName & " Column Cannot be Blank"
             MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(lngRowIndex))
+            Return -1
         ElseIf (strValue = String.Empty And Not (lngDefaultValue = -1)) Then
             strValue = CStr(lngDefaultValue)
         End If

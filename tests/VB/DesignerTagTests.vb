@@ -172,7 +172,7 @@ Public Class DesignerTagTests
         Dim objSheet = objBook.GetSheet("SourceId")
         Assert.Equal("TT101", objSheet.GetRow(1).GetCell(3).StringCellValue)
         objSheet.GetRow(1).GetCell(2).SetCellValue("Reactor temperature")
-        For Each strRow As String() In {New String() {"0", "DL", "Pressure", "PT102", "", "0"}, New String() {"0", "DL", "No path", "", "", "0"}}
+        For Each strRow As String() In {New String() {"0", "DL", "Pressure", "PT102", "", "0"}, New String() {"0", "DL", "No path", "", "", "0"}, New String() {"", "DL", "Flow", "FT103", "", "0"}}
             Dim objRow = objSheet.CreateRow(objSheet.LastRowNum + 1)
             For intCell As Integer = 0 To 5
                 objRow.CreateCell(intCell).SetCellValue(strRow(intCell))
@@ -185,6 +185,7 @@ Public Class DesignerTagTests
         Process(frmImport, 1, "TC", "Process Data", strFile)
         Assert.Equal("Reactor temperature", AldeBexUi.Query("Select TagName From Tag_Configuration Where TagPath='TT101'").Rows(0)(0))
         Assert.Equal(1, AldeBexUi.Query("Select * From Tag_Configuration Where TagPath='PT102' And SourceId=1").Rows.Count)
+        Assert.Equal(1, AldeBexUi.Query("Select * From Tag_Configuration Where TagPath='FT103' And SourceId=1").Rows.Count) ' a new tag: TagConfigId left blank
         Dim dtErrors As DataTable = frmImport.grdErrorGrid.DataSource
         Assert.Equal("Tag Path cannot be blank", dtErrors.Rows.Cast(Of DataRow).Single()("ImportError"))
         frmImport.Close()
