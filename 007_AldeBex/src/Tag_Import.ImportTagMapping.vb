@@ -35,6 +35,7 @@ Partial Public Class Tag_Import
                     MyExcelDataTable.Dispose()
                 End If
                 MsgBox("SELECTED FILE HAS NO RECORDS For IMPORTING DATA", MsgBoxStyle.Information)
+                Exit Sub
             End If
         End If
         MyErrorDataTable = MyExcelDataTable.Clone
