@@ -163,7 +163,7 @@ Partial Public Class Tag_Import
                     End If
                 Catch ex As Exception
                 End Try
-            Catch ex As Exception
+            Catch ex As InvalidOperationException
             End Try
             Return lngFoundTagId
         End If
@@ -242,7 +242,13 @@ Partial Public Class Tag_Import
                 lngTagConfigId = 0
                 If MyExcelDataTable.Rows(i).Item(8).ToString.Trim & "" <> String.Empty Then
                     If Not MyTempDataTable Is Nothing Then MyTempDataTable.Dispose()
-                    MyTempDataTable = MyTagConfigurationDataTable.Select("TagPath='" & MyExcelDataTable.Rows(i).Item(8).ToString.Trim & "'").CopyToDataTable
+                    Dim drTagConfigRows() As DataRow = MyTagConfigurationDataTable.Select("TagPath='" & MyExcelDataTable.Rows(i).Item(8).ToString.Trim & "'")
+                    If drTagConfigRows.Length = 0 Then
+                        MyExcelDataTable.Rows(i).Item("ImportError") = "Cannot Find Tag Config id from TagPath"
+                        MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
+                        Continue For
+                    End If
+                    MyTempDataTable = drTagConfigRows.CopyToDataTable
                     If MyTempDataTable Is Nothing OrElse MyTempDataTable.Rows.Count = 0 Then
                         Continue For
                     End If
