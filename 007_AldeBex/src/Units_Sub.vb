@@ -138,7 +138,7 @@ Public Class Units_Sub
             End If
             txtSrNo.Focus()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
     End Sub
