@@ -49,6 +49,7 @@ Module mobProjectRelatedFunction
                 strProductCode = MakeString(Convert.ToString(CInt(strProductCode), 2), 9)
             End If
 
+            cmbObj.DataSource = Nothing
             cmbObj.Items.Clear()
             Dim cmbDataSource As New Dictionary(Of String, String)()
             ' The empty key is the placeholder at index 0, so a "nothing chosen" selection reads
@@ -96,6 +97,7 @@ Module mobProjectRelatedFunction
 
     Public Sub PopulateScreenControlType(ByVal cmbObj As System.Windows.Forms.ComboBox, Optional ByVal strTagOption As String = "")
         Try
+            cmbObj.DataSource = Nothing
             cmbObj.Items.Clear()
             Dim cmbDataSource As New Dictionary(Of String, String)()
             cmbDataSource.Add("", "Select Control Type")
@@ -248,7 +250,7 @@ Module mobProjectRelatedFunction
     Public Sub SetDropDownWidth(ByVal cmbDropDown As System.Windows.Forms.ComboBox)
         Try
             Dim intWidth As Integer = cmbDropDown.DropDownWidth
-            Dim g As Graphics = cmbDropDown.CreateGraphics()
+            Using g As Graphics = cmbDropDown.CreateGraphics()
             Dim cmbFont As Font = cmbDropDown.Font
 
             Dim vertScrollBarWidth As Integer = If((cmbDropDown.Items.Count > cmbDropDown.MaxDropDownItems), System.Windows.Forms.SystemInformation.VerticalScrollBarWidth, 0)
@@ -262,6 +264,7 @@ Module mobProjectRelatedFunction
                     intWidth = newWidth * 2
                 End If
             Next
+            End Using
             cmbDropDown.DropDownWidth = intWidth
         Catch ex As Exception
         End Try
@@ -334,7 +337,7 @@ Module mobProjectRelatedFunction
         strQuery = "Select TagConfigId,  TagName || ' (' || SourceAlias || ' )' as TagName 
         FROM Tag_Configuration TC INNER JOIN Source_Config SC ON TC.SourceId=SC.SourceId"
         If SourceId > 0 Then
-            strQuery &= " WHERE SourceId=" & SourceId
+            strQuery &= " WHERE TC.SourceId=" & SourceId
         End If
         strQuery &= " Order By TagName,TagPath"
 
@@ -399,6 +402,7 @@ Module mobProjectRelatedFunction
 
     Public Sub PopulatePaperOrientation(ByVal cmbObj As System.Windows.Forms.ComboBox)
         Try
+            cmbObj.DataSource = Nothing
             cmbObj.Items.Clear()
             Dim cmbDataSource As New Dictionary(Of String, String)()
             cmbDataSource.Add("P", "Portrait")
@@ -413,6 +417,7 @@ Module mobProjectRelatedFunction
 
     Public Sub PopulatePaperSize(ByVal cmbObj As System.Windows.Forms.ComboBox)
         Try
+            cmbObj.DataSource = Nothing
             cmbObj.Items.Clear()
             Dim cmbDataSource As New Dictionary(Of String, String)()
             ' Sizes are read from the default printer's settings.
