@@ -41,9 +41,10 @@ Public Class ucFonts
         If e.Index = -1 Then Exit Sub
         Dim myBrush As Brush
         myBrush = New SolidBrush(Color.FromName(sender.Items(e.Index)))
-        e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+        e.Graphics.DrawRectangle(Pens.Black, e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
         e.Graphics.FillRectangle(myBrush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
         e.Graphics.DrawString(sender.Items(e.Index), sender.Font, Brushes.Black, 35, e.Bounds.Top + 2)
+        myBrush.Dispose()
 
     End Sub
 
