@@ -24,7 +24,7 @@ Public Class ucFormula
             If grdReplace.Rows(i).Cells(0).Value = String.Empty Then
                 MsgBox("PLEASE ENTER TEXT WHICH NEEDS TO BE REPLACED", MsgBoxStyle.Information)
                 strText = String.Empty
-                Exit For
+                Exit Sub
             ElseIf grdReplace.Rows(i).Cells(0).Value <> String.Empty And grdReplace.Rows(i).Cells(1).Value <> String.Empty Then
                 ' ^ and | are the separators DisplayReplaceCondition splits on, so either inside a
                 ' value would break pairs on reload. Exit Sub leaves txtReplaceText unchanged and
