@@ -19,6 +19,9 @@ Public Class ucMoveRowCol
         If cmbCurrentPosition.SelectedIndex < 0 Then
             MsgBox("PLEASE SELECT REPORT SECTION", MsgBoxStyle.Information) : cmbCurrentPosition.Focus() : Exit Sub
         End If
+        If cmbNewPosition.SelectedIndex < 0 Then
+            MsgBox("PLEASE SELECT REPORT SECTION", MsgBoxStyle.Information) : cmbNewPosition.Focus() : Exit Sub
+        End If
 
         Dim SearchValue() As String = strTableIds.Split(",")
 
