@@ -184,6 +184,11 @@ Public Class ucTagConfig
                     ElseIf pnlUnit.Visible = True And cmbUnit.SelectedIndex = 0 Then
                         strQuery = strQuery & " AND (UnitId IS NULL OR UnitId='' OR UnitId=0)"
                     End If
+                    If pnlProduct.Visible = True And cmbProduct.SelectedIndex > 0 Then
+                        strQuery = strQuery & " AND ProductId=" & cmbProduct.SelectedValue
+                    ElseIf pnlProduct.Visible = True And cmbProduct.SelectedIndex = 0 Then
+                        strQuery = strQuery & " AND (ProductId IS NULL OR ProductId='' OR ProductId=0)"
+                    End If
                     UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
                     strDeletedTagId = String.Empty
                 End If
@@ -283,7 +288,7 @@ Public Class ucTagConfig
                             If MyOld_DataTable.Rows(0).Item("TagName").ToString.Trim <> cmbTag.Text Then
                                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, MyOld_DataTable.Rows(0).Item("ReportName").ToString & " -> " & lblReportName.Text.ToString & " Tag Name", MyOld_DataTable.Rows(0).Item("TagName").ToString, cmbTag.Text, "")
                             End If
-                            If MyOld_DataTable.Rows(0).Item("TagType").ToString <> cmbTagType.SelectedValue.Trim Then
+                            If cmbTagType.SelectedIndex <> -1 AndAlso MyOld_DataTable.Rows(0).Item("TagType").ToString <> cmbTagType.SelectedValue.Trim Then
                                 If MyOld_DataTable.Rows(0).Item("TagType").ToString = "S" Then
                                     UpdateUserAuditTrail(intUserId, strLoginName, strUserName, MyOld_DataTable.Rows(0).Item("ReportName").ToString & " -> " & lblReportName.Text.ToString & " Tag Type", "String", "Numeric", "")
                                 End If
@@ -544,6 +549,7 @@ Public Class ucTagConfig
                 lblReportName.Text = "Control Id: -" & lngControlId & " Control Tag Id: -" & lngControlTagId
             End If
         Else
+            lngControlTagId = 0
 
             If txtFonts.Text = String.Empty Then txtFonts.Text = "Arial, 9.75pt"
             If cmbFontColors.SelectedIndex < 0 Then cmbFontColors.SelectedIndex = cmbFontColors.FindStringExact("Black")
@@ -748,8 +754,9 @@ Public Class ucTagConfig
         If e.Index <> -1 Then
             Dim c As System.Drawing.Brush = New System.Drawing.SolidBrush(System.Drawing.Color.FromName( _
                                                 DirectCast(cmbFontColors.Items(e.Index), String)))
-            e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+            e.Graphics.DrawRectangle(Pens.Black, e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
             e.Graphics.FillRectangle(c, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
+            c.Dispose()
             e.Graphics.DrawString(DirectCast(cmbFontColors.Items(e.Index), String), cmbFontColors.Font, Brushes.Black, 35, e.Bounds.Top + 2)
         End If
     End Sub
