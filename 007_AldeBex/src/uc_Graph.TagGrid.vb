@@ -176,7 +176,7 @@ Partial Public Class uc_Graph
             dtGraphTags.Rows(currentrowindex)("GraphTagId") = 0
         Else
 
-            currentrowindex = Me.grdGraphReportsTags.CurrentRow.Index
+            currentrowindex = dtGraphTags.Rows.IndexOf(CType(Me.grdGraphReportsTags.CurrentRow.DataBoundItem, DataRowView).Row)
         End If
 
         dtGraphTags.Rows(currentrowindex)("TagConfigId") = cmbTag.SelectedValue
@@ -279,13 +279,15 @@ Partial Public Class uc_Graph
     End Sub
 
     Private Sub cmdDelete_Click(sender As System.Object, e As System.EventArgs) Handles cmdDelete.Click
-        If MsgBox("ARE YOU SURE YOU WANT TO DELETE RECORD FOR: - " & dtGraphTags.Rows(Me.grdGraphReportsTags.CurrentRow.Index)("ValueName").ToString(), vbYesNo) = vbNo Then
+        If Me.grdGraphReportsTags.CurrentRow Is Nothing Then Exit Sub
+        Dim delRow As DataRow = CType(Me.grdGraphReportsTags.CurrentRow.DataBoundItem, DataRowView).Row
+        If MsgBox("ARE YOU SURE YOU WANT TO DELETE RECORD FOR: - " & delRow("ValueName").ToString(), vbYesNo) = vbNo Then
             Exit Sub
         End If
         ' Removes the saved series whose id is in txtGraphTagId from the configuration database,
         ' then drops the current grid row from the in-memory table.
         strQuery = "DELETE FROM Reports_Tables_Cells_Controls_Tags_Graph WHERE GraphTagId=" & Val(txtGraphTagId.Text)
         UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
-        dtGraphTags.Rows.RemoveAt(Me.grdGraphReportsTags.CurrentRow.Index)
+        dtGraphTags.Rows.Remove(delRow)
     End Sub
 End Class
