@@ -1,4 +1,5 @@
 Imports Microsoft.VisualBasic
+Imports System.Data
 Imports Proficy.Historian.ClientAccess.API
 Imports System.Data.OleDb
 Imports AldeBex_Class.modFunction
@@ -140,8 +141,7 @@ Partial Public Class uc_Graph
                 txtAxis_Y_P_4_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P4_Title").ToString
                 txtAxis_Y_P_5_Title.Text = MyDataTable.Rows(0).Item("Axis_Y_P5_Title").ToString
                 ' Limit boxes are filled only when the flag is true; otherwise they keep their
-                ' earlier text, and the P2 to P5 boxes are not cleared on the new-record path
-                ' either.
+                ' earlier text.
                 If Not IsDBNull(MyDataTable.Rows(0).Item("Axis_Y_P_Limit_Display")) Then
                     If CBool(MyDataTable.Rows(0).Item("Axis_Y_P_Limit_Display")) = True Then
                         optAxis_Y_P_Limit_Display_Yes.Checked = True
@@ -222,15 +222,39 @@ Partial Public Class uc_Graph
                 txtLowerSafety_Limit_Title.Text = String.Empty
                 txtLowerSafety_Limit.Text = String.Empty
                 txtAxis_Y_P_Title.Text = String.Empty
+                txtAxis_Y_P_2_Title.Text = String.Empty
+                txtAxis_Y_P_3_Title.Text = String.Empty
+                txtAxis_Y_P_4_Title.Text = String.Empty
+                txtAxis_Y_P_5_Title.Text = String.Empty
                 optAxis_Y_P_Limit_Display_No.Checked = True
                 optAxis_Y_P_Limit_Display_Yes_CheckedChanged(optAxis_Y_P_Limit_Display_No, Nothing)
                 txtAxis_Y_P_Upper_Limt.Text = String.Empty
                 txtAxis_Y_P_Lower_Limt.Text = String.Empty
+                txtAxis_Y_P_2_Upper_Limt.Text = String.Empty
+                txtAxis_Y_P_2_Lower_Limt.Text = String.Empty
+                txtAxis_Y_P_3_Upper_Limt.Text = String.Empty
+                txtAxis_Y_P_3_Lower_Limt.Text = String.Empty
+                txtAxis_Y_P_4_Upper_Limt.Text = String.Empty
+                txtAxis_Y_P_4_Lower_Limt.Text = String.Empty
+                txtAxis_Y_P_5_Upper_Limt.Text = String.Empty
+                txtAxis_Y_P_5_Lower_Limt.Text = String.Empty
                 txtAxis_Y_S_Title.Text = String.Empty
+                txtAxis_Y_S_2_Title.Text = String.Empty
+                txtAxis_Y_S_3_Title.Text = String.Empty
+                txtAxis_Y_S_4_Title.Text = String.Empty
+                txtAxis_Y_S_5_Title.Text = String.Empty
                 optAxis_Y_S_Limit_Display_No.Checked = True
                 optAxis_Y_S_Limit_Display_Yes_CheckedChanged(optAxis_Y_S_Limit_Display_No, Nothing)
                 txtAxis_Y_S_Upper_Limt.Text = String.Empty
                 txtAxis_Y_S_Lower_Limt.Text = String.Empty
+                txtAxis_Y_S_2_Upper_Limt.Text = String.Empty
+                txtAxis_Y_S_2_Lower_Limt.Text = String.Empty
+                txtAxis_Y_S_3_Upper_Limt.Text = String.Empty
+                txtAxis_Y_S_3_Lower_Limt.Text = String.Empty
+                txtAxis_Y_S_4_Upper_Limt.Text = String.Empty
+                txtAxis_Y_S_4_Lower_Limt.Text = String.Empty
+                txtAxis_Y_S_5_Upper_Limt.Text = String.Empty
+                txtAxis_Y_S_5_Lower_Limt.Text = String.Empty
                 ' The rows are cleared instead of replacing the table, so the grid keeps its
                 ' columns while showing no series.
                 If dtGraphTags IsNot Nothing AndAlso dtGraphTags.Rows.Count > 0 Then dtGraphTags.Rows.Clear()
@@ -255,15 +279,16 @@ Partial Public Class uc_Graph
 
     Private Sub grdGraphReportsTags_Click(sender As Object, e As EventArgs) Handles grdGraphReportsTags.Click
         If grdGraphReportsTags.Rows.Count > 0 Then
-            ' The grid row index is used as a row index into dtGraphTags, so this holds only while
-            ' the grid lists the table's rows in their stored order.
-            txtGraphTagId.Text = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("GraphTagId").ToString
-            cmbTag.SelectedValue = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("TagConfigId").ToString
-            txtSeries_Title.Text = dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Title").ToString
+            ' The table row is taken from the grid row's bound item, so it matches in any sort
+            ' order.
+            Dim drGraphTag As DataRow = CType(grdGraphReportsTags.CurrentRow.DataBoundItem, DataRowView).Row
+            txtGraphTagId.Text = drGraphTag.Item("GraphTagId").ToString
+            cmbTag.SelectedValue = drGraphTag.Item("TagConfigId").ToString
+            txtSeries_Title.Text = drGraphTag.Item("Series_Title").ToString
             ' FindStringExact returns -1 when the stored name is not in the list, which leaves no
             ' colour or axis selected.
-            cmbSeries_Color.SelectedIndex = cmbSeries_Color.FindStringExact(dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Color").ToString)
-            cmbSeries_Axsis.SelectedIndex = cmbSeries_Axsis.FindStringExact(dtGraphTags.Rows(grdGraphReportsTags.CurrentRow.Index).Item("Series_Axsis").ToString)
+            cmbSeries_Color.SelectedIndex = cmbSeries_Color.FindStringExact(drGraphTag.Item("Series_Color").ToString)
+            cmbSeries_Axsis.SelectedIndex = cmbSeries_Axsis.FindStringExact(drGraphTag.Item("Series_Axsis").ToString)
             cmdAddTags.Text = "Update Tags"
         End If
     End Sub
@@ -372,16 +397,14 @@ Partial Public Class uc_Graph
                     Exit Function
                 End If
 
-                ' Val returns 0 for "0", "-" or empty text, so a secondary limit of zero counts as
-                ' missing. For example, lower 0 and upper 100 is refused here, while the same
-                ' values pass for the primary axis.
-                If txtAxis_Y_S_Upper_Limt.Text.Trim = String.Empty Or Val(txtAxis_Y_S_Upper_Limt.Text) = 0 Then
+                ' Only empty text counts as a missing secondary limit, as for the primary axis.
+                If txtAxis_Y_S_Upper_Limt.Text.Trim = String.Empty Then
 
                     MsgBox("PLEASE ENTER SECONDARY Y AXIS UPPER LIMIT", MsgBoxStyle.Information)
                     txtAxis_Y_S_Upper_Limt.Focus()
                     Exit Function
                 End If
-                If txtAxis_Y_S_Lower_Limt.Text.Trim = String.Empty Or Val(txtAxis_Y_S_Lower_Limt.Text) = 0 Then
+                If txtAxis_Y_S_Lower_Limt.Text.Trim = String.Empty Then
 
                     MsgBox("PLEASE ENTER SECONDARY Y AXIS LOWER LIMIT", MsgBoxStyle.Information)
                     txtAxis_Y_S_Lower_Limt.Focus()
@@ -495,8 +518,9 @@ Partial Public Class uc_Graph
         Dim myBrush As Brush = New SolidBrush(Color.FromName(sender.Items(e.Index)))
         ' The 30-pixel border starts 2 pixels in and the 29-pixel fill 1 pixel inside it, so the
         ' fill sits within the outline.
-        e.Graphics.DrawRectangle(New Pen(Brushes.Black), e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
+        e.Graphics.DrawRectangle(Pens.Black, e.Bounds.Left + 2, e.Bounds.Top + 2, 30, e.Bounds.Height - 5)
         e.Graphics.FillRectangle(myBrush, e.Bounds.Left + 3, e.Bounds.Top + 3, 29, e.Bounds.Height - 6)
+        myBrush.Dispose()
 
         ' X is a fixed 35, just right of the swatch, rather than an offset from e.Bounds.Left.
         e.Graphics.DrawString(sender.Items(e.Index), sender.Font, Brushes.Black, 35, e.Bounds.Top + 2)

@@ -84,6 +84,10 @@ Public Class DesignerReportTests
         ucGraph.txtGraphTitle.Text = "Reactor trend"
         ucGraph.txtAxis_X_Title.Text = "Time"
         ucGraph.txtAxis_Y_P_Title.Text = "Temperature"
+        ucGraph.optAxis_Y_S_Limit_Display_Yes.Checked = True
+        ucGraph.txtAxis_Y_S_Title.Text = "Pressure"
+        ucGraph.txtAxis_Y_S_Lower_Limt.Text = "0"
+        ucGraph.txtAxis_Y_S_Upper_Limt.Text = "10"
         ucGraph.tbGraph.SelectedTab = ucGraph.tpGraphTags
         ucGraph.cmbTag.SelectedIndex = ucGraph.cmbTag.FindString("TT101")
         ucGraph.txtSeries_Title.Text = "TT101"
@@ -96,6 +100,7 @@ Public Class DesignerReportTests
 
         Dim drGraph As DataRow = AldeBexUi.Query("Select * From Reports_Tables_Cells_Controls_Tags Where ControlId=" & lngControlId).Rows.Cast(Of DataRow).Single
         Assert.Equal({"L", "Time", "Temperature", "0"}, {drGraph("GraphType"), drGraph("Axis_X_Title"), drGraph("Axis_Y_P_Title"), drGraph("ProductId").ToString})
+        Assert.Equal({"0", "10"}, {drGraph("Axis_Y_S_Lower_Limt").ToString, drGraph("Axis_Y_S_Upper_Limt").ToString}) ' a secondary limit of zero is a limit
         Dim drSeries As DataRow = AldeBexUi.Query("Select * From Reports_Tables_Cells_Controls_Tags_Graph Where ControlTagId=" & drGraph("ControlTagId")).Rows(0)
         Assert.Equal({"TT101", "Red", "P"}, {drSeries("Series_Title"), drSeries("Series_Color"), drSeries("Series_Axsis")})
         ucGraph.cmdClose.PerformClick()
