@@ -151,6 +151,8 @@ Public Class uc_Reports
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
+            Me.Visible = False
         End Try
     End Sub
 
@@ -361,6 +363,10 @@ Public Class uc_Reports
                     'Call General Function to display wait message and hide form
                     DisplayPleaseWaitControl(frmWait, False)
                     MsgBox("RECORDS SAVED SUCESSFULLY", MsgBoxStyle.Information)
+                Else
+                    DisplayPleaseWaitControl(frmWait, False)
+                    MsgBox("SAVE OPERATION FAILED", MsgBoxStyle.Critical)
+                    Exit Sub
                 End If
             Else 'Update Record
                 strQuery = "UPDATE Reports SET ReportType = '" & cmbReportType.SelectedValue & "'," & "ReportName='" & ReplaceStr1(txtReportName.Text.Trim) & "'," & "ReportAlias='" & ReplaceStr1(txtReportAlias.Text.Trim) & "'," & "ReportCode='" & ReplaceStr1(txtReportCode.Text.Trim) & "'," & "UnitId='" & strUnitIds & "'," & "ProductId='" & strProductIds & "'," & "ReportSrNo=" & CLng(txtReportSrNo.Text.Trim).ToString & "," & "PaperOrientation='" & cmbPaperOrientation.SelectedValue & "'," & "PageMarigns='" & ReplaceStr1(PageMargin) & "'," & "PageSize='" & ReplaceStr1(cmbPaperSize.Text.Trim) & "'," & "ReportStatus=" & IIf(optActive.Checked, 0, 1) & "," & "GraphFilterOption='" & strGraphFilter & "'," & "ESignatureLevel='" & cmbESignatureLevel.SelectedIndex & "'," & "EsignatureGroup1='" & ReplaceStr1(txtEsignatureGroup1.Text) & "'," & "EsignatureGroup2='" & ReplaceStr1(txtEsignatureGroup2.Text) & "'," & "EsignatureGroup3='" & ReplaceStr1(txtEsignatureGroup3.Text) & "'," & "EsignatureGroupLabel1='" & ReplaceStr1(txtEsignatureGroupLabel1.Text) & "'," & "EsignatureGroupLabel2='" & ReplaceStr1(txtEsignatureGroupLabel2.Text) & "'," & "EsignatureGroupLabel3='" & ReplaceStr1(txtEsignatureGroupLabel3.Text) & "'," & "ValidateESignature='" & cmbValidateESiganture.Text.Substring(0, 1) & "'," & "ModifedBy='" & strLoginName & "'," & "ModifedDate ='" & TranslateDateTime(Now.ToString) & "'" & " WHERE ReportId=" & CLng(txtReportId.Text).ToString
@@ -408,6 +414,10 @@ Public Class uc_Reports
                     'Call General Function to display wait message and hide form
                     DisplayPleaseWaitControl(frmWait, False)
                     MsgBox("RECORDS SAVED SUCESSFULLY", MsgBoxStyle.Information)
+                Else
+                    DisplayPleaseWaitControl(frmWait, False)
+                    MsgBox("SAVE OPERATION FAILED", MsgBoxStyle.Critical)
+                    Exit Sub
                 End If
             End If
             ClearControls(Me)
