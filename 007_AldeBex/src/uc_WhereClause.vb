@@ -33,7 +33,7 @@ Public Class uc_WhereClause
             End If
             MyDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
             If IsNothing(MyDataTable) Then
-                MyDataTable.Dispose()
+                Visible = False
                 Exit Sub
             End If
             If MyDataTable.Rows.Count > 0 Then
@@ -117,7 +117,8 @@ Public Class uc_WhereClause
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox("ERROR IN LOADING WHERE CONDITION", MsgBoxStyle.Critical)
+            Visible = False
         End Try
     End Sub
 
