@@ -20,6 +20,7 @@ Public Class CalvoTro_SterilizationTimer
             If DT IsNot Nothing AndAlso DT.Rows.Count > 0 Then
 
                 'UnitWise Based
+                If strTagId Is Nothing Then Return DT.Copy()
                 strArr2 = strTagId.Split("|")
                 If strArr2.Length > 1 Then
                     ' Takes the entry whose first field matches the report's UnitId or Sub_UnitId.
@@ -29,7 +30,7 @@ Public Class CalvoTro_SterilizationTimer
                 End If
 
                 If strTagId IsNot Nothing Then
-                    If strTagId.Length > 0 Then
+                    If strTagId.Length > 0 AndAlso strArr.Length > 1 Then
 
                         ' Looks up the TagId, which names the row column "[TagId]" compared below.
                         strQuery = ("SELECT RTCCT.*,TC.TagName,TC.TagPath,TC.TagId FROM Reports_Tables_Cells_Controls_Tags RTCCT Left Outer Join 
