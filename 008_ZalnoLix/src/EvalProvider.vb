@@ -37,7 +37,7 @@ Public Class EvalProvider
                 End If
                 If Array.IndexOf(_operators, token) >= 0 Then
 
-                    While ((operatorStack.Count > 0) AndAlso (Array.IndexOf(_operators, token) < Array.IndexOf(_operators, operatorStack.Peek)))
+                    While ((operatorStack.Count > 0) AndAlso (token <> "^") AndAlso (Array.IndexOf(_operators, token) \ 2 <= Array.IndexOf(_operators, operatorStack.Peek) \ 2))
 
                         currentop = operatorStack.Pop
                         operandRight = operandStack.Pop
@@ -96,7 +96,7 @@ Public Class EvalProvider
             index += 1
         End While
         If (parenlevels > 0) Then
-            Return String.Empty
+            Throw New ArgumentException("Mis-matched parentheses in expression")
         End If
 
         Return subExpr.ToString
@@ -217,6 +217,7 @@ Public Class EvalProvider
             End With
             Dim cr As CodeDom.Compiler.CompilerResults = CodeDom.Compiler.CodeDomProvider.CreateProvider("VB").CompileAssemblyFromSource(cp, {code})
             If cr.Errors.Count > 0 Then
+                Throw New ArgumentException(cr.Errors(0).ErrorText)
             Else
                 Dim tp As Type = cr.CompiledAssembly.GetType("EvaluatorLibrary.Evaluators")
                 Dim method As MethodInfo = tp.GetMethod(uniqueName)

@@ -96,4 +96,11 @@ Public Class EngineReportTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EvalProvider_GroupsEqualRankedOperatorsLeftToRight()
+        Dim objEval As New EvalProvider
+        Assert.Equal(3.0, objEval.Eval("8-3-2"))
+        Assert.Equal(8.0, objEval.Eval("8/2*2"))
+    End Sub
+
 End Class
