@@ -147,6 +147,7 @@ Public Class clsCreateReport
                         Try
                             indexLoop1Count = MyTempDataTable.Compute("MAX(TableFlowBreak)", String.Empty)
                         Catch ex As Exception
+                            indexLoop1Count = 0
 
                         End Try
 
@@ -225,7 +226,7 @@ NextIndex:
 
                     End Try
                     If IsNothing(MyTableTagString) OrElse MyTableTagString.Rows.Count = 0 Then Continue For
-                    If MyNewDatatable.Columns(indexLoop1).ColumnName.ToString = GetControlType(91) Then
+                    If MyNewDatatable.Columns(indexLoop1).ColumnName.ToString.StartsWith(GetControlType(91) & "_") Then
                         MyInActiveDataTable = TableDataTable.Select("Active=0 AND EventAssociationID='" & MyActiveDataTable.Rows(indexLoop)("EventAssociationID").ToString & "'", MyTableTagString.Rows(0)("TagName").ToString & " DESC").CopyToDataTable
                         MyNewDataRow(indexLoop1) = MyInActiveDataTable.Rows(0)(MyTableTagString.Rows(0)("TagName"))
 
@@ -282,7 +283,7 @@ NextIndex:
             End If
 
 
-            If MyReports_Tables.Rows(indexLoop)("TableType") <> "EVT" Then MyFormulaDataTable = TableDataTable(MyReports_Tables.Rows(indexLoop)("TableId"), "Formula")
+            If MyReports_Tables.Rows(indexLoop)("TableType") <> "EVT" Then MyFormulaDataTable = TableDataTable(MyReports_Tables.Rows(indexLoop)("TableId"), "Formula") Else MyFormulaDataTable = Nothing
 
             objItextSharp = New clsiTextSharpClass(ReportId, strReportSection, PdfWriter, pdfDoc, ReportDisplayFormat, objBackGroundWorker, MyFormulaDataTable, Nothing)
             MyTableDataTable = TableDataTable(MyReports_Tables.Rows(indexLoop)("TableId"), MyReports_Tables.Rows(indexLoop)("TableType"))
@@ -353,7 +354,7 @@ NextIndex:
         End If
 
 
-        If MyTableTagTable_Source.Rows.Count = 0 Then GoTo endTable
+        If MyTableTagTable_Source Is Nothing OrElse MyTableTagTable_Source.Rows.Count = 0 Then GoTo endTable
 
         MySourceDataTable = MyTableTagTable_Source.DefaultView.ToTable(True, "SourceId")
         Try
@@ -404,6 +405,8 @@ NextIndex:
                         Try
                             If Reports_DT.Rows(0)("ReportType") = "BH" Then
                                 strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime"))
+                            ElseIf ReportFormDataTable.Rows(0)("ShiftId") & "" <> String.Empty Then
+                                strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime"))
                             Else
                                 strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime"))
                             End If
@@ -454,17 +457,17 @@ NextIndex:
                             strQuery = BatchTableSQlQuery()
                         End If
                         If intLogInterval > 60 And MyTableTagTable.Rows(0)("CustomQuery") & "" = String.Empty And MyTableTagTable.Rows(0)("TableType") <> "WCC" Then
+                            If ReportFormDataTable.Rows(0)("BatchStartTime") <> String.Empty Then
+                                strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("BatchStartTime"))
+                            ElseIf ReportFormDataTable.Rows(0)("ShiftId") <> String.Empty Then
+                                strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("ShiftStartTime"))
+                            Else
+                                strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("FromDateTime"))
+                            End If
                             If strQuery.Contains("PIVOT") Then
-                                If ReportFormDataTable.Rows(0)("BatchStartTime") <> String.Empty Then
-                                    strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("BatchStartTime"))
-                                ElseIf ReportFormDataTable.Rows(0)("ShiftId") <> String.Empty Then
-                                    strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("ShiftStartTime"))
-                                Else
-                                    strFromDateTime = SqlLiteral(ReportFormDataTable.Rows(0)("FromDateTime"))
-                                End If
                                 strQuery = strQuery & " WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & strFromDateTime & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & strFromDateTime & "')"
                             Else
-                                strQuery = "SELECT * FROM ( " & vbNewLine & strQuery.Replace("SELECT LogDateTime", "SELECT LogDateTime,DATEADD(MINUTE,(DATEDIFF(MINUTE, '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & CStr((intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60) & ",'1990-01-01T00:00:00') As RefDate ") & " ) LT WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate"
+                                strQuery = "SELECT * FROM ( " & vbNewLine & "SELECT *,DATEADD(MINUTE,(DATEDIFF(MINUTE, '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & CStr((intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60) & ",'1990-01-01T00:00:00') As RefDate FROM ( " & vbNewLine & strQuery & vbNewLine & " ) RT ) LT WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate"
                                 strQuery = "SELECT * FROM ( " & vbNewLine & strQuery & " ) LT  WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & strFromDateTime & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & strFromDateTime & "')"
 
                             End If
@@ -545,6 +548,7 @@ NextIndex:
 
                         If ObjOPCDAServer Is Nothing Then GoTo endTable
                         objTableDataTable = clsDA.ReadTagValue(MyTableTagTable, ObjOPCDAServer)
+                        ObjOPCDAServer.Disconnect()
                         clsPivot = New Pivot(objTableDataTable, objBackGroundWorker, 0, Nothing)
                         strProgress = strProgressSection & " Pivoting Data " & MyTableTagTable.Rows(0)("SourceType")
                         objTableDataTable = clsPivot.PivotData("LogDateTime", "TagValue", "TagConfigId")
@@ -554,6 +558,7 @@ NextIndex:
 
 
                 Catch ex As Exception
+                    If Not ObijOPCHDAServer Is Nothing Then If ObijOPCHDAServer.IsConnected = True Then ObijOPCHDAServer.Disconnect()
                     WriteErrorLogFile("TableDataTable(For Loop)" & MyTableTagTable.Rows(0)("SourceType") & vbNewLine & ex.Message)
 
                 End Try
@@ -698,8 +703,9 @@ endTable:
                         For indexLoop = 0 To strStringArray.Length - 1
                             If strStringArray(0) = String.Empty Or strStringArray(0) = Nothing Then Exit For
                             strFormulaArray = strStringArray(indexLoop).Split(New String() {"^"}, StringSplitOptions.RemoveEmptyEntries)
+                            If strFormulaArray.Length < 7 Then Continue For
                             strFormulaArray = strFormulaArray(6).Split("~")
-                            If strFloatTagIds.Contains(strFormulaArray(1)) = False Then
+                            If ("," & strFloatTagIds & ",").Contains("," & strFormulaArray(1) & ",") = False Then
                                 If strFloatTagIds <> String.Empty Then strFloatTagIds &= ","
                                 strFloatTagIds &= strFormulaArray(1)
                             End If
@@ -814,7 +820,9 @@ endTable:
             End If
             If MyTableTagTable.Rows(0)("WhereCondition" & indexLoop.ToString) & "" = ">" Or MyTableTagTable.Rows(0)("WhereCondition" & indexLoop.ToString) & "" = "<" Then
                 strTempString &= " " & MyTableTagTable.Rows(0)("WhereCondition" & indexLoop.ToString) & ""
-                strTempString &= " " & ReplaceStr1(GetWhereFilterValue(MyTableTagTable.Rows(0)("WhereFilter" & indexLoop.ToString))) & ""
+                Dim strFilterValue As String = ReplaceStr1(GetWhereFilterValue(MyTableTagTable.Rows(0)("WhereFilter" & indexLoop.ToString)))
+                ' A number stays bare and compares as a number; any other value goes in quoted.
+                strTempString &= " " & If(Double.TryParse(strFilterValue, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing), strFilterValue, "'" & strFilterValue & "'")
 
             End If
             If MyTableTagTable.Rows(0)("WhereCondition" & indexLoop.ToString) & "" = "in" Or MyTableTagTable.Rows(0)("WhereCondition" & indexLoop.ToString) & "" = "not in" Then
@@ -935,17 +943,19 @@ endTable:
 
     Private Function ColumnTableSQlQuery() As String
         Dim strTagPathList As String = String.Empty
+        Dim strTimeArg As String = String.Empty
         strQuery = String.Empty
         For indexLoop = 0 To MyTableTagTable.Rows.Count - 1
             If strTagPathList <> String.Empty Then strTagPathList &= ","
             ' Assign alias name to the TAgpath
             If MyTableTagTable.Rows(indexLoop)("TagPath") = MyTableTagTable.Rows(0)("DateTimeCol") Then
-                strTagPathList &= " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTimeArg = " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTagPathList &= strTimeArg
             Else
                 strTagPathList &= MyTableTagTable.Rows(indexLoop)("TagPath")
             End If
         Next
-        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & strTagPathList & " FROM ("
+        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & If(strTimeArg = String.Empty, strTagPathList, strTagPathList.Replace(strTimeArg, " [" & MyTableTagTable.Rows(0)("DateTimeCol") & "]")) & " FROM ("
         If ContainsSpecialChars(MyTableTagTable.Rows(0)("DateTimeCol")) = False Then
             strQuery = strQuery & "SELECT [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] as LogDateTime," & strTagPathList
         Else
@@ -1083,19 +1093,21 @@ endTable:
 #Region "Creates main SQL Query string which is used for Batch Data Table"
     Private Function BatchDataTableSQlQuery() As String
         Dim strTagPathList As String = String.Empty
+        Dim strTimeArg As String = String.Empty
         strQuery = String.Empty
 
 
         For indexLoop = 0 To MyTableTagTable.Rows.Count - 1
             If strTagPathList <> String.Empty Then strTagPathList &= ","
             If MyTableTagTable.Rows(indexLoop)("TagPath") = MyTableTagTable.Rows(0)("DateTimeCol") Then
-                strTagPathList &= " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTimeArg = " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTagPathList &= strTimeArg
                 ' Assign alias name to the TAgpath
             Else
                 strTagPathList &= MyTableTagTable.Rows(indexLoop)("TagPath")
             End If
         Next
-        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & strTagPathList & " FROM ("
+        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & If(strTimeArg = String.Empty, strTagPathList, strTagPathList.Replace(strTimeArg, " [" & MyTableTagTable.Rows(0)("DateTimeCol") & "]")) & " FROM ("
         If ContainsSpecialChars(MyTableTagTable.Rows(0)("DateTimeCol")) = False Then
             ' Assign alias name to the TAgpath
             strQuery = strQuery & "SELECT [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] as LogDateTime," & strTagPathList
@@ -1122,19 +1134,22 @@ endTable:
 #Region "Creates main SQL Query string which is used for Batch Table Section"
     Private Function BatchTableSQlQuery() As String
         Dim strTagPathList As String = String.Empty
+        Dim strTimeArg As String = String.Empty
         strQuery = String.Empty
 
         For indexLoop = 0 To MyTableTagTable.Rows.Count - 1
             If strTagPathList <> String.Empty Then strTagPathList &= ","
             ' Assign alias name to the TAgpath
             If MyTableTagTable.Rows(indexLoop)("TagPath") = MyTableTagTable.Rows(0)("DateTimeCol") Then
-                strTagPathList &= " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTimeArg = " DateAdd(n, " & MyTableTagTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTableTagTable.Rows(indexLoop)("TagPath") & "]"
+                strTagPathList &= strTimeArg
             Else
                 strTagPathList &= MyTableTagTable.Rows(indexLoop)("TagPath")
             End If
         Next
         strQuery = String.Empty
         For indexLoop1 = 0 To 1
+            strQuery = strQuery & "SELECT * FROM ("
             If ContainsSpecialChars(MyTableTagTable.Rows(0)("DateTimeCol")) = False Then
                 ' Assign alias name to the TAgpath
                 strQuery = strQuery & "SELECT Top 1 [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] as LogDateTime," & strTagPathList
@@ -1151,16 +1166,16 @@ endTable:
             Else
                 strQuery = strQuery & " WHERE [" & MyTableTagTable.Rows(0)("TagValueCol") & "] = '" & SqlLiteral(ReportFormDataTable.Rows(0)("BatchNo")) & "'"
             End If
+            strQuery = strQuery & " " & SQLWhereCaluse() & ""
             If indexLoop1 = 0 Then
-                strQuery = strQuery & " ORDER BY [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] ASC"
+                strQuery = strQuery & " ORDER BY [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] ASC) B0"
                 strQuery &= vbNewLine & " UNION ALL " & vbNewLine
             Else
-                strQuery = strQuery & " ORDER BY [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] DESC"
+                strQuery = strQuery & " ORDER BY [" & MyTableTagTable.Rows(0)("DateTimeCol") & "] DESC) B1"
             End If
         Next
 
-        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & strTagPathList & " FROM (" & strQuery
-        strQuery = strQuery & " " & SQLWhereCaluse() & ""
+        strQuery = "SELECT DateAdd(n, " & MyTableTagTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & If(strTimeArg = String.Empty, strTagPathList, strTagPathList.Replace(strTimeArg, " [" & MyTableTagTable.Rows(0)("DateTimeCol") & "]")) & " FROM (" & strQuery
 
         strQuery &= ")DT"
         Return strQuery
