@@ -78,7 +78,7 @@ Partial Public Class clsCreateReport_1_1
                                             ' MyTemp3DataTable here does not disturb the loop; it
                                             ' now holds only the bad row, whose LogDateTime starts
                                             ' the re-read.
-                                            If MyTemp3DataTable IsNot Nothing Then MyTemp3DataTable.Rows.Clear()
+                                            If MyTemp3DataTable IsNot Nothing Then MyTemp3DataTable.Rows.Clear() Else MyTemp3DataTable = MyTemp4DataTable.Clone
                                             MyTemp3DataTable.ImportRow(dr)
 
                                             ' TagConfigId must be an Int32 column here, or
@@ -87,30 +87,39 @@ Partial Public Class clsCreateReport_1_1
                                                               Where kk.Field(Of Int32)("TagConfigId") = CInt(dr("TagConfigId"))).CopyToDataTable
 
                                             If MyTempDataTable IsNot Nothing AndAlso MyTempDataTable.Rows.Count > 0 Then
+                                                Dim strStart As String = TranslateDateTime(dr("LogDateTime").ToString)
                                                 While indexLoop > 0
-                                                    ' The re-read runs from that row's time to batch end
-                                                    ' for this one tag, and only its first returned row
-                                                    ' is checked.
-                                                    MyTemp3DataTable = clsPROFICY_HISTORIAN.ReadTagValue(MyTempDataTable, TranslateDateTime(MyTemp3DataTable.Rows(0)("LogDateTime").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, False, OutEx)
+                                                    ' The re-read runs from strStart to batch end for
+                                                    ' this one tag, and its first good returned row is
+                                                    ' used.
+                                                    MyTemp3DataTable = clsPROFICY_HISTORIAN.ReadTagValue(MyTempDataTable, strStart, TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")), intLogInterval, ihuHandel, strTempString, objBackGroundWorker, False, OutEx)
 
                                                     If OutEx IsNot Nothing Then
-                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(MyTemp3DataTable.Rows(0)("LogDateTime").ToString), OutEx.Message)
+                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), strStart, OutEx.Message)
                                                         OutEx = Nothing
                                                     Else
-                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(MyTemp3DataTable.Rows(0)("LogDateTime").ToString), String.Empty)
+                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), strStart, String.Empty)
                                                     End If
 
                                                     If MyTemp3DataTable IsNot Nothing AndAlso MyTemp3DataTable.Rows.Count > 0 Then
                                                         ' Matched case-insensitively against OPCGOOD, unlike
                                                         ' the BadQualityText filter above, which is exact.
-                                                        If MyTemp3DataTable.Rows(0)("Quality").ToString.ToUpper = "OPCGOOD" Then
+                                                        Dim drGood As DataRow = MyTemp3DataTable.AsEnumerable.FirstOrDefault(Function(kk) kk("Quality").ToString.ToUpper = "OPCGOOD")
+                                                        If drGood IsNot Nothing Then
                                                             ' The substitute row is appended after the good
                                                             ' rows, not placed in time order.
-                                                            GetEventSourceCustomDataTable.ImportRow(MyTemp3DataTable.Rows(0))
+                                                            GetEventSourceCustomDataTable.ImportRow(drGood)
                                                             indexLoop = 0
+                                                        ElseIf IsDate(MyTemp3DataTable.Rows(0)("LogDateTime")) AndAlso CDate(MyTemp3DataTable.Rows(0)("LogDateTime")) > CDate(strStart) Then
+                                                            ' No good row yet: go on from the first
+                                                            ' returned row's time.
+                                                            strStart = TranslateDateTime(MyTemp3DataTable.Rows(0)("LogDateTime").ToString)
+                                                        Else
+                                                            ' The read did not move past strStart.
+                                                            Exit While
                                                         End If
                                                     Else
-                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(MyTemp3DataTable.Rows(0)("LogDateTime").ToString), "Data Not Found!")
+                                                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Event Source DataTable " & MyTempDataTable.Rows(0)("TagPath").ToString, clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), strStart, "Data Not Found!")
                                                         ' With no data, the search for this bad row ends and
                                                         ' no substitute is added.
                                                         Exit While
@@ -125,7 +134,7 @@ Partial Public Class clsCreateReport_1_1
                         End Try
                     End If
                     ' Marks the imported substitute rows as Unchanged.
-                    GetEventSourceCustomDataTable.AcceptChanges()
+                    If GetEventSourceCustomDataTable IsNot Nothing Then GetEventSourceCustomDataTable.AcceptChanges()
 
                     If MyTemp2DataTable IsNot Nothing Then MyTemp2DataTable = Nothing
                     If MyTemp3DataTable IsNot Nothing Then MyTemp3DataTable = Nothing
@@ -240,8 +249,7 @@ Partial Public Class clsCreateReport_1_1
             End If
 
             If MyTempDataTable.Rows(0)("SourceType").ToString = "OPC HDA" Or MyTempDataTable.Rows(0)("SourceType").ToString = "PROFICY HISTORIAN" Then
-                ' The TId_ form is a plain identifier, so it can be used without escaping in the
-                ' value-change filter below.
+                ' The TId_ form is a plain identifier that the raw rows below are renamed to as well.
                 dtTableData = Rename_DataTable_ColumnName(dtTableData, "T")
                 strColumn = "TId_" & strCustomPara.Split(",")(1).ToString
             ElseIf MyTempDataTable.Rows(0)("SourceType").ToString = "SQL" AndAlso MyTempDataTable.Rows(0)("CustomQuery").ToString <> String.Empty Then
@@ -280,7 +288,7 @@ Partial Public Class clsCreateReport_1_1
                     lngCrntRow = lngCrntRow + 1
                     ' lngCrntRow now points at the next row, bounding the raw interval from this
                     ' row's time to that row's time, both ends included.
-                    strValue = dr(strColumn)
+                    strValue = dr(strColumn).ToString
 
                     If MyTemp4DataTable IsNot Nothing Then MyTemp4DataTable = Nothing
 
@@ -317,7 +325,7 @@ Partial Public Class clsCreateReport_1_1
                         End If
 
                         'get collection of value change rows
-                        lngTotalValueChangeRow = MyTemp4DataTable.Select(strColumn & "<>'" & strValue.Replace("'", "''") & "'").Count
+                        lngTotalValueChangeRow = MyTemp4DataTable.AsEnumerable.Count(Function(r) r(strColumn).ToString <> strValue)
                         'Modify on 20160619
                         If lngTotalValueChangeRow > 0 Then
                             For Each dr1 As Object In MyTemp4DataTable.Rows
@@ -351,7 +359,7 @@ Partial Public Class clsCreateReport_1_1
             WriteErrorLogFileXml("Report Processing", String.Empty, "Inserting Change Value", String.Empty, String.Empty, TranslateDateTime(Now), ex.Message.ToString)
         Finally
             ' If renaming already happened, this fallback carries the TId_ column names.
-            If Insert_ChangeValue_Rows Is Nothing Then Insert_ChangeValue_Rows = dtTableData.Copy
+            If Insert_ChangeValue_Rows Is Nothing AndAlso dtTableData IsNot Nothing Then Insert_ChangeValue_Rows = dtTableData.Copy
 
             If MyTemp2DataTable IsNot Nothing Then MyTemp2DataTable.Dispose()
             If MyTemp4DataTable IsNot Nothing Then MyTemp4DataTable.Dispose()
