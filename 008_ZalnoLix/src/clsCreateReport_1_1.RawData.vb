@@ -85,9 +85,10 @@ Partial Public Class clsCreateReport_1_1
                     Try
                         If (Reports_DT.Rows(0)("ReportType") = "BH") Then
                             strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime"))
+                        ElseIf (ReportFormDataTable.Rows(0)("ShiftId") & "" <> String.Empty) Then
+                            strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime"))
                         Else
-                            ' Every non-batch report, shift reports included, checks against
-                            ' ToDateTime here, not ShiftEndTime.
+                            ' Other non-batch reports check against ToDateTime here.
                             strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime"))
                         End If
 
@@ -210,9 +211,9 @@ Partial Public Class clsCreateReport_1_1
                 ' seconds counted from 1990-01-01. With 1 and 1, every whole-second row matches
                 ' its own RefDate, so this layer mostly turns LogDateTime into a 'yyyy-MM-dd
                 ' HH:mm:ss' string. With 5 instead, 10:00:07 would map to 10:00:05 and be dropped.
-                ' The Replace only takes effect on a query containing exactly "SELECT
-                ' LogDateTime".
-                strQuery = "SELECT * FROM ( " & vbCrLf & strQuery.Replace("SELECT LogDateTime", "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '1990-01-01T00:00:00', CONVERT(CHAR(19), LogDateTime,20)) /1  ) * 1,'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
+                ' A query without "SELECT LogDateTime" (the batch queries) gets RefDate from a
+                ' select around it instead and keeps LogDateTime as it is.
+                strQuery = "SELECT * FROM ( " & vbCrLf & AddRefDate(strQuery, "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,", "FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '1990-01-01T00:00:00', CONVERT(CHAR(19), LogDateTime,20)) /1  ) * 1,'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
                 Dim strRefFromDateTime As String = CDate(ReportFormDataTable.Rows(0)("FromDateTime")).ToString("yyyy-MM-ddTHH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                 ' The second layer anchors the same one-second grid at the report FromDateTime. A
                 ' row is kept when its time, cut to whole seconds, lies a whole number of seconds
@@ -307,7 +308,15 @@ Partial Public Class clsCreateReport_1_1
                         tblRawDatatable.AcceptChanges()
 
                         '*** Assigin Tag name Id (TagConfigId)
-                        tblRawDatatable.AsEnumerable().ToList().ForEach(Sub(row) row.Item("TagName") = MyTempDataTable.Select("TagPath LIKE '%" & row.Item("TagName").ToString & "%'").FirstOrDefault()("TagConfigId"))
+                        Dim dicTagConfig As New Dictionary(Of String, Object)
+                        For Each row As DataRow In tblRawDatatable.Rows
+                            Dim strTag As String = row.Item("TagName").ToString
+                            If Not dicTagConfig.ContainsKey(strTag) Then
+                                Dim tagRow As DataRow = MyTempDataTable.AsEnumerable().FirstOrDefault(Function(t) t.Item("TagPath").ToString.IndexOf(strTag, StringComparison.OrdinalIgnoreCase) >= 0)
+                                dicTagConfig(strTag) = If(tagRow Is Nothing, Nothing, tagRow.Item("TagConfigId"))
+                            End If
+                            If dicTagConfig(strTag) IsNot Nothing Then row.Item("TagName") = dicTagConfig(strTag)
+                        Next
 
                         tblRawDatatable.AcceptChanges()
 
@@ -346,10 +355,14 @@ Partial Public Class clsCreateReport_1_1
                             If Not strQuery = String.Empty Then
                                 tblRawDatatable = Rename_DataTable_ColumnName(tblRawDatatable, "T")
                                 strQuery = strQuery.Replace("[", "").Replace("]", "")
-                                ' CopyToDataTable throws when no row matches. The Catch only logs
-                                ' it, and the table keeps the column names set by the "T" rename
-                                ' above.
-                                tblRawDatatable = tblRawDatatable.Select(strQuery).CopyToDataTable()
+                                ' When no row matches, an empty copy of the table is kept so the
+                                ' "A" rename below still runs.
+                                Dim filteredRows() As DataRow = tblRawDatatable.Select(strQuery)
+                                If filteredRows.Length > 0 Then
+                                    tblRawDatatable = filteredRows.CopyToDataTable()
+                                Else
+                                    tblRawDatatable = tblRawDatatable.Clone()
+                                End If
                                 tblRawDatatable = Rename_DataTable_ColumnName(tblRawDatatable, "A")
                                 tblRawDatatable.AcceptChanges()
                             End If
@@ -451,10 +464,10 @@ Partial Public Class clsCreateReport_1_1
                 Else
                     tblRawDatatable = clsPROFICY_HISTORIAN.ReadTagValue(MyTempDataTable, TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")), TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")), 1, ihuHandel, strTempString, objBackGroundWorker, False, OutEx)
                     If Not OutEx Is Nothing Then
-                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Source DataTable", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")) & "|" & TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")) & "|" & 1, OutEx.Message)
+                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Source DataTable", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")) & "|" & TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")) & "|" & 1, OutEx.Message)
                         OutEx = Nothing
                     Else
-                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Source DataTable", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")) & "|" & TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")) & "|" & 1, String.Empty)
+                        WriteErrorLogFileXml("Source Data", "OPC_PROFICY_HISTORIAN", "Get Source DataTable", clsCryptography.Encrypt(MyTempDataTable.Rows(0)("SourceServer").ToString), clsCryptography.Encrypt(GetXMLString(MyTempDataTable)), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")) & "|" & TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")) & "|" & 1, String.Empty)
                     End If
                 End If
                 ' Bad-quality handling and pivoting run only when RawData is N. Any other value
