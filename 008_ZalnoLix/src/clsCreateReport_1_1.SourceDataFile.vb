@@ -300,6 +300,7 @@ Partial Public Class clsCreateReport_1_1
 
             ' If the first table fails, the result is Nothing.
             MyResultDataTable = MyResultDataTable
+            AldeBex_Functions.modGeneralFunctions.WriteErrorLogFileXml("Report Processing", String.Empty, "Merge Data Tables PCS", String.Empty, String.Empty, AldeBex_Functions.modGeneralFunctions.TranslateDateTime(Now), ex.Message.ToString)
 
         End Try
 
