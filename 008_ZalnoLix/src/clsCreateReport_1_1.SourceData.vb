@@ -68,6 +68,8 @@ Partial Public Class clsCreateReport_1_1
                     'CHECK OF LAST RECORD FROM OPCHDA SERVER
                     If Reports_DT.Rows(0)("ReportType") = "BH" Then
                         strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime"))
+                    ElseIf ReportFormDataTable.Rows(0)("ShiftId") & "" <> String.Empty Then
+                        strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime"))
                     Else
                         strToDateTime = TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime"))
                     End If
@@ -168,17 +170,17 @@ Partial Public Class clsCreateReport_1_1
                     strQuery = strQuery & " WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & strFromDateTime & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & strFromDateTime & "')"
                 Else
                     If MyTempDataTable.Rows(0)("LogInterval") = "M" Then
-                        strQuery = "SELECT * FROM ( " & vbNewLine & strQuery.Replace("SELECT LogDateTime", "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm' ) LogDateTime,FORMAT ( DATEADD(" & "MINUTE" & ",(DATEDIFF(" & "MINUTE" & ", '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & (intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60 & ",'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm' ) As RefDate ") & " ) LT " & "  " & "WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate "
+                        strQuery = "SELECT * FROM ( " & vbNewLine & AddRefDate(strQuery, "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm' ) LogDateTime,", "FORMAT ( DATEADD(" & "MINUTE" & ",(DATEDIFF(" & "MINUTE" & ", '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & (intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60 & ",'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm' ) As RefDate ") & " ) LT " & "  " & "WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate "
                         strQuery = "SELECT * FROM ( " & vbNewLine & strQuery & " ) LT " & "  " & "WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & ReportFormDataTable.Rows(0)("FromDateTime") & "', LOGDATETIME) /" & intLogInterval & ")" & " *" & intLogInterval & ",'" & ReportFormDataTable.Rows(0)("FromDateTime") & "' ) "
 
                     Else
-                        strQuery = "SELECT * FROM ( " & vbNewLine & strQuery.Replace("SELECT LogDateTime", "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '" & ReportFormDataTable.Rows(0)("FromDateTime") & "', CONVERT(CHAR(19), LogDateTime,20)) /" & (intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60 & ",'" & ReportFormDataTable.Rows(0)("FromDateTime") & "'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT " & "WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
+                        strQuery = "SELECT * FROM ( " & vbNewLine & AddRefDate(strQuery, "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,", "FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '" & ReportFormDataTable.Rows(0)("FromDateTime") & "', CONVERT(CHAR(19), LogDateTime,20)) /" & (intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60 & ",'" & ReportFormDataTable.Rows(0)("FromDateTime") & "'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT " & "WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
                         strQuery = "SELECT * FROM ( " & vbNewLine & strQuery & " ) LT " & " " & "WHERE CAST(CONVERT(CHAR(19), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & ReportFormDataTable.Rows(0)("FromDateTime") & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & ReportFormDataTable.Rows(0)("FromDateTime") & "')"
 
                     End If
                 End If
             ElseIf (ReportFormDataTable.Rows(0)("LogIntervalType").ToString = "S") And intLogInterval <= 60 And MyTempDataTable.Rows(0)("CustomQuery") & "" = String.Empty And MyTempDataTable.Rows(0)("TableType") <> "WCC" And MyTempDataTable.Rows(0)("TableType") <> "PCS" And MyTempDataTable.Rows(0)("TableType") <> "PCSA" And MyTempDataTable.Rows(0)("TableType") <> "PCSE" Then
-                strQuery = "SELECT * FROM ( " & vbNewLine & strQuery.Replace("SELECT LogDateTime", "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '1990-01-01T00:00:00', CONVERT(CHAR(19), LogDateTime,20)) /" & intLogInterval & "  ) * " & intLogInterval & ",'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT" & " " & "WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
+                strQuery = "SELECT * FROM ( " & vbNewLine & AddRefDate(strQuery, "SELECT FORMAT ( LogDateTime, 'yyyy-MM-dd HH:mm:ss' ) LogDateTime,", "FORMAT ( DATEADD(SECOND,(DATEDIFF(SECOND, '1990-01-01T00:00:00', CONVERT(CHAR(19), LogDateTime,20)) /" & intLogInterval & "  ) * " & intLogInterval & ",'1990-01-01T00:00:00'), 'yyyy-MM-dd HH:mm:ss' ) As RefDate ") & " ) LT" & " " & "WHERE CONVERT(CHAR(19), LogDateTime,20) = RefDate"
                 strQuery = "SELECT * FROM ( " & vbNewLine & strQuery & " ) LT " & " " & "WHERE CAST(CONVERT(CHAR(19), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & ReportFormDataTable.Rows(0)("FromDateTime") & "', LOGDATETIME) /" & intLogInterval & ") * " & intLogInterval & ",'" & ReportFormDataTable.Rows(0)("FromDateTime") & "')"
             End If
             strTempString = String.Empty
@@ -275,7 +277,8 @@ Partial Public Class clsCreateReport_1_1
                         If strQuery <> String.Empty Then
                             GetSourceDataTable = Rename_DataTable_ColumnName(GetSourceDataTable, "T")
                             strQuery = strQuery.Replace("[", "").Replace("]", "")
-                            GetSourceDataTable = GetSourceDataTable.Select(strQuery).CopyToDataTable
+                            Dim drFiltered() As DataRow = GetSourceDataTable.Select(strQuery)
+                            GetSourceDataTable = If(drFiltered.Length > 0, drFiltered.CopyToDataTable, GetSourceDataTable.Clone)
                             GetSourceDataTable = Rename_DataTable_ColumnName(GetSourceDataTable, "A")
                             GetSourceDataTable.AcceptChanges()
 
@@ -534,5 +537,12 @@ Partial Public Class clsCreateReport_1_1
                 WriteErrorLogFileXml("Source Data", MyTempDataTable.Rows(0)("SourceAlias").ToString, "Get Source DataTable", "", clsCryptography.Encrypt(strQuery), "", "")
             End If
         End If
+    End Function
+
+    ' The batch query builders start with a DateAdd select and hold no "SELECT LogDateTime" for
+    ' the Replace, so they get RefDate from a select around them and keep LogDateTime as it is.
+    Private Function AddRefDate(ByVal strSql As String, ByVal strLogDateTime As String, ByVal strRefDate As String) As String
+        If strSql.Contains("SELECT LogDateTime") Then Return strSql.Replace("SELECT LogDateTime", strLogDateTime & strRefDate)
+        Return "SELECT *," & strRefDate & " FROM ( " & strSql & " ) RT"
     End Function
 End Class
