@@ -76,7 +76,9 @@ Partial Public Class clsCreateReport_1_1
             End If
             If MyTempDataTable.Rows(0).Item("WhereCondition" & indexLoop.ToString) & "" = ">" Or MyTempDataTable.Rows(0).Item("WhereCondition" & indexLoop.ToString) & "" = "<" Then
                 strTempString &= " " & MyTempDataTable.Rows(0).Item("WhereCondition" & indexLoop.ToString) & ""
-                strTempString &= " " & ReplaceStr1(GetWhereFilterValue(MyTempDataTable.Rows(0).Item("WhereFilter" & indexLoop.ToString)) & "") & ""
+                Dim strFilterValue As String = ReplaceStr1(GetWhereFilterValue(MyTempDataTable.Rows(0).Item("WhereFilter" & indexLoop.ToString)) & "")
+                ' A number stays bare and compares as a number; any other value goes in quoted.
+                strTempString &= " " & If(Double.TryParse(strFilterValue, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing), strFilterValue, "'" & strFilterValue & "'")
             End If
             ' Filter Where 'in', 'not in' values
             If MyTempDataTable.Rows(0).Item("WhereCondition" & indexLoop.ToString) & "" = "in" Or MyTempDataTable.Rows(0).Item("WhereCondition" & indexLoop.ToString) & "" = "not in" Then
@@ -93,27 +95,31 @@ Partial Public Class clsCreateReport_1_1
 
     Private Function ColumnTableSQlQuery() As String
         Dim COLTableNamesString As String = String.Empty
+        Dim COLDateAddString As String = String.Empty
         strQuery = String.Empty
         For indexLoop = 0 To MyTempDataTable.Rows.Count - 1
             ' Check to add the comma between acolumns
             If COLTableNamesString <> String.Empty Then COLTableNamesString = COLTableNamesString & ","
             If MyTempDataTable.Rows(indexLoop).Item("TagPath") = MyTempDataTable.Rows(0).Item("DateTimeCol") Then
                 ' Add Columns with Date Time Offset and check not to add any duplicate Column
-                If Not COLTableNamesString.Contains(MyTempDataTable.Rows(indexLoop).Item("TagPath")) Then
-                    COLTableNamesString = COLTableNamesString & " DateAdd(n, " & MyTempDataTable.Rows(indexLoop).Item("TimeOffSet").ToString & ",[" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]) as [" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]"
+                If Not COLTableNamesString.Contains("[" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]") Then
+                    COLDateAddString = " DateAdd(n, " & MyTempDataTable.Rows(indexLoop).Item("TimeOffSet").ToString & ",[" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]) as [" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]"
+                    COLTableNamesString = COLTableNamesString & COLDateAddString
                 Else
                     COLTableNamesString = COLTableNamesString.TrimEnd(CType(",", Char))
                 End If
             Else
                 ' Add Columns and check not to add any duplicate Column
-                If Not COLTableNamesString.Contains(MyTempDataTable.Rows(indexLoop).Item("TagPath")) Then
+                If Not COLTableNamesString.Contains("[" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]") Then
                     COLTableNamesString = COLTableNamesString & "[" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "] AS [" & MyTempDataTable.Rows(indexLoop).Item("TagPath") & "]"
                 Else
                     COLTableNamesString = COLTableNamesString.TrimEnd(CType(",", Char))
                 End If
             End If
         Next
-        strQuery = "SELECT DateAdd(n, " & MyTempDataTable.Rows(0).Item("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & COLTableNamesString & " FROM ("
+        Dim COLPlainNamesString As String = COLTableNamesString
+        If COLDateAddString <> String.Empty Then COLPlainNamesString = COLTableNamesString.Replace(COLDateAddString, "[" & MyTempDataTable.Rows(0).Item("DateTimeCol") & "] AS [" & MyTempDataTable.Rows(0).Item("DateTimeCol") & "]")
+        strQuery = "SELECT DateAdd(n, " & MyTempDataTable.Rows(0).Item("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & COLPlainNamesString & " FROM ("
         If Not ContainsSpecialChars(MyTempDataTable.Rows(0).Item("DateTimeCol")) Then
             strQuery = strQuery & "SELECT [" & MyTempDataTable.Rows(0).Item("DateTimeCol") & "] as LogDateTime," & COLTableNamesString
         Else
@@ -152,7 +158,7 @@ Partial Public Class clsCreateReport_1_1
             End If
         End If
 
-        strQuery = "SELECT LogDateTime," & COLTableNamesString & " FROM( " & strQuery & ") A"
+        strQuery = "SELECT LogDateTime," & COLPlainNamesString & " FROM( " & strQuery & ") A"
         Return strQuery
     End Function
 
