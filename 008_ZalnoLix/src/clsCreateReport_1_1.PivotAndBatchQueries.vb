@@ -26,14 +26,14 @@ Partial Public Class clsCreateReport_1_1
 
         'Get the filter
         If ReportFormDataTable.Rows(0)("ReportType") = "BH" Then
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")))
         ElseIf ReportFormDataTable.Rows(0)("ShiftId") & "" <> String.Empty Then
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftStartTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftStartTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime")))
         Else
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")))
         End If
 
         strFromDateTime = TranslateDateTime(strFromDateTime)
@@ -59,14 +59,14 @@ Partial Public Class clsCreateReport_1_1
 
         'Get the filter
         If ReportFormDataTable.Rows(0)("ReportType") = "BH" Then
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchStartTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("BatchEndTime")))
         ElseIf ReportFormDataTable.Rows(0)("ShiftId") & "" <> String.Empty Then
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftStartTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftStartTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ShiftEndTime")))
         Else
-            strFromDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")))
-            strToDateTime = DateAdd("n", CInt("-" & MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")))
+            strFromDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("FromDateTime")))
+            strToDateTime = DateAdd("n", -Val(MyTempDataTable.Rows(0)("TimeOffSet").ToString), TranslateDateTime(ReportFormDataTable.Rows(0)("ToDateTime")))
         End If
 
         strFromDateTime = TranslateDateTime(strFromDateTime)
@@ -96,7 +96,7 @@ Partial Public Class clsCreateReport_1_1
                 If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
                 MyTemp3DataTable = MyTempDataTable.DefaultView.ToTable(True, "TableId")
 
-                If MyTemp3DataTable.Rows.Count = 1 Then strWhereClause = SQLWhereCaluse()
+                If MyTemp3DataTable.Rows.Count = 1 Then strWhereClause = SQLWhereCaluse() Else strWhereClause = String.Empty
                 If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
 
                 Try
@@ -113,10 +113,10 @@ Partial Public Class clsCreateReport_1_1
 
         For indexLoop = 0 To MyTempDataTable.Rows.Count - 1
 
-            If Not ("," & strFloatTagIds & ",").Contains(",'" + MyTempDataTable.Rows(indexLoop)("TagId") + "',") Then
+            If Not ("," & strFloatTagIds & ",").Contains(",'" + Replace(MyTempDataTable.Rows(indexLoop)("TagId").ToString, "'", "''") + "',") Then
 
                 If strFloatTagIds <> String.Empty Then strFloatTagIds = strFloatTagIds & ","
-                strFloatTagIds = strFloatTagIds & "'" & MyTempDataTable.Rows(indexLoop)("TagId") & "'"
+                strFloatTagIds = strFloatTagIds & "'" & Replace(MyTempDataTable.Rows(indexLoop)("TagId").ToString, "'", "''") & "'"
 
                 If strSelect <> String.Empty Then strSelect = strSelect & ","
                 strSelect = strSelect & "[" & MyTempDataTable.Rows(indexLoop)("TagId").ToString.Replace("]", "]]") & "] As [" & MyTempDataTable.Rows(indexLoop)("TagConfigId") & "]"
@@ -199,27 +199,32 @@ Partial Public Class clsCreateReport_1_1
     End Function
 
     Private Function BatchDataTableSQlQuery() As String
-        Dim strTmp As String
+        Dim strTmp, strInner As String
         strTmp = String.Empty
+        strInner = String.Empty
         strQuery = String.Empty
         For indexLoop = 0 To MyTempDataTable.Rows.Count - 1
             If strTmp <> String.Empty Then strTmp = strTmp & ","
+            If strInner <> String.Empty Then strInner = strInner & ","
 
             If MyTempDataTable.Rows(indexLoop)("TagPath") = MyTempDataTable.Rows(0)("DateTimeCol") Then
                 strTmp = strTmp & " DateAdd(n, " & MyTempDataTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]"
+                strInner = strInner & "[" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]"
             ElseIf MyTempDataTable.Rows(indexLoop)("TagValueCol") & "" <> String.Empty Then
                 strTmp = strTmp & MyTempDataTable.Rows(indexLoop)("TagValueCol")
+                strInner = strInner & MyTempDataTable.Rows(indexLoop)("TagValueCol")
             Else
                 strTmp = strTmp & MyTempDataTable.Rows(indexLoop)("TagPath")
+                strInner = strInner & MyTempDataTable.Rows(indexLoop)("TagPath")
             End If
         Next
 
         strQuery = "Select DateAdd(n, " & MyTempDataTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) As LogDateTime, " & strTmp & " FROM ("
 
         If ContainsSpecialChars(MyTempDataTable.Rows(0)("DateTimeCol")) Then
-            strQuery = strQuery & "Select " & MyTempDataTable.Rows(0)("DateTimeCol") & " As LogDateTime," & strTmp
+            strQuery = strQuery & "Select " & MyTempDataTable.Rows(0)("DateTimeCol") & " As LogDateTime," & strInner
         Else
-            strQuery = strQuery & "Select [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] As LogDateTime," & strTmp
+            strQuery = strQuery & "Select [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] As LogDateTime," & strInner
         End If
 
         strQuery = strQuery & " FROM [" & MyTempDataTable.Rows(0)("DataTable") & "](NoLock)"
