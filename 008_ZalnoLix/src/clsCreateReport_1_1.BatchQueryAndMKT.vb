@@ -12,6 +12,7 @@ Partial Public Class clsCreateReport_1_1
 
     Private Function BatchTableSQlQuery() As String
         Dim strAttArg As String = String.Empty
+        Dim strTimeArg As String = String.Empty
         strQuery = String.Empty
         For indexLoop = 0 To MyTempDataTable.Rows.Count - 1
             ' Columns are comma separated, with none before the first.
@@ -21,7 +22,8 @@ Partial Public Class clsCreateReport_1_1
             ' The column matching the sort column is a time, so it is shifted by its own
             ' TimeOffSet minutes and keeps its name as alias.
             If MyTempDataTable.Rows(indexLoop)("TagPath") = MyTempDataTable.Rows(0)("DateTimeCol") Then
-                strAttArg = strAttArg & " DateAdd(n, " & MyTempDataTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]"
+                strTimeArg = " DateAdd(n, " & MyTempDataTable.Rows(indexLoop)("TimeOffSet").ToString & ",[" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]) as [" & MyTempDataTable.Rows(indexLoop)("TagPath") & "]"
+                strAttArg = strAttArg & strTimeArg
             Else
                 If MyTempDataTable.Rows(indexLoop)("TagValueCol") & "" <> String.Empty Then
                     strAttArg = strAttArg & MyTempDataTable.Rows(indexLoop)("TagValueCol")
@@ -34,6 +36,7 @@ Partial Public Class clsCreateReport_1_1
         ' Two passes build earliest and latest rows: ASC takes the first logged row, DESC the
         ' last, and UNION ALL joins them, so the result has at most two rows.
         For indexLoop1 = 0 To 1
+            strQuery = strQuery & "SELECT * FROM ("
             'Check if the tag to sort the information has special characters
             If Not ContainsSpecialChars(MyTempDataTable.Rows(0)("DateTimeCol")) Then
                 strQuery = strQuery & "SELECT Top 1 [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] as LogDateTime," & strAttArg
@@ -47,30 +50,30 @@ Partial Public Class clsCreateReport_1_1
             Else
                 strQuery = strQuery & " WHERE [" & MyTempDataTable.Rows(0)("TagValueCol") & "] = '" & ReportFormDataTable.Rows(0)("BatchNo").ToString.Replace("'", "''") & "'"
             End If
+            If Not IsNothing(MyTempDataTable) AndAlso MyTempDataTable.Rows.Count > 0 Then
+                If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
+                ' Distinct TableId values; the extra WHERE text is added only when every tag comes
+                ' from one table.
+                MyTemp3DataTable = MyTempDataTable.DefaultView.ToTable(True, "TableId")
+                If MyTemp3DataTable.Rows.Count = 1 Then
+                    strQuery = strQuery & " " & SQLWhereCaluse()
+                End If
+                If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
+                If MyTempDataTable.Rows(0)("SourceFilter").ToString & "" <> String.Empty Then
+                    strQuery = strQuery & " " & MyTempDataTable.Rows(0)("SourceFilter").ToString
+                End If
+            End If
             If indexLoop1 = 0 Then
-                strQuery = strQuery & " ORDER BY [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] ASC"
+                strQuery = strQuery & " ORDER BY [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] ASC) T0"
                 strQuery = strQuery & vbNewLine & " UNION ALL " & vbNewLine
             Else
-                strQuery = strQuery & " ORDER BY [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] DESC"
+                strQuery = strQuery & " ORDER BY [" & MyTempDataTable.Rows(0)("DateTimeCol") & "] DESC) T1"
             End If
         Next
 
         ' The outer SELECT wraps the union as derived table DT, closed below, and shifts
         ' LogDateTime once by the first row's TimeOffSet minutes.
-        strQuery = "SELECT DateAdd(n, " & MyTempDataTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & strAttArg & " FROM (" & strQuery
-        If Not IsNothing(MyTempDataTable) AndAlso MyTempDataTable.Rows.Count > 0 Then
-            If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
-            ' Distinct TableId values; the extra WHERE text is added only when every tag comes
-            ' from one table.
-            MyTemp3DataTable = MyTempDataTable.DefaultView.ToTable(True, "TableId")
-            If MyTemp3DataTable.Rows.Count = 1 Then
-                strQuery = strQuery & " " & SQLWhereCaluse()
-            End If
-            If Not IsNothing(MyTemp3DataTable) Then MyTemp3DataTable = Nothing
-            If MyTempDataTable.Rows(0)("SourceFilter").ToString & "" <> String.Empty Then
-                strQuery = strQuery & " " & MyTempDataTable.Rows(0)("SourceFilter").ToString
-            End If
-        End If
+        strQuery = "SELECT DateAdd(n, " & MyTempDataTable.Rows(0)("TimeOffSet").ToString & ",[LogDateTime]) as LogDateTime, " & If(strTimeArg = String.Empty, strAttArg, strAttArg.Replace(strTimeArg, " [" & MyTempDataTable.Rows(0)("DateTimeCol") & "]")) & " FROM (" & strQuery
         strQuery = strQuery & ")DT"
 
         Return strQuery
