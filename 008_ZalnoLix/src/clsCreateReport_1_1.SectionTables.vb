@@ -38,17 +38,17 @@ Partial Public Class clsCreateReport_1_1
                 'Skip merged tables
                 drSkipTable = MyReports_Tables.[Select]("CustomFunction='ActuateControl_Norsabex_AC002_1076_MERGETABLE'").FirstOrDefault
                 ' Only the first merge row is used, and the 1080 merge row is looked up only when
-                ' no 1076 merge row exists. Membership is a substring test on the parameter text,
-                ' not a split on commas. Any error here is swallowed and the table is then
+                ' no 1076 merge row exists. Membership is a whole-number match in the parameter
+                ' text, whatever separates the ids. Any error here is swallowed and the table is then
                 ' processed normally.
                 If drSkipTable IsNot Nothing Then
-                    If drSkipTable.Item("CustomFunction_Parameter").ToString.Contains(MyReports_Tables.Rows(indexLoop1).Item("TableId")) Then
+                    If System.Text.RegularExpressions.Regex.IsMatch(drSkipTable.Item("CustomFunction_Parameter").ToString, "(?<!\d)" & MyReports_Tables.Rows(indexLoop1).Item("TableId").ToString & "(?!\d)") Then
                         Continue For
                     End If
                 Else
                     drSkipTable = MyReports_Tables.[Select]("CustomFunction='ActuateControl_Norsabex_AC002_1080_MERGETABLE'").FirstOrDefault
                     If drSkipTable IsNot Nothing Then
-                        If drSkipTable.Item("CustomFunction_Parameter").ToString.Contains(MyReports_Tables.Rows(indexLoop1).Item("TableId")) Then
+                        If System.Text.RegularExpressions.Regex.IsMatch(drSkipTable.Item("CustomFunction_Parameter").ToString, "(?<!\d)" & MyReports_Tables.Rows(indexLoop1).Item("TableId").ToString & "(?!\d)") Then
                             Continue For
                         End If
                     End If
@@ -84,12 +84,12 @@ Partial Public Class clsCreateReport_1_1
 
             '***PHARMNXT_BIOTECH
             Try
-                ' The source table name is read from the first configured table, not the current
-                ' one. If no row matches the BatchNo, CopyToDataTable throws on the empty result.
+                ' The source table name is read from the first PHARMNXT_SKIPTABLE row. If no row
+                ' matches the BatchNo, CopyToDataTable throws on the empty result.
                 ' The catch then leaves the table in the report.
                 If (MyReports_Tables.[Select]("CustomFunction='PHARMNXT_SKIPTABLE'").Count > 0) Then
                     If MyTemp1DataTable IsNot Nothing Then MyTemp1DataTable = Nothing
-                    MyTemp1DataTable = MySourceDataSet.Tables(MyReports_Tables.Rows(0).Item("CustomFunction_Parameter").ToString).Select("BatchNo='" + ReportFormDataTable.Rows(0).Item("BatchNo").ToString() + "'").CopyToDataTable
+                    MyTemp1DataTable = MySourceDataSet.Tables(MyReports_Tables.[Select]("CustomFunction='PHARMNXT_SKIPTABLE'")(0).Item("CustomFunction_Parameter").ToString).Select("BatchNo='" + ReportFormDataTable.Rows(0).Item("BatchNo").ToString() + "'").CopyToDataTable
                     If MyTemp1DataTable IsNot Nothing Then
                         ' When the batch is not AUTO, only the table named by the first
                         ' PHARMNXT_SKIPTABLE row is skipped.
@@ -143,10 +143,12 @@ Partial Public Class clsCreateReport_1_1
                 End If
             End If
 
-            ' EVT tables load no formula table, so MyFormulaDataTable keeps whatever the previous
-            ' table left in it.
+            ' EVT tables load no formula table, so MyFormulaDataTable is cleared rather than
+            ' keeping whatever the previous table left in it.
             If MyReports_Tables.Rows(indexLoop1).Item("TableType") <> "EVT" Then
                 MyFormulaDataTable = TableDataTable(MyReports_Tables.Rows(indexLoop1).Item("TableId"), "Formula")
+            Else
+                MyFormulaDataTable = Nothing
             End If
 
             MyTableDataTable = TableDataTable(MyReports_Tables.Rows(indexLoop1).Item("TableId"), MyReports_Tables.Rows(indexLoop1).Item("TableType"))
@@ -178,11 +180,12 @@ Partial Public Class clsCreateReport_1_1
                                 Try
                                     ' The RMG parameter comes from the tag configuration rather
                                     ' than from this table row. The current row is the fallback
-                                    ' only when Select itself throws.
+                                    ' when Select throws or finds no row.
                                     drSkipTable = Reports_Tag_DataTable.Select("CustomFunction = 'Sarla_Process_RMG'").FirstOrDefault
                                     If drSkipTable Is Nothing Then
                                         drSkipTable = Reports_Tag_DataTable.Select("CustomFunction = 'SARLA_PROCESS_RMG'").FirstOrDefault
                                     End If
+                                    If drSkipTable Is Nothing Then drSkipTable = MyReports_Tables.Rows(indexLoop1)
                                 Catch
                                     drSkipTable = MyReports_Tables.Rows(indexLoop1)
                                 End Try
@@ -209,6 +212,8 @@ Partial Public Class clsCreateReport_1_1
                             ' same processed rows that are printed.
                             MyFormulaDataTable = MyTableDataTable
                         ElseIf MyReports_Tables.Rows(0).Item("CustomFunction").ToString().ToUpper().Contains("ZALLEBEX") Then
+                            ' Rows(0) as in CreateReport: only then has its per-batch loop set
+                            ' indexLoop1Count and narrowed the list to these tables.
                             MyTableDataTable = MyTableDataTable.Select("PhaseId='" & MyTableDataTable.Rows(indexLoop1Count).Item("PhaseId") & "'").CopyToDataTable
                             MyFormulaDataTable = MyFormulaDataTable.Select("PhaseId='" & MyFormulaDataTable.Rows(indexLoop1Count).Item("PhaseId") & "'").CopyToDataTable
 
