@@ -142,9 +142,9 @@ Partial Public Class clsCreateReport_1_1
             Inner Join Reports_Tables_Cells_Controls RTCC On RTCC.ControlId=RTCCT.ControlId
             Inner Join Reports_Tables_Cells RTC On RTC.CellId=RTCC.CellId
             Where RTC.TableId=" & lngTableId & "
-            And (ReplaceColorCondition IS NOT NULL Or trim(ReplaceColorCondition) <> '')
-            And (ReplaceFontCondition IS NOT NULL Or trim(ReplaceFontCondition) <> '')
-            And (ReplaceTextCondition IS NOT NULL Or trim(ReplaceTextCondition) <> '')"
+            And ((ReplaceColorCondition IS NOT NULL Or trim(ReplaceColorCondition) <> '')
+            Or (ReplaceFontCondition IS NOT NULL Or trim(ReplaceFontCondition) <> '')
+            Or (ReplaceTextCondition IS NOT NULL Or trim(ReplaceTextCondition) <> ''))"
         ' When only UnitId is set it is matched, and a Sub_UnitId takes precedence over it. Rows
         ' with no unit match either way. Quotes are doubled for the SQL literal.
         If (ReportFormDataTable.Rows(0)("UnitId") & "" <> String.Empty) And (ReportFormDataTable.Rows(0)("Sub_UnitId") & "" = String.Empty) Then
@@ -176,11 +176,12 @@ Partial Public Class clsCreateReport_1_1
                                 ' An empty first entry ends parsing for this row.
                                 If strStringArray(0) = String.Empty Or strStringArray(0) = Nothing Then Exit For
                                 strFormulaArray = strStringArray(IndexLoop2).Split({"^"}, StringSplitOptions.RemoveEmptyEntries)
+                                If strFormulaArray.Length < 7 Then Continue For
                                 ' RemoveEmptyEntries shifts the fields, so the seventh non-empty
                                 ' "^" field must hold "~"-separated parts with the tag id second;
                                 ' for "a^b^c^d^e^f^x~42" the id is 42.
                                 strFormulaArray = strFormulaArray(6).Split("~")
-                                If strFloatTagIds.Contains(strFormulaArray(1)) = False Then
+                                If ("," & strFloatTagIds & ",").Contains("," & strFormulaArray(1) & ",") = False Then
                                     If Not strFloatTagIds = String.Empty Then strFloatTagIds &= ","
                                     strFloatTagIds &= strFormulaArray(1)
                                 End If
@@ -204,10 +205,10 @@ Partial Public Class clsCreateReport_1_1
             strQuery &= " And (UnitId='" & (ReportFormDataTable.Rows(0)("Sub_UnitId") & "").ToString.Replace("'", "''") & "' OR UnitId IS NULL)"
         End If
         MyTempDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
-        ' When this query fails or finds no rows, the ids gathered from the conditions above are
-        ' dropped and Nothing is returned.
-        If MyTempDataTable Is Nothing Then Exit Function
-        If MyTempDataTable.Rows.Count = 0 Then Return Nothing
+        ' When this query fails or finds no rows, only the ids gathered from the conditions above
+        ' are returned.
+        If MyTempDataTable Is Nothing Then Return strFloatTagIds
+        If MyTempDataTable.Rows.Count = 0 Then Return strFloatTagIds
         For indexLoop1 = 0 To MyTempDataTable.Rows.Count - 1
             Try
                 If MyTempDataTable.Rows(indexLoop1)("ControlText").ToString.Contains("{") Then
@@ -238,16 +239,16 @@ Partial Public Class clsCreateReport_1_1
             If AggregateType = 19 Then ''Min
                 ' A null value, or an empty table for Min, Max, Average, First or Last, throws.
                 ' The error is logged and an empty string is returned.
-                TempStr = MyDataTable.AsEnumerable.Min(Function(u) u.Field(Of Double)(TagConfigId)).ToString
+                TempStr = MyDataTable.AsEnumerable.Min(Function(u) u.Field(Of Double)(TagConfigId.ToString)).ToString
             ElseIf AggregateType = 20 Then ''Max
-                TempStr = MyDataTable.AsEnumerable.Max(Function(u) u.Field(Of Double)(TagConfigId)).ToString
+                TempStr = MyDataTable.AsEnumerable.Max(Function(u) u.Field(Of Double)(TagConfigId.ToString)).ToString
             ElseIf AggregateType = 21 Then ''Avg
-                TempStr = MyDataTable.AsEnumerable.Average(Function(tc) tc.Field(Of Double)(TagConfigId)).ToString
+                TempStr = MyDataTable.AsEnumerable.Average(Function(tc) tc.Field(Of Double)(TagConfigId.ToString)).ToString
             ElseIf AggregateType = 22 Then ''Cnt
                 ' Count includes only rows whose value is above zero, not every row.
                 TempStr = MyDataTable.AsEnumerable.Count(Function(u) u(TagConfigId.ToString) > 0).ToString
             ElseIf AggregateType = 18 Then ''Sum
-                TempStr = MyDataTable.AsEnumerable.Sum(Function(tc) tc.Field(Of Double)(TagConfigId)).ToString
+                TempStr = MyDataTable.AsEnumerable.Sum(Function(tc) tc.Field(Of Double)(TagConfigId.ToString)).ToString
             ElseIf AggregateType = 8 Then ''Last
                 TempStr = MyDataTable.Rows(MyDataTable.Rows.Count - 1)(TagConfigId.ToString).ToString
             Else ''First
