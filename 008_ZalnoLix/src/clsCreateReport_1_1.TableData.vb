@@ -103,7 +103,7 @@ Partial Public Class clsCreateReport_1_1
 
                                 ' The tag row whose ColumnNo equals this column index supplies the
                                 ' source, position, tag and format; only the first match is used.
-                                MyTemp2DataTable = Reports_Tag_DataTable.Select("ColumnNo =" & mIndexLoop4).CopyToDataTable
+                                MyTemp2DataTable = Reports_Tag_DataTable.Select("TableId=" & lngTableId & " AND ColumnNo =" & mIndexLoop4).CopyToDataTable
 
                                 MyTemp3DataTable = MySourceDataSet.Tables(MyTemp2DataTable.Rows(0).Item("SourceId").ToString).Copy
 
@@ -190,9 +190,9 @@ Partial Public Class clsCreateReport_1_1
             End If
 
             If mSplitDataInterval > MyTempDataTable.Rows(0).Item("SplitDataLimit") Then
-                ' Chunk count. 1440 / 500 = 2.88, rounded to 2.9, then converted to Integer as 3.
+                ' Chunk count. 1440 / 500 = 2.88, rounded up to 3, then converted to Integer.
                 ' A SplitDataLimit of 0 overflows this conversion, and the Catch returns Nothing.
-                mSplitDateRange = Math.Round((mSplitDataInterval / MyTempDataTable.Rows(0).Item("SplitDataLimit")), 1, MidpointRounding.AwayFromZero)
+                mSplitDateRange = Math.Ceiling(CDbl(mSplitDataInterval / MyTempDataTable.Rows(0).Item("SplitDataLimit")))
                 FromDate = TranslateDateTime(ReportFormDataTable.Rows(0).Item("FromDateTime"))
                 If ReportFormDataTable.Rows(0).Item("LogIntervalType").ToString = "M" Then
                     ' Each chunk spans SplitDataLimit samples. For example, 500 × 60 s = 500
@@ -218,6 +218,8 @@ Partial Public Class clsCreateReport_1_1
                     End If
 
 
+                    ' The last chunk ends at the report end, not past it.
+                    If CDate(ToDate) > CDate(TranslateDateTime(ReportFormDataTable.Rows(0).Item("ToDateTime"))) Then ToDate = TranslateDateTime(ReportFormDataTable.Rows(0).Item("ToDateTime"))
                     ' The server is disposed after every chunk, so each chunk opens a new
                     ' connection.
                     If ObjOPCHDAServer Is Nothing Then

@@ -17,7 +17,7 @@ Public Class EngineReportTests
         Return lngId
     End Function
 
-    Private Function DefineReport(strOutput As String) As Long
+    Private Function DefineReport(strOutput As String, Optional strSourceInsert As String = Nothing) As Long
         TestHome.Prepare()
         ' The plant's data source: an SQLite file with one column per tag.
         Dim strSource As String = Path.Combine(strDir, "Plant.db")
@@ -25,7 +25,7 @@ Public Class EngineReportTests
         modSQLite.UpdateSQLLiteTabelQuery("CREATE TABLE ProcessLog (LogDateTime TEXT, TT101 REAL, PT102 REAL); " &
             "INSERT INTO ProcessLog VALUES ('2024-01-05 10:00:00', 21.5, 1.25), ('2024-01-05 10:01:00', 22.75, 1.5)", strSource, False)
 
-        Dim lngSourceId As Long = Insert("INSERT INTO Source_Config (SourceType, SourceAlias, SourceServer, DataTable) VALUES ('SQL LITE', 'Plant', '" & strSource & "', 'ProcessLog')")
+        Dim lngSourceId As Long = Insert(If(strSourceInsert, "INSERT INTO Source_Config (SourceType, SourceAlias, SourceServer, DataTable) VALUES ('SQL LITE', 'Plant', '" & strSource & "', 'ProcessLog')"))
         Dim lngReportId As Long = Insert("INSERT INTO Reports (ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES ('Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', '" & strOutput & "')")
         Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (" & lngReportId & ", 1, 'DAT', 'DS', 1, 2, 2, '2', 1, '')")
         For Each objCell As Object() In New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}}
@@ -79,6 +79,21 @@ Public Class EngineReportTests
         For Each strText As String In {"Temperature", "Pressure", "21.50", "22.75", "1.25", "1.50"}
             Assert.Contains("(" & strText & ")", strPage)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub CreateReport_ReadsTheWholeRangeOfAnHDASourceReadInChunks()
+        ' 24 one-minute samples read in chunks of ten: the third chunk reads 10:22 and 10:23 and stops at 10:24.
+        File.WriteAllLines(Path.Combine(TestHome.Prepare(), "ProcessData.csv"), {"TagName,TimeStamp,Value,Quality",
+            "TT101,2024-01-05 10:00:00,20,Good", "TT101,2024-01-05 10:24:00,44,Good", "PT102,2024-01-05 10:00:00,1,Good", "PT102,2024-01-05 10:24:00,3.4,Good"})
+        Dim lngReportId As Long = DefineReport("PDF", "INSERT INTO Source_Config (SourceType, SourceAlias, SourceServer, SplitDataLimit, SplitDataDelay, BadQuality, TimeOffSet) VALUES ('OPC HDA', 'Plant', 'opchda://localhost/ProcessData', 10, 0, 0, 0)")
+        modStructures.ReportFormDataTable.Rows(0)("ToDateTime") = "2024-01-05 10:24:00"
+        Dim objReport As New clsCreateReport_1_1
+        objReport.CreateReport(lngReportId, "R", New System.ComponentModel.BackgroundWorker, True)
+
+        Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(modDeclaration.pdfPath).GetPageContent(1))
+        Assert.Contains("(43.00)", strPage)
+        Assert.True(Text.RegularExpressions.Regex.Matches(strPage, "\(44\.00\)").Count <= 1, "values past the report end")
     End Sub
 
     <Fact>
