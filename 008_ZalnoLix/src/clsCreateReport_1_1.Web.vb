@@ -53,7 +53,8 @@ Partial Public Class clsCreateReport_1_1
                 End If
                 If dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & "" = ">" Or dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & "" = "<" Then
                     strTempString = strTempString & " " & dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & ""
-                    strTempString = strTempString & " " & ReplaceStr1(GetWhereFilterValue(dr.Item(strConditionFor & "WhereFilter" & indexLoop.ToString), Nothing) & "") & ""
+                    Dim strFilterValue As String = ReplaceStr1(GetWhereFilterValue(dr.Item(strConditionFor & "WhereFilter" & indexLoop.ToString), Nothing) & "")
+                    strTempString = strTempString & " " & If(Double.TryParse(strFilterValue, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, Nothing), strFilterValue, "'" & strFilterValue & "'")
                 End If
                 If dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & "" = "in" Or dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & "" = "not in" Then
                     strTempString = strTempString & " " & dr.Item(strConditionFor & "WhereCondition" & indexLoop.ToString) & ""
@@ -173,6 +174,7 @@ Partial Public Class clsCreateReport_1_1
                             Try
                                 indexLoop1Count = MyTempDataTable.Compute("MAX(TableFlowBreak)", String.Empty)
                             Catch ex As Exception
+                                indexLoop1Count = 0
                             End Try
 
                             If indexLoop1Count = 0 Then
@@ -236,7 +238,7 @@ Partial Public Class clsCreateReport_1_1
                 IO.Directory.CreateDirectory(GetMapPath)
             End If
 
-            pdfPath = GetMapPath & Format("{0}.pdf", dtDateTime.ToString("yyyyMMdd") & "_" & dtDateTime.ToString("HHmmss")) & ".pdf"
+            pdfPath = GetMapPath & String.Format("{0}.pdf", dtDateTime.ToString("yyyyMMdd") & "_" & dtDateTime.ToString("HHmmss"))
 
             Return pdfPath
 
@@ -332,7 +334,8 @@ Partial Public Class clsCreateReport_1_1
                         Dim dtBadQuality As DataTable
 
                         dtBadQuality = Nothing
-                        dtBadQuality = dtSource.Select("LogDateTime='" & dr("LogDateTime") & "'").CopyToDataTable
+                        Dim drMatches As DataRow() = dtSource.Select("LogDateTime='" & dr("LogDateTime") & "'")
+                        If drMatches.Length > 0 Then dtBadQuality = drMatches.CopyToDataTable
 
                         If Not dtBadQuality Is Nothing AndAlso dtBadQuality.Rows.Count > 0 Then
                             For Each drBadQuality In dtBadQuality.Rows
