@@ -195,6 +195,7 @@ Partial Public Class clsCreateReport_1_1
                             Try
                                 indexLoop1Count = CInt(MyTempDataTable.Compute("MAX(TableFlowBreak)", String.Empty))
                             Catch ex As Exception
+                                indexLoop1Count = 0
                             End Try
                             ' Zero means no flow breaks, so all tables go into a single horizontal
                             ' row.
@@ -318,6 +319,7 @@ NextSection:
                 End If
             Catch ex As Exception
 
+                WriteErrorLogFile("CreateReport Excel Output:- " + ex.Message)
             End Try
         End If
         WriteErrorLogFileXml("Report Processing", String.Empty, "Report Printing Completed", String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
@@ -398,6 +400,7 @@ NextSection:
                             End If
                         Catch ex As Exception
 
+                            WriteErrorLogFile("CreateReport Fetch Event Source Data:- " + ex.Message)
                         End Try
                         ' The cache is written after every fresh fetch, including scheduled runs,
                         ' which never read it.
@@ -407,7 +410,7 @@ NextSection:
                     End If
                 End If
             Catch ex As Exception
-                WriteErrorLogFile("CreateReport Fetch Source Data From:- " + MyTempDataTable.Rows(0)("SourceType").ToString + vbCrLf + ex.Message)
+                WriteErrorLogFile("CreateReport Fetch Source Data From:- " + If(MyTempDataTable IsNot Nothing AndAlso MyTempDataTable.Rows.Count > 0, MyTempDataTable.Rows(0)("SourceType").ToString, String.Empty) + vbCrLf + ex.Message)
             End Try
         Finally
             ' These are class fields that CreateReport reuses, so they are released and cleared
