@@ -114,13 +114,13 @@ Public Class clsCreateXLReport
             Dim MyDataRowArray As DataRow() = DT_Table.Select("ReportSection='PH'", "TableSrNo asc")
             Dim arrCount As Integer = MyDataRowArray.Length
             Dim TableNo As Integer
-            For i As Integer = 0 To arrCount
+            For i As Integer = 0 To arrCount - 1
                 TableNo = MyDataRowArray(i)("TableRows")
                 For index As Integer = 1 To TableNo
-                    Worksheet.Cell(index, 0).Value = MyDataRowArray(i)("TableId")
+                    Worksheet.Cell(index, 1).Value = MyDataRowArray(i)("TableId")
                 Next
             Next
-            Worksheet.PageSetup.Header.Left.AddImage(System.Windows.Forms.Application.StartupPath & (" \ Logo \ Logo_L.jpg"))
+            Worksheet.PageSetup.Header.Left.AddImage(System.Windows.Forms.Application.StartupPath & ("\Logo\Logo_L.jpg"))
             Worksheet.PageSetup.Header.Center.AddText("Header")
             Worksheet.PageSetup.Header.Right.AddImage(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_R.jpg")
             Return Worksheet
@@ -338,12 +338,13 @@ Public Class clsCreateXLReport
                     For index2 As Integer = 0 To MyTempDataTable.Rows.Count - 1
                         MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(index2)("CellId")).CopyToDataTable
                         UpdateProgressBar(index2, MyTempDataTable.Rows.Count, objBackgroundWorker)
-                        StdardTableCell(Worksheet, intLastRowNumber, strTableType, MyTempDataTable.Rows(index2), False, TableDataTable(LoopIndex1), TableDataTable, LoopIndex1)
+                        StdardTableCell(Worksheet, intLastRowNumber, strTableType, MyTempDataTable.Rows(index2), False, TableDataTable.Rows(LoopIndex1), TableDataTable, LoopIndex1)
                         ' A control that yields "{SUPRESSROW}", in any case, deletes the last used
                         ' sheet row and skips the remaining cells of this data row.
                         If strLabelText.ToUpper = "{SUPRESSROW}" Then
                             Try
                                 Worksheet.Rows(GetLastRowOfSheet(Worksheet)).Delete()
+                                intLastRowNumber = intLastRowNumber - 1
                                 Exit For
                             Catch ex As Exception
 
@@ -572,7 +573,7 @@ Public Class clsCreateXLReport
                         ' plain one. An unknown name stays as "{Name}" and is logged. "Lot {LotNo}
                         ' ok" with LotNo 7 gives "Lot 7 ok". Because the rebuild starts from the
                         ' raw value, prefix text and text replacements from above are not kept.
-                        If ((strLabelRawValue.Contains("}") And (MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.ReportTag Or MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.AlarmTag Or MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.AuditTag)) AndAlso (Not MyFormulaDataTable Is Nothing)) Then
+                        If ((strLabelRawValue.Contains("}") And (MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.ReportTag And MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.AlarmTag And MyControlDataTable.Rows(ControlIndex)("ControlType") <> Control_Type.AuditTag)) AndAlso (Not MyFormulaDataTable Is Nothing)) Then
 
                             strFormulaArray = strLabelRawValue.Split({"{"}, StringSplitOptions.RemoveEmptyEntries)
                             strLabelText = String.Empty
@@ -1126,7 +1127,7 @@ Public Class clsCreateXLReport
                     Catch ex As Exception
                         WriteErrorLogFile("Graph_Create_Bar_Chart(0)" & vbCrLf & ex.Message)
                         strLabelText = "Tag Val Error"
-                        Exit Function
+                        Return strLabelText
                     End Try
                 End If
             ElseIf intControlType = Control_Type.MinValue Or intControlType = Control_Type.MaxValue Or intControlType = Control_Type.AvgValue Or _
@@ -1488,7 +1489,7 @@ Public Class clsCreateXLReport
                     ' Keeps only rows where the column is non-null and numeric before aggregating.
                     ' CopyToDataTable also throws when nothing matches. So a column with no usable
                     ' values, like a filter that fails, is logged and returns "Summary Error".
-                    TableDataTable = TableDataTable.Select(strColName & " IS NOT NULL AND ISNUMERIC(" & strColName & ")=1").CopyToDataTable
+                    TableDataTable = TableDataTable.Select(strColName & " IS NOT NULL").Where(Function(x) IsNumeric(x.Item(strColName).ToString.Trim)).CopyToDataTable
                 Catch ex As Exception
                     strTempString = ex.Message.ToString
                 End Try

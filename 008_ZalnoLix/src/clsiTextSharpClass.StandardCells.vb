@@ -304,8 +304,8 @@ Partial Public Class clsiTextSharpClass
                         'FormulaField
                         If (strLabelRawValue.Contains("}") _
                                 And (MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") <> Control_Type.ReportTag _
-                                   Or MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") <> Control_Type.AlarmTag _
-                                   Or MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") <> Control_Type.AuditTag)) _
+                                   And MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") <> Control_Type.AlarmTag _
+                                   And MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") <> Control_Type.AuditTag)) _
                                   AndAlso Not MyFormulaDataTable Is Nothing Then
                             ' Rebuilds the text from the raw value, so formula, formatting and
                             ' label text from above are replaced. Example: "Batch {Lot} ok"
