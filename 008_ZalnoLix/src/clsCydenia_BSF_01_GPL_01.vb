@@ -43,10 +43,11 @@ Public Class clsCydenia_BSF_01_GPL_01
                 End If
 
                 ' A "|" list holds alternative tag entries. The first one configured for this
-                ' report's unit and product is used.
+                ' report's unit and product is used; with none, a copy of DT is returned.
                 strArr3 = strTagId.Split("|")
                 If strArr3.Length > 1 Then
                     strTagId = GetInputUnit_Productwise(strArr3)
+                    If strTagId = String.Empty Then Return DT.Copy()
                 End If
 
                 TempDataTable1 = New DataTable
@@ -60,6 +61,7 @@ Public Class clsCydenia_BSF_01_GPL_01
                 ' rows.
                 strTagId = dr2("TagId")
 
+                intNextRow = 0
                 For Each dr In DT.Rows
                     TempDataTable1.ImportRow(dr)
                     ' The last row has no successor to close a window, so it is imported without a
@@ -73,7 +75,7 @@ Public Class clsCydenia_BSF_01_GPL_01
                         TempDataTable = GetSQLDataTable(strQuery, strWinccConnectionString, False, Nothing)
                         If TempDataTable IsNot Nothing AndAlso TempDataTable.Rows.Count > 0 Then
 
-                            TempDataTable2 = TempDataTable.Select("ValueId=" + strTagId).CopyToDataTable
+                            TempDataTable2 = New DataView(TempDataTable, "ValueId=" + strTagId, "", DataViewRowState.CurrentRows).ToTable
                             ' The window is only pivoted and scanned when some logged value
                             ' differs from the cycle value of the opening row.
                             intRecordCount = TempDataTable2.Select("RealValue<>" & intLastCycle).Count
