@@ -35,8 +35,8 @@ Public Class clsNPOI_Excel
     Dim intColLoopIndex As Integer
     Public Function AddingRowsToExcel(ByVal newfile As Boolean, ByVal dt As DataTable, ByVal startRow As Integer, ByVal sheet1 As ISheet, ByVal top As BorderStyle, ByVal bottom As BorderStyle, ByVal left As BorderStyle, ByVal right As BorderStyle, ByVal workbook As IWorkbook) As Integer
         columnName = String.Empty
-        ' One border style is created for each call and assigned to every data cell written by
-        ' that call.
+        ' One border style is created for each call; each data cell written by that call gets a
+        ' copy of it for its own format and alignment.
         styleObj1 = workbook.CreateCellStyle
         styleObj1.BorderTop = top
         styleObj1.TopBorderColor = IndexedColors.Black.Index
@@ -46,6 +46,7 @@ Public Class clsNPOI_Excel
         styleObj1.LeftBorderColor = IndexedColors.Black.Index
         styleObj1.BorderRight = right
         styleObj1.RightBorderColor = IndexedColors.Black.Index
+        Dim cellStyles As New Dictionary(Of String, ICellStyle)
 
         For intRowLoopIndex = 0 To dt.Rows.Count - 1
             Try
@@ -121,16 +122,22 @@ Public Class clsNPOI_Excel
                             ' Failures are logged to a sheet named "sheet2": row 0 for formatting,
                             ' row 1 for the cell, row 2 for the whole row. The column index
                             ' matches the data column.
-                            sheet2 = workbook.GetSheet("sheet2")
+                            sheet2 = If(workbook.GetSheet("sheet2"), workbook.CreateSheet("sheet2"))
                             Dim r3 As IRow = sheet2.CreateRow(0)
                             cell = r3.CreateCell(intColLoopIndex)
                             cell.SetCellValue(ex.Message)
                         Finally
                         End Try
                         ' The style is applied even when the typed branch above threw.
-                        cell.CellStyle = styleObj1
+                        Dim styleKey As String = styleObj1.DataFormat.ToString() & "|" & styleObj1.Alignment.ToString()
+                        If Not cellStyles.ContainsKey(styleKey) Then
+                            Dim newStyle As ICellStyle = workbook.CreateCellStyle
+                            newStyle.CloneStyleFrom(styleObj1)
+                            cellStyles(styleKey) = newStyle
+                        End If
+                        cell.CellStyle = cellStyles(styleKey)
                     Catch ex As Exception
-                        sheet2 = workbook.GetSheet("sheet2")
+                        sheet2 = If(workbook.GetSheet("sheet2"), workbook.CreateSheet("sheet2"))
                         row1 = sheet2.CreateRow(1)
                         cell = row1.CreateCell(intColLoopIndex)
                         cell.SetCellValue(ex.Message)
@@ -141,7 +148,7 @@ Public Class clsNPOI_Excel
                 ' previous call is returned.
                 RowNum = row.RowNum
             Catch ex As Exception
-                sheet2 = workbook.GetSheet("sheet2")
+                sheet2 = If(workbook.GetSheet("sheet2"), workbook.CreateSheet("sheet2"))
                 row1 = sheet2.CreateRow(2)
                 cell = row1.CreateCell(0)
                 cell.SetCellValue(ex.Message)
@@ -162,28 +169,35 @@ Public Class clsNPOI_Excel
         ' These fields carry over between calls, so they are reset for each write.
         Newfile = False
         StartRow = 0
+        lheader = False
 
         ' For an existing file, data starts at row 1 on the assumption that row 0 holds headers.
         ' Existing rows from there on are replaced.
         If File.Exists(DestinationfileName) Then
             'IF FILE EXISTS SO I AM CREATING WORKBOOK USING FILESTREAM
             sourceFile = New FileStream(DestinationfileName, FileMode.Open, FileAccess.ReadWrite)
-            ' The extension is compared in upper case, so ".xls" and ".XLS" both match.
-            If Path.GetExtension(sourceFile.Name).ToUpper = ".XLS" Then
-                workbook = New HSSFWorkbook(sourceFile)
-            ElseIf Path.GetExtension(sourceFile.Name).ToUpper = ".XLSX" Then
-                Try
-                    ' A failed parse is swallowed, and workbook keeps whatever it held before.
+            Try
+                ' The extension is compared in upper case, so ".xls" and ".XLS" both match.
+                If Path.GetExtension(sourceFile.Name).ToUpper = ".XLS" Then
+                    workbook = New HSSFWorkbook(sourceFile)
+                ElseIf Path.GetExtension(sourceFile.Name).ToUpper = ".XLSX" Then
+                    ' A failed parse is passed on to the caller.
                     workbook = New XSSFWorkbook(sourceFile)
-                Catch ex As Exception
-                End Try
 
-            End If
+                End If
+            Finally
+                sourceFile.Dispose()
+            End Try
 
             'GET SHEET
             sheet = workbook.GetSheet(SheetName)
-            'ALL ROWS INSERTED TO EXCEL SHEET AFTER COLUMNS HEADERS
-            StartRow += 1
+            If sheet Is Nothing Then
+                sheet = workbook.CreateSheet(SheetName)
+                Newfile = True
+            Else
+                'ALL ROWS INSERTED TO EXCEL SHEET AFTER COLUMNS HEADERS
+                StartRow += 1
+            End If
         Else
             ''IF FILE NOT EXISTS THEN WE NEED TO CREATE WORKBOOK AND SHEET
             If Path.GetExtension(DestinationfileName).ToUpper = ".XLS" Then
@@ -288,7 +302,7 @@ Public Class clsNPOI_Excel
         xfile = New FileStream(DestinationfileName, FileMode.Create, FileAccess.Write)
         workbook.Write(xfile)
         xfile.Close()
-        ' The source stream is released only after the new file is written.
+        ' The source stream was released after parsing; disposing it again has no effect.
         If Not sourceFile Is Nothing Then
             sourceFile.Dispose()
         End If
@@ -338,16 +352,17 @@ Public Class clsNPOI_Excel
             Try
                 ' The first row only creates columns and its values are not kept. Empty names get
                 ' the DataTable default names Column1, Column2 and so on.
-                If DT.Columns.Count < sh.GetRow(rowindex).Cells.Count Then
+                If DT.Columns.Count < sh.GetRow(rowindex).LastCellNum Then
 
                     'AUTO COLUMN CREATION IF NUMBER OF CELLS IS GREATER THAN COLUMN NUMBER
-                    For t = 0 To sh.GetRow(rowindex).Cells.Count - 1
+                    For t = DT.Columns.Count To sh.GetRow(rowindex).LastCellNum - 1
                         DT.Columns.Add("", GetType(String))
                     Next
-                Else
-                    'HERE IF COLUMN NUMBER GREATE THAN CELLS THEN WE NEED TO ADD ROW TO DATATABLE
+                End If
+                If rowindex > 0 Then
+                    'EVERY ROW AFTER THE FIRST IS ADDED TO DATATABLE
                     DT.Rows.Add()
-                    For j = 0 To sh.GetRow(rowindex).Cells.Count - 1
+                    For j = 0 To sh.GetRow(rowindex).LastCellNum - 1
                         Try
 
 

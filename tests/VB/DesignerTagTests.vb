@@ -246,4 +246,32 @@ Public Class DesignerTagTests
         Assert.Equal("Blue", AldeBexUi.Query("Select Series_Color From Reports_Tables_Cells_Controls_Tags_Graph").Rows(0)(0))
         frmImport.Close()
     End Sub
+
+    <Fact>
+    Public Sub NPOIExcel_KeepsEachColumnsFormatAndReadsTheCellsAfterAGap()
+        Dim strFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xlsx")
+        Dim dtData As New DataTable
+        dtData.Columns.Add("Amount", GetType(Decimal))
+        dtData.Columns.Add("Taken", GetType(DateTime))
+        dtData.Columns.Add("Note", GetType(String))
+        dtData.Rows.Add(12.5D, New DateTime(2026, 12, 1), "ok")
+        Dim objExcel As New ZalnoLix.clsNPOI_Excel()
+        objExcel.WriteExcelWithNPOI(strFile, "Data", dtData, Nothing, Nothing)
+        Dim objBook As NPOI.XSSF.UserModel.XSSFWorkbook
+        Using objStream As New FileStream(strFile, FileMode.Open)
+            objBook = New NPOI.XSSF.UserModel.XSSFWorkbook(objStream)
+        End Using
+        Dim objRow = objBook.GetSheet("Data").GetRow(1)
+        Assert.Equal("0.00", objRow.GetCell(0).CellStyle.GetDataFormatString())
+        Assert.Equal("d-mmm-yy", objRow.GetCell(1).CellStyle.GetDataFormatString())
+        ' The date left empty: its cell is gone, the note after it stays.
+        objRow.RemoveCell(objRow.GetCell(1))
+        Using objStream As New FileStream(strFile, FileMode.Create)
+            objBook.Write(objStream)
+        End Using
+        Dim dtRead As DataTable = objExcel.GetDataTableFromExcel(strFile, "Data")
+        Assert.Equal(1, dtRead.Rows.Count)
+        Assert.Equal("ok", dtRead.Rows(0)(2).ToString())
+        File.Delete(strFile)
+    End Sub
 End Class
