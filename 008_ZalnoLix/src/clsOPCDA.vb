@@ -183,9 +183,11 @@ Public Class clsOPCDA
         objOPCBrowser.ShowLeafs()
         ' Create the leaf nodes
         Dim varItem As Object
-        ' Existing children are replaced, so selecting the same node again does not add
+        ' Existing leaf children are replaced, so selecting the same node again does not add
         ' duplicates.
-        SearchNode.Nodes.Clear()
+        For intIdx As Integer = SearchNode.Nodes.Count - 1 To 0 Step -1
+            If SearchNode.Nodes(intIdx).Tag IsNot Nothing Then SearchNode.Nodes.RemoveAt(intIdx)
+        Next
         For Each varItem In objOPCBrowser
             Dim oMenuItem As New TreeNode
             oMenuItem.Text = varItem
@@ -286,6 +288,7 @@ Public Class clsOPCDA
                     MyDataTabel.AcceptChanges()
                     i = i + 1
                 Catch ex As Exception
+                    MyDataTabel.RejectChanges()
                     WriteErrorLogFile("TagConfigId:-" & ObjOPCItem.ClientHandle.ToString & " " & ex.Message)
                 End Try
             Next
@@ -293,6 +296,7 @@ Public Class clsOPCDA
         Else
             WriteErrorLogFile("ReadTagValue OPC Server is not Running")
         End If
+        ObjOPCGroups.Remove(ObjOPCGroup.ServerHandle)
         Return MyDataTabel
     End Function
 End Class

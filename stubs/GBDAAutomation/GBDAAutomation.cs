@@ -80,11 +80,26 @@ namespace GBDAAutomation
 
     public class OPCGroups
     {
-        public OPCGroup Add(string name = "") { return new OPCGroup(); }
+        private readonly List<OPCGroup> lstGroups = new List<OPCGroup>();
+        private int intNextHandle = 1;
+
+        public OPCGroup Add(string name = "")
+        {
+            var objGroup = new OPCGroup { ServerHandle = intNextHandle++ };
+            lstGroups.Add(objGroup);
+            return objGroup;
+        }
+
+        /// <summary>Removes the group with this server handle; an unknown handle is refused.</summary>
+        public void Remove(object serverHandle)
+        {
+            if (lstGroups.RemoveAll(g => g.ServerHandle == Convert.ToInt32(serverHandle)) == 0) throw new ArgumentException("No such group: " + serverHandle);
+        }
     }
 
     public class OPCGroup
     {
+        public int ServerHandle { get; internal set; }
         public bool IsActive { get; set; }
         public bool IsSubscribed { get; set; }
         public OPCItems OPCItems { get; } = new OPCItems();
