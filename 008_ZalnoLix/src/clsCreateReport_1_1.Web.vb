@@ -278,6 +278,8 @@ Partial Public Class clsCreateReport_1_1
             End If
 
         Catch ex As Exception
+            If obj IsNot Nothing Then obj.Dispose()
+            fact.Dispose()
             ConnectOPC = MyTempDataTable.Rows(0)("SourceServer") & ex.Message
 
             WriteErrorLogFile("ConnectOPCServer:- " & ex.Message)

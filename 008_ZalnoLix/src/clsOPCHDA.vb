@@ -54,6 +54,8 @@ Public Class clsOPCHDA
 
             ConnectOPCServer.Connect()
         Catch ex As Exception
+            If Not ConnectOPCServer Is Nothing Then ConnectOPCServer.Dispose()
+            Factory.Dispose()
             ConnectOPCServer = Nothing
             If blnMsgBoxAlert = True Then
                 MsgBox(ex.Message, MsgBoxStyle.Information)
@@ -138,11 +140,12 @@ Public Class clsOPCHDA
             Dim resultIDs() As ResultID = Nothing
 
 
-            Dim browser As Opc.Hda.IBrowser = objHDAOPCServer.CreateBrowser(filters, resultIDs)
+            Using browser As Opc.Hda.IBrowser = objHDAOPCServer.CreateBrowser(filters, resultIDs)
 
-            Dim elements As BrowseElement() = browser.Browse(id)
+                Dim elements As BrowseElement() = browser.Browse(id)
 
-            Return elements
+                Return elements
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
@@ -321,6 +324,7 @@ Public Class clsOPCHDA
             If IsNothing(strErrorTag(0)) = False Then
                 WriteErrorLogFile("TAG IS INVALID" & vbCrLf & strOPCErrorMessage)
                 strOPCError = "TAG IS INVALID " & strOPCErrorMessage
+                ReleaseServerItems(objHDAOPCServer)
                 Return Nothing
             Else
                 i = 0
@@ -403,6 +407,7 @@ Public Class clsOPCHDA
 
 
                         objLogDate = vItemValues(lngTagCount).Timestamp
+                        objTagValue = DBNull.Value
 
                         Try
                             If IsDBNull(vItemValues(lngTagCount).Value) = False Then
@@ -560,6 +565,7 @@ Public Class clsOPCHDA
             If IsNothing(strErrorTag(0)) = False Then
                 WriteErrorLogFile("TAG IS INVALID" & vbCrLf & strOPCErrorMessage)
                 strOPCError = "TAG IS INVALID " & strOPCErrorMessage
+                ReleaseServerItems(objHDAOPCServer)
                 Return Nothing
             Else
                 i = 0
@@ -732,5 +738,13 @@ Public Class clsOPCHDA
         WriteErrorLogFile("NORTHWIND COMPLETE READING TAGS:- " & TranslateDateTime(Now))
 
     End Function
+
+    Private Sub ReleaseServerItems(ByVal objHDAOPCServer As Opc.Hda.Server)
+        Dim lstItems As New List(Of ItemIdentifier)
+        For Each objOPCItem As ItemIdentifier In objHDAOPCServer.Items
+            lstItems.Add(objOPCItem)
+        Next
+        objHDAOPCServer.ReleaseItems(lstItems.ToArray())
+    End Sub
 
 End Class

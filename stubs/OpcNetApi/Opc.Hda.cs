@@ -50,7 +50,7 @@ namespace Opc.Hda
         public string Name { get; set; }
     }
 
-    public interface IBrowser
+    public interface IBrowser : IDisposable
     {
         BrowseElement[] Browse(ItemIdentifier itemID);
     }
@@ -65,6 +65,8 @@ namespace Opc.Hda
             if (itemID != null) return new BrowseElement[0];
             return ProcessDataFile.Tags().Select(t => new BrowseElement { Name = t, ItemName = t }).ToArray();
         }
+
+        public void Dispose() { }
     }
 
     /// <summary>

@@ -3,8 +3,9 @@ using System.IO;
 
 namespace OpcCom
 {
-    public class Factory
+    public class Factory : System.IDisposable
     {
+        public void Dispose() { }
     }
 
     public class ServerEnumerator
