@@ -16,6 +16,7 @@ Public Class clsOPCUA
             Dim serverUri As Uri = New Uri("opc.tcp://localhost:" & strComPort)
             discover.FindServers(serverUri, servers)
 
+            cmbObj.Items.Clear()
             For i As Integer = 0 To servers.Count - 1
                 Try
                     Dim endpoints As EndpointDescriptionCollection = Nothing
@@ -23,7 +24,6 @@ Public Class clsOPCUA
                     ' Get the endpoints for the server with the given discovery url.
                     serverUri = New Uri(discoveryEndpointUrl)
                     discover.GetEndpoints(serverUri, endpoints)
-                    cmbObj.Items.Clear()
                     For ii As Integer = 0 To endpoints.Count - 1
                         wrapper = New EndpointWrapper(endpoints(ii))
                         cmbObj.Items.Add(wrapper)
@@ -41,6 +41,7 @@ Public Class clsOPCUA
     Public Function ConnectOPCServer(strOPCServerName As String, Optional blnDisconnect As Boolean = False) As Boolean
         ConnectOPCServer = False
         Try
+            RemoveHandler m_objOPCServer.CertificateEvent, AddressOf ObjOPCServer_CertificateEvent
             AddHandler m_objOPCServer.CertificateEvent, AddressOf ObjOPCServer_CertificateEvent
             m_objOPCServer.Connect(strOPCServerName)
             If (blnDisconnect = True) Then
@@ -66,7 +67,7 @@ Public Class clsOPCUA
     End Function
 
     Private Sub ObjOPCServer_CertificateEvent(validator As Opc.Ua.CertificateValidator, e As Opc.Ua.CertificateValidationEventArgs)
-        e.Accept = True
+        e.Accept = (MsgBox("The server certificate could not be validated: " & e.Certificate.Subject & vbCrLf & "Accept this certificate?", MsgBoxStyle.YesNo Or MsgBoxStyle.Exclamation) <> MsgBoxResult.No)
     End Sub
 
     Public Function GetServerURL(objOPCServer)
@@ -118,6 +119,7 @@ Public Class clsOPCUA
             m_objOPCServer.Browse(nodeToBrowse, references)
 
             objTreeView.BeginUpdate()
+            Try
             For Each refDescription As ReferenceDescription In references
                 Dim node As TreeNode = New TreeNode()
                 node.Text = refDescription.BrowseName.Name.ToString()
@@ -131,7 +133,9 @@ Public Class clsOPCUA
                 nodeClicked.Add(node)
             Next
             SortTreeNode(If(objTreeViewNode Is Nothing, objTreeView.Nodes, objTreeViewNode.Nodes))
-            objTreeView.EndUpdate()
+            Finally
+                objTreeView.EndUpdate()
+            End Try
 
             strCurrCode = "7"
         Catch ex As Exception

@@ -1,6 +1,7 @@
 // Stands in for the OPC UA stack types (namespaces Opc.Ua and Opc.Ua.Client) that the OPC UA screen names.
 using System;
 using System.Collections.Generic;
+using System.Security.Cryptography.X509Certificates;
 
 namespace Opc.Ua
 {
@@ -75,7 +76,13 @@ namespace Opc.Ua
 
     public class CertificateValidator { }
 
-    public class CertificateValidationEventArgs : EventArgs { public bool Accept { get; set; } }
+    /// <summary>A certificate that failed validation (the server's own), which the handler may accept.</summary>
+    public class CertificateValidationEventArgs : EventArgs
+    {
+        internal CertificateValidationEventArgs(X509Certificate2 certificate) { Certificate = certificate; }
+        public bool Accept { get; set; }
+        public X509Certificate2 Certificate { get; private set; }
+    }
 
     public class DataValue { public object Value { get; set; } }
 }

@@ -132,6 +132,21 @@ Public Class SourcesTests
     End Sub
 
     <Fact>
+    Public Sub OPCConfig_AsksOncePerConnectBeforeTrustingTheUAServerCertificate()
+        Start()
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"TT101,2024-01-05 10:00:00,20,Good"})
+        Dim frmOPC As AldeBex.OPC_Config = AldeBexUi.OpenMenu("OPC_Config")
+        frmOPC.cmbSourceType.SelectedItem = "OPC UA"
+        frmOPC.txtOPCServer.Text = "opc.tcp://localhost:4840/"
+        frmOPC.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        frmOPC.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal(2, AldeBexUi.Messages.Where(Function(m) m.StartsWith("The server certificate could not be validated: CN=ProcessData")).Count)
+        frmOPC.Close()
+    End Sub
+
+    <Fact>
     Public Sub ScheduleConfig_SavesTheScheduleDetailsAndTask_AndDeletesThemAgain()
         Start()
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0);Insert Into Units (UnitSrno,UnitName,GroupLevel) Values (1,'Line 1',0)", "Config_DB.db", False)
