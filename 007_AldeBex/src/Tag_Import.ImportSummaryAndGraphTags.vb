@@ -242,7 +242,7 @@ Partial Public Class Tag_Import
                 lngTagConfigId = 0
                 If MyExcelDataTable.Rows(i).Item(8).ToString.Trim & "" <> String.Empty Then
                     If Not MyTempDataTable Is Nothing Then MyTempDataTable.Dispose()
-                    Dim drTagConfigRows() As DataRow = MyTagConfigurationDataTable.Select("TagPath='" & MyExcelDataTable.Rows(i).Item(8).ToString.Trim & "'")
+                    Dim drTagConfigRows() As DataRow = MyTagConfigurationDataTable.Select("TagPath='" & MyExcelDataTable.Rows(i).Item(8).ToString.Trim.Replace("'", "''") & "'")
                     If drTagConfigRows.Length = 0 Then
                         MyExcelDataTable.Rows(i).Item("ImportError") = "Cannot Find Tag Config id from TagPath"
                         MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))

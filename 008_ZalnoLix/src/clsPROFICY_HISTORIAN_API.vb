@@ -151,9 +151,8 @@ Public Class clsPROFICY_HISTORIAN_API
         Try
             OPCAE_DT.Columns.Add("TagIndex", GetType(String))
             OPCAE_DT.Columns.Add("TagName", GetType(String))
-            ' This uses the default alert flag, so a connect exception shows a message box
-            ' whatever blnMsgBoxAlert the caller passed.
-            ihuHandel = ConnectPROFICY_HISTORIANServer(strServerName, strOPCUserName, strOPCPassword)
+            ' The caller's alert flag and exception holder are passed on to the connect call.
+            ihuHandel = ConnectPROFICY_HISTORIANServer(strServerName, strOPCUserName, strOPCPassword, blnMsgBoxAlert, FuncEx)
             If IHUAPI.ihuIsServerConnected(ihuHandel) = True Then
                 result = IHUAPI.ihuFetchTagCacheEx(ihuHandel, intTagCount)
                 If result = 0 Then
@@ -196,9 +195,8 @@ Public Class clsPROFICY_HISTORIAN_API
     Private Sub GetRawData(ByVal MyTagDataTable As DataTable, Optional ByVal blnMsgBoxAlert As Boolean = True, Optional ByRef FuncEx As Exception = Nothing)
         Try
             For Each strCurrentTag As String In tags
-                ' A tag path containing a single quote makes the filter expression invalid, and
-                ' the whole read ends in the catch.
-                dr = MyTagDataTable.Select("TagPath='" & strCurrentTag.ToString & "'").FirstOrDefault()
+                ' Single quotes in the tag path are doubled so the filter expression stays valid.
+                dr = MyTagDataTable.Select("TagPath='" & strCurrentTag.ToString.Replace("'", "''") & "'").FirstOrDefault()
                 ' When no row matches, lngTagConfigId keeps the id from the previous tag or the
                 ' previous call, because it is a shared field.
                 If Not dr Is Nothing Then
@@ -255,7 +253,7 @@ Public Class clsPROFICY_HISTORIAN_API
             If Not tagvalues Is Nothing Then
                 For i As Integer = 0 To tagvalues.Length - 1
                     retrievevalue = tagvalues(i)
-                    dr = MyTagDataTable.Select("TagPath='" & retrievevalue.Tagname.ToString & "'").FirstOrDefault()
+                    dr = MyTagDataTable.Select("TagPath='" & retrievevalue.Tagname.ToString.Replace("'", "''") & "'").FirstOrDefault()
                     If Not dr Is Nothing Then
                         lngTagConfigId = dr.Item("TagConfigId")
                     End If
@@ -309,7 +307,7 @@ Public Class clsPROFICY_HISTORIAN_API
                 For j As Integer = 0 To multitagvalues.Length - 1
                     dr = Historian_DT.NewRow()
                     retrieverawvalue = multitagvalues(j)
-                    dr1 = MyTagDataTable.Select("TagPath='" & retrieverawvalue.Tagname.ToString & "'").FirstOrDefault()
+                    dr1 = MyTagDataTable.Select("TagPath='" & retrieverawvalue.Tagname.ToString.Replace("'", "''") & "'").FirstOrDefault()
                     If Not dr1 Is Nothing Then
                         lngTagConfigId = dr1.Item("TagConfigId")
                     End If
@@ -350,7 +348,7 @@ Public Class clsPROFICY_HISTORIAN_API
 
                 For i As Integer = 0 To multitagvalues.Length - 1
                     Try
-                        dr = MyTagDataTable.Select("TagPath='" & multitagvalues(i).Tagname.ToString & "'").FirstOrDefault()
+                        dr = MyTagDataTable.Select("TagPath='" & multitagvalues(i).Tagname.ToString.Replace("'", "''") & "'").FirstOrDefault()
 
                         If Not dr Is Nothing Then
                             lngTagConfigId = dr.Item("TagConfigId")
@@ -361,14 +359,14 @@ Public Class clsPROFICY_HISTORIAN_API
                         Dim jsonSerialize = JsonConvert.SerializeObject(multitagvalues(i).Values, Newtonsoft.Json.Formatting.Indented)
                         Dim deserialize = JsonConvert.DeserializeObject(Of Values())(jsonSerialize)
 
-                        ' IIf evaluates both branches, so ValueObject.ToString runs for every
-                        ' sample, including those shown as "*" when QualityStatus is "2". Because
-                        ' Select is lazy, an error raised here surfaces later in SerializeObject
-                        ' and is caught per tag.
+                        ' If evaluates only the branch it needs, so samples shown as "*" when
+                        ' QualityStatus is "2" are not converted, and a missing value is stored as
+                        ' "null". Because Select is lazy, an error raised here surfaces later in
+                        ' SerializeObject and is caught per tag.
                         Dim query = deserialize.Select(Function(p) New With {
                                          .TagConfigId = lngTagConfigId,
                                          .LogDateTime = TranslateTimeStamp(p.TimeStamp.Seconds, p.TimeStamp.Subseconds),
-                                         .Value = IIf(p.Quality.QualityStatus.ToString = "2", "*", p.ValueObject.ToString),
+                                         .Value = If(p.Quality.QualityStatus.ToString = "2", "*", If(p.ValueObject Is Nothing, "null", p.ValueObject.ToString)),
                                          .Quality = p.Quality.QualityStatus.ToString})
 
                         Dim output = JsonConvert.SerializeObject(query)
@@ -464,14 +462,13 @@ Public Class clsPROFICY_HISTORIAN_API
     ''' <summary>
     ''' Seconds count from 1970-01-01 UTC, and subseconds are turned into ticks before the result is
     ''' moved to local time. For example, Seconds 60 and Subseconds 250,000,000 give 00:01:00.25
-    ''' UTC. The return goes through DateTime.ToString, so the value is converted back from its text
-    ''' form in the current culture.
+    ''' UTC. The local DateTime is returned directly, keeping its fractional seconds.
     ''' </summary>
     Function TranslateTimeStamp(ByVal Seconds As Integer, ByVal SubSeconds As Integer) As DateTime
         Dim DT As DateTime = New DateTime(1970, 1, 1, 0, 0, 0, 0, DateTimeKind.Utc)
         Dim NewDT As DateTime = DT.AddSeconds(Seconds)
         NewDT = NewDT.AddTicks(SubSeconds / SubsecondsPerTick)
         NewDT = NewDT.ToLocalTime
-        TranslateTimeStamp = NewDT.ToString
+        TranslateTimeStamp = NewDT
     End Function
 End Class

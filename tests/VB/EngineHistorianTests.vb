@@ -27,4 +27,21 @@ Public Class EngineHistorianTests
         Assert.Equal("*", dtMulti.Select("TagConfigId=9")(0)("Value"))
     End Sub
 
+    <Fact>
+    Public Sub ReadTagValue_ReadsATagPathWithAQuoteInEveryPattern_AndKeepsSubseconds()
+        File.WriteAllLines(Path.Combine(TestHome.Prepare(), "ProcessData.csv"), {"TT'101,2024-01-05 10:00:00,20,Good", "TT102,2024-01-05 10:00:00,30,Good"})
+        Dim dtTags As New DataTable
+        dtTags.Columns.Add("TagConfigId", GetType(Long))
+        dtTags.Columns.Add("TagPath")
+        dtTags.Rows.Add(7L, "TT'101")
+        dtTags.Rows.Add(9L, "TT102")
+        Dim objAPI As New clsPROFICY_HISTORIAN_API
+        Dim intHandle As Integer = objAPI.ConnectPROFICY_HISTORIANServer("Plant", "user", "password", False)
+        For Each strPattern As String In {"R", "S", "MR", "MT"}
+            Dim dtRead As DataTable = objAPI.ReadTagValue(dtTags, "2024-01-05 10:00:00", "2024-01-05 10:02:00", 60, intHandle, strPattern, Nothing, False)
+            Assert.Equal({"20", "30"}, {7, 9}.Select(Function(i) dtRead.Select("TagConfigId=" & i)(0)("Value").ToString).ToArray())
+        Next
+        Assert.Equal(New DateTime(1970, 1, 1, 0, 1, 0, 250, DateTimeKind.Utc).ToLocalTime, objAPI.TranslateTimeStamp(60, 250000000))
+    End Sub
+
 End Class
