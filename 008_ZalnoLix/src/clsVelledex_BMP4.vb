@@ -55,7 +55,7 @@ Public Class clsVelledex_BMP4
                     ' Diagnostic logging has its own Try so a failure here does not stop the
                     ' summary.
                     Try
-                        strQuery = "Array String: " & strArr(0) & vbCrLf & "HOLD START TIME: " & TempDataTable.Rows(0).Item(dr.Item("TagPath")) & vbCrLf & "HOLD END TIME: " & TempDataTable.Rows(0).Item(dr1.Item("TagPath"))
+                        strQuery = "Array String: " & strArr2(0) & vbCrLf & "HOLD START TIME: " & TempDataTable.Rows(0).Item(dr.Item("TagPath")) & vbCrLf & "HOLD END TIME: " & TempDataTable.Rows(0).Item(dr1.Item("TagPath"))
                         modReportFunctions.WriteErrorLogFile(strQuery)
                         strQuery = GetJson(TempDataTable1)
                         modReportFunctions.WriteErrorLogFile(strQuery)
@@ -204,7 +204,7 @@ Public Class clsVelledex_BMP4
                 End If
             Next
         Catch ex As Exception
-            MsgBox(ex.ToString)
+            Throw
         End Try
         Return row
     End Function
