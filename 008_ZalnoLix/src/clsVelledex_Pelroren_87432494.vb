@@ -52,6 +52,10 @@ Public Class clsVelledex_Pelroren_87432494
                 FromDate = CDate(BatchId)
                 ToDate = CDate(StartTime)
 
+                If CDbl(strMergeTableIds(4)) <= 0 Then
+                    Throw New ArgumentException("INTERVAL PARAMETER SHOULD BE GREATER THAN 0")
+                End If
+
                 While FromDate <= ToDate
                     Try
                         dr = dtToTable.Select("LogDateTime >= '" & FromDate.ToString & "'").FirstOrDefault
@@ -61,10 +65,12 @@ Public Class clsVelledex_Pelroren_87432494
                         FromDate = FromDate.AddMinutes(CDbl(strMergeTableIds(4)))
                     Catch ex2 As Exception
                         WriteErrorLogFileXml("Velledex_Pelroren_Batch", "Inside while loop", ex2.Message, String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
+                        Throw
                     End Try
                 End While
             Catch ex1 As Exception
                 WriteErrorLogFileXml("Velledex_Pelroren_Batch", "While loop end", ex1.Message, String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
+                Return Nothing
             End Try
             Velledex_Pelroren_Batch.AcceptChanges()
             Return Velledex_Pelroren_Batch

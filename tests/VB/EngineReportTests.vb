@@ -118,4 +118,34 @@ Public Class EngineReportTests
         Assert.Equal(8.0, objEval.Eval("8/2*2"))
     End Sub
 
+    <Fact>
+    Public Sub VelledexPelrorenBatch_SamplesTheBatchAndFailsWithNothing()
+        Dim dsSource As New DataSet
+        Dim dtBatch As DataTable = dsSource.Tables.Add("1")
+        dtBatch.Columns.Add("BatchNo") : dtBatch.Columns.Add("StartTime") : dtBatch.Columns.Add("EndTime")
+        dtBatch.Rows.Add("B1", "2024-01-05 10:00:00", "2024-01-05 10:02:00")
+        Dim dtLog As DataTable = dsSource.Tables.Add("2")
+        dtLog.Columns.Add("LogDateTime", GetType(DateTime)) : dtLog.Columns.Add("TT101", GetType(Double))
+        For intMinute As Integer = 0 To 3
+            dtLog.Rows.Add(New DateTime(2024, 1, 5, 10, intMinute, 0), 20 + intMinute)
+        Next
+        modDeclaration.Reports_Tag_DataTable = New DataTable
+        modDeclaration.Reports_Tag_DataTable.Columns.Add("TagConfigId", GetType(Integer)) : modDeclaration.Reports_Tag_DataTable.Columns.Add("TagId")
+        modDeclaration.Reports_Tag_DataTable.Rows.Add(7, "BatchNo")
+
+        Assert.Equal(3, New clsVelledex_Pelroren_87432494().Velledex_Pelroren_Batch("1,7,B1,2,1", dsSource).Rows.Count)
+        Assert.Null(New clsVelledex_Pelroren_87432494().Velledex_Pelroren_Batch("1,8,B1,2,1", dsSource))
+        Dim objZeroInterval = Threading.Tasks.Task.Run(Function() New clsVelledex_Pelroren_87432494().Velledex_Pelroren_Batch("1,7,B1,2,0", dsSource))
+        Assert.True(objZeroInterval.Wait(5000), "a zero interval never ends")
+        Assert.Null(objZeroInterval.Result)
+    End Sub
+
+    <Fact>
+    Public Sub CSVToDataTable_KeepsTheEmptyFirstFieldOfASemicolonLine()
+        Dim strFile As String = Path.Combine(strDir, "Plant.csv")
+        File.WriteAllLines(strFile, {"Tag;Flow;Level", ";2;3"})
+        Dim dtCsv As DataTable = modGeneralFunctions.CSVToDataTable(strFile, ";")
+        Assert.Equal({"", "2", "3"}, dtCsv.Rows(0).ItemArray.Select(Function(o) o.ToString()).ToArray())
+    End Sub
+
 End Class
