@@ -31,7 +31,7 @@ Partial Public Class clsiTextSharpClass
     ''' <summary>
     ''' Builds the chart for one graph control and returns it as a PNG-backed PDF image. It returns
     ''' Nothing when the tag query gives no table or when any step outside the per-series loop
-    ''' throws, and it logs nothing in that case, so callers must handle Nothing.
+    ''' throws, and it logs the error in that case, so callers must handle Nothing.
     ''' </summary>
     Private Function Graph_Create_Line_Chart(MyControlDataRow As DataRow, MyCellDataRow As DataRow, TableDataTable As DataTable) As Image
         Try
@@ -200,12 +200,12 @@ Partial Public Class clsiTextSharpClass
 
                 If MyControlDataRow("Axis_Y_S_Limit_Display") = "1" Then
                     If MyTempDataTable.Select("Series_Axsis='S'").Count = 0 AndAlso (MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Or MyTempDataTable.Select("Series_Axsis='S3'").Count > 0) Then
-                        If MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "S2" Then
-                            .AxisY.Maximum = CType(MyControlDataRow("Axis_Y_S2_Upper_Limt").ToString(), Double)
-                            .AxisY.Minimum = CType(MyControlDataRow("Axis_Y_S2_Lower_Limt").ToString(), Double)
-                        ElseIf MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "S3" Then
-                            .AxisY.Maximum = CType(MyControlDataRow("Axis_Y_S3_Upper_Limt").ToString(), Double)
-                            .AxisY.Minimum = CType(MyControlDataRow("Axis_Y_S3_Lower_Limt").ToString(), Double)
+                        If MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Then
+                            .AxisY2.Maximum = CType(MyControlDataRow("Axis_Y_S2_Upper_Limt").ToString(), Double)
+                            .AxisY2.Minimum = CType(MyControlDataRow("Axis_Y_S2_Lower_Limt").ToString(), Double)
+                        ElseIf MyTempDataTable.Select("Series_Axsis='S3'").Count > 0 Then
+                            .AxisY2.Maximum = CType(MyControlDataRow("Axis_Y_S3_Upper_Limt").ToString(), Double)
+                            .AxisY2.Minimum = CType(MyControlDataRow("Axis_Y_S3_Lower_Limt").ToString(), Double)
                         End If
                     Else
                         .AxisY2.Maximum = CType(MyControlDataRow("Axis_Y_S_Upper_Limt").ToString(), Double)
@@ -227,9 +227,9 @@ Partial Public Class clsiTextSharpClass
                 End If
 
                 If MyTempDataTable.Select("Series_Axsis='S'").Count = 0 AndAlso (MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Or MyTempDataTable.Select("Series_Axsis='S3'").Count > 0) Then
-                    If MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "S2" Then
+                    If MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Then
                         .AxisY2.Title = CType(MyControlDataRow("Axis_Y_S2_Title").ToString(), String)
-                    ElseIf MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "S3" Then
+                    ElseIf MyTempDataTable.Select("Series_Axsis='S3'").Count > 0 Then
                         .AxisY2.Title = CType(MyControlDataRow("Axis_Y_S3_Title").ToString(), String)
                     End If
                 Else
@@ -420,10 +420,13 @@ Partial Public Class clsiTextSharpClass
             ' The PNG bytes are handed to iTextSharp from the stream's buffer. The chart itself is
             ' not needed after this.
             Dim myImage As Image = Image.GetInstance(oMemoryStream.GetBuffer())
+            oMemoryStream.Dispose()
+            objChart.Dispose()
 
             myImage.ScalePercent(100.0F)
             Return myImage
         Catch ex As Exception
+            WriteErrorLogFile("Graph_Create_Line_Chart:-" & ex.Message)
             Return Nothing
         End Try
     End Function
