@@ -155,6 +155,7 @@ Partial Public Class clsiTextSharpClass
                             dtFirsDateTime = MyDataTable_1.Rows(0).Item(0)
                             dtLastDateTime = MyDataTable_1.Rows(MyDataTable_1.Rows.Count - 1).Item(0)
                             strDateTimeFormat = GetGraphXAxsisDateFromat(dtFirsDateTime, dtLastDateTime)
+                            If CF = "A" Then objChart.ChartAreas(0).AxisX.LabelStyle.Format = strDateTimeFormat
                             objChart.Series(0).XValueType = GraphChartValueType
                         End If
                     Else
