@@ -31,6 +31,9 @@ Partial Public Class clsiTextSharpClass
     ''' </summary>
     Private Function Graph_Create_Line_Chart_bak(ByVal MyControlDataRow As DataRow, ByVal MyCellDataRow As DataRow, ByVal TableDataTable As DataTable) As iTextSharp.text.Image
         Try
+            If objChart IsNot Nothing Then
+                objChart.Dispose()
+            End If
             objChart = New System.Windows.Forms.DataVisualization.Charting.Chart()
             objChart.ChartAreas.Add(New ChartArea("ChartArea" & MyControlDataRow("ControlId").ToString()))
             objChart.BorderlineDashStyle = ChartDashStyle.Solid
@@ -174,8 +177,10 @@ Partial Public Class clsiTextSharpClass
                 .AxisY2.Title = MyControlDataRow("Axis_Y_S_Title").ToString()
                 .AxisX.MajorGrid.LineWidth = 0
                 .AxisY.MajorGrid.LineWidth = 0
-                .AxisX.Minimum = dtFirsDateTime.ToOADate()
-                .AxisX.Maximum = dtLastDateTime.ToOADate()
+                If ReportDisplayFormat = "P" Then
+                    .AxisX.Minimum = dtFirsDateTime.ToOADate()
+                    .AxisX.Maximum = dtLastDateTime.ToOADate()
+                End If
             End With
 
             ' A safety line is drawn only when its title is set. The limit value is passed as
@@ -209,7 +214,7 @@ Partial Public Class clsiTextSharpClass
 
     ''' <summary>
     ''' Like the function above, but the data is bound directly and X labels are formatted through
-    ''' the FormatNumber event. Failures return Nothing without logging.
+    ''' the FormatNumber event. Failures are logged and return Nothing.
     ''' </summary>
     Private Function Graph_Create_Line_Chart_RND(ByVal MyControlDataRow As DataRow, ByVal MyCellDataRow As DataRow, ByVal TableDataTable As DataTable) As iTextSharp.text.Image
         Try
@@ -345,6 +350,7 @@ Partial Public Class clsiTextSharpClass
             imgChart.ScalePercent(100)
             Return imgChart
         Catch ex As Exception
+            WriteErrorLogFile("Graph_Create_Line_Chart_RND: -" & ex.Message)
             Return Nothing
         End Try
     End Function
