@@ -13,7 +13,8 @@ Partial Public Class clsiTextSharpClass
             'Try to convert the chart axis text to desired format
             Select Case e.Format
                 Case "MyAxisXCustomFormat"
-                    e.LocalizedValue = DateTime.ParseExact(e.Value.ToString, "HH:mm", Nothing).ToString("HH:mm")
+                    e.LocalizedValue = DateTime.FromOADate(e.Value).ToString("HH:mm")
+                    Exit Sub
             End Select
         End If
         If e.ElementType = ChartElementType.AxisLabels Then
@@ -103,7 +104,7 @@ Partial Public Class clsiTextSharpClass
                         End If
                         xDataString = ColumnToStringArray(TableDataTable, intColIndex)
                     Catch ex As Exception
-                        ' Only a failure while finding the X values is written to the error log.
+                        ' A failure while finding the X values is written to the error log.
                         ' The chart is then abandoned and Nothing is returned.
                         WriteErrorLogFile("Graph_Create_Bar_Chart(0)" & vbNewLine & ex.Message)
                         Graph_Create_Bar_Chart = Nothing
@@ -121,6 +122,7 @@ Partial Public Class clsiTextSharpClass
                         yDataString = ColumnToNumberArray(TableDataTable, intColIndex)
                         yData = Array.ConvertAll(Of String, Double)(yDataString, New Converter(Of String, Double)(AddressOf DoubleConverter))
                     Catch ex As Exception
+                        WriteErrorLogFile("Graph_Create_Bar_Chart(1)" & vbNewLine & ex.Message)
                         Graph_Create_Bar_Chart = Nothing
                         Exit Function
                     End Try
@@ -181,9 +183,12 @@ Partial Public Class clsiTextSharpClass
             ' GetBuffer reads the stream's backing array whatever the stream position is, so the
             ' stream is not rewound first.
             Dim imgChart As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(streamChart.GetBuffer())
+            streamChart.Dispose()
+            objChart.Dispose()
             imgChart.ScalePercent(100)
             Graph_Create_Bar_Chart = imgChart
         Catch ex As Exception
+            WriteErrorLogFile("Graph_Create_Bar_Chart" & vbNewLine & ex.Message)
             Graph_Create_Bar_Chart = Nothing
             Exit Function
         End Try
@@ -409,9 +414,10 @@ Partial Public Class clsiTextSharpClass
                         'Instead of centering each and every control inside the cell, assign the paragraph to new cell and center the new cell
                         'Also No need to set the control height as the in a table the row height is automatically justified with the highest cell
                         If Not objLastPageNumberTable Is Nothing Then
-                            ' Once a page number control has been seen in this cell, this branch
-                            ' is taken for every later control in the same loop.
+                            ' This branch is taken only for the page number control itself; later
+                            ' controls in the same loop use the paragraph path below.
                             objPdfCell.AddElement(objLastPageNumberTable)
+                            objLastPageNumberTable = Nothing
                         Else
                             objParagraph = New Paragraph
                             objParagraph.Add(objPhrase)
