@@ -1541,9 +1541,9 @@ Public Class clsCreateXLReport
                     ElseIf SummaryType = Control_Type.MKTValue Then
                         ' Mean kinetic temperature with a factor of 1000. Each reading T in °C
                         ' adds exp(-1000/(T+273.15)) to the sum. The lines below take -ln(sum/n),
-                        ' divide 1000 by that and subtract 273. Worked: one reading of 25 gives
+                        ' divide 1000 by that and subtract 273.15. Worked: one reading of 25 gives
                         ' exp(-1000/298.15) = exp(-3.3540) = 0.03494. Then -ln(0.03494) = 3.3540,
-                        ' 1000/3.3540 = 298.15, and minus 273 gives 25.15.
+                        ' 1000/3.3540 = 298.15, and minus 273.15 gives 25.
                         strTempString1 = "MKT Error"
                         '-----------------------------------------------------------------------------------------------
                         'Calculateing MKT VAlue of Selected Column
@@ -1556,7 +1556,7 @@ Public Class clsCreateXLReport
                             Try
                                 dblTempValue = -Math.Log(CDbl(strSummaryError) / (TableDataTable.Rows.Count))
                                 dblTempValue = (1000) / (dblTempValue)
-                                dblTempValue = dblTempValue - 273
+                                dblTempValue = dblTempValue - 273.15
                                 strSummaryError = dblTempValue.ToString
                             Catch ex As Exception
                                 strSummaryError = 0

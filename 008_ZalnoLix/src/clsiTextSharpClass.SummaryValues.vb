@@ -97,7 +97,7 @@ Partial Public Class clsiTextSharpClass
                         strQuery = strQuery & " AND (ProductId IS NULL or ProductId=0)"
                         MyDataTable_2 = clsReports_Tables_Cells_Controls_Tags.Select(strQuery, " ControlTagId Desc,TagConfigId DESC").CopyToDataTable
                     Catch ex1 As Exception
-                        WriteErrorLogFile("SC TC Error" & vbCrLf & ex.Message)
+                        WriteErrorLogFile("SC TC Error" & vbCrLf & ex1.Message)
                         GetMinMaxAvgSumMKTValue = "SC TC Error"
                         Exit Function
                     End Try
@@ -202,7 +202,7 @@ Partial Public Class clsiTextSharpClass
                                     ' zero.
                                     dblTempValue = -Math.Log(CDbl(GetMinMaxAvgSumMKTValue) / TableDataTable.Rows.Count)
                                     dblTempValue = 1000 / dblTempValue
-                                    dblTempValue = dblTempValue - 273
+                                    dblTempValue = dblTempValue - 273.15
                                     GetMinMaxAvgSumMKTValue = dblTempValue.ToString
                                 Catch ex1 As Exception
                                     GetMinMaxAvgSumMKTValue = 0
