@@ -69,7 +69,11 @@ Partial Public Class clsiTextSharpClass
 		If ReportDisplayFormat = "P" Then
 			For LoopIndex1 = 1 To 30
 				For CellLoopIndex = MyCellDataTable.Rows.Count / 2 To MyCellDataTable.Rows.Count - 1
-					MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+					Try
+						MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+					Catch ex As Exception
+						Continue For
+					End Try
 					If MyCellDataTable.Rows(CellLoopIndex).Item("RowSpan") > 0 _
 														 Or MyCellDataTable.Rows(CellLoopIndex).Item("ColSpan") Then
 						RowSpanColSpan_Add_Rows(MyCellDataTable.Rows(CellLoopIndex))
@@ -98,7 +102,11 @@ Partial Public Class clsiTextSharpClass
 					' When there are no records, a single template row is printed with index 0.
 					For LoopIndex1 = 1 To 1
 						For CellLoopIndex = MyCellDataTable.Rows.Count / 2 To MyCellDataTable.Rows.Count - 1
-							MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+							Try
+								MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+							Catch ex As Exception
+								Continue For
+							End Try
 							If MyCellDataTable.Rows(CellLoopIndex).Item("RowSpan") > 0 _
 																	Or MyCellDataTable.Rows(CellLoopIndex).Item("ColSpan") Then
 								RowSpanColSpan_Add_Rows(MyCellDataTable.Rows(CellLoopIndex))
@@ -141,7 +149,11 @@ Partial Public Class clsiTextSharpClass
 						End If
 
 						For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
-							MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+							Try
+								MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+							Catch ex As Exception
+								Continue For
+							End Try
 							If MyTempDataTable.Rows(CellLoopIndex).Item("RowSpan") > 0 _
 														 Or MyTempDataTable.Rows(CellLoopIndex).Item("ColSpan") Then
 								RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))
@@ -190,10 +202,11 @@ Partial Public Class clsiTextSharpClass
 								PrintAlarmEvent(objDataTable, clsReports_Tables.Rows(TableIndex).Item("CustomFunction_Parameter"), MySourceDataSet,
 															 TableDataTable.Rows(LoopIndex1).Item("LogDateTime").ToString, TableDataTable.Rows(LoopIndex1 + 1).Item("LogDateTime").ToString, False)
 							End If
-						Catch ex As Exception
+						Catch ex As Exception When LoopIndex1 = TableDataTable.Rows.Count - 1
 							PrintAlarmEvent(objDataTable, clsReports_Tables.Rows(TableIndex).Item("CustomFunction_Parameter"), MySourceDataSet,
 															 TableDataTable.Rows(LoopIndex1).Item("LogDateTime").ToString, ReportFormDataTable.Rows(0).Item("BatchEndTime").ToString, True)
-
+						Catch ex As Exception
+							WriteErrorLogFile("ReportLoop " & vbCrLf & ex.Message)
 						End Try
 
 					Next
@@ -242,10 +255,16 @@ Partial Public Class clsiTextSharpClass
 									dtAlarmEvent.Rows(LoopIndex2).Item("TableId").ToString, "RowNo, ColumnNo").CopyToDataTable
 						MyTempDataTable = AlarmEventCellDataTable.Select("RowNo=1", "ColumnNo").CopyToDataTable
 					Catch ex As Exception
+						WriteErrorLogFile("PrintAlarmEvent" & vbCrLf & ex.Message)
+						Continue For
 					End Try
 
 					For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
-						MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+						Try
+							MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
+						Catch ex As Exception
+							Continue For
+						End Try
 						If MyTempDataTable.Rows(CellLoopIndex).Item("RowSpan") > 0 _
 														 Or MyTempDataTable.Rows(CellLoopIndex).Item("ColSpan") Then
 							RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))
