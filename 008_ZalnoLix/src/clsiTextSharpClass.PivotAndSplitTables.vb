@@ -40,9 +40,9 @@ Partial Public Class clsiTextSharpClass
                 objTable.DefaultCell.Padding = (clsReports_Tables.Rows(TableIndex).Item("TablePadding").ToString)
                 ' The first row repeats at the top of every page.
                 objTable.HeaderRows = 1
-                ' Distinct ColumnNo values are taken from all stored cells, not only this
-                ' table's. Their count sets the number of configured columns.
-                MyTempDataTable = clsReports_Tables_Cells.DefaultView.ToTable(True, "ColumnNo")
+                ' Distinct ColumnNo values are taken from this table's cells. Their count
+                ' sets the number of configured columns.
+                MyTempDataTable = MyCellDataTable.DefaultView.ToTable(True, "ColumnNo")
                 '****************SETTING CELL WIDTHS FOR THE TABLE********************
                 '****************PARENTTABLE WILL HAVE COLUMNS ONLY******************
                 ReDim dblTableWidth(0 To MyTempDataTable.Rows.Count() - 1 + PivotColMax)          'THIS ARRAY STORES INDIVIDUAL CELL WIDTHS/ COLUMN WIDTHS AS THE COLUMNS 
@@ -73,7 +73,8 @@ Partial Public Class clsiTextSharpClass
                     objTable.AddCell(TableTitleCell(clsReports_Tables.Rows(TableIndex), (Val(clsReports_Tables.Rows(TableIndex).Item("TableCols")) + PivotColMax)))
                 End If
             Catch ex As Exception
-
+                WriteErrorLogFile("CreateTable_DatePivot" & vbNewLine & ex.Message)
+                Exit Sub
             End Try
             '**************** ENDS HERE ****************************************************
             '**************** STARTS TABLE CONTENT ******************************************
@@ -88,9 +89,13 @@ Partial Public Class clsiTextSharpClass
                         If CellLoopIndex = MyTempDataTable.Rows.Count() - 1 Then
                             For LoopIndex2 = 0 To PivotColMax
                                 ' Data row lngRecordLoop + LoopIndex2 fills each pivot column.
-                                ' On the last page a lookup past the last data row throws, and
-                                ' the empty Catch leaves that cell out.
-                                objTable.AddCell(StdardTableCell(MyDataTable_1.Rows(0), TableDataTable.Rows(lngRecordLoop + LoopIndex2), Nothing, 0))
+                                ' On the last page a pivot column past the last data row gets
+                                ' an empty cell, so later cells keep their places.
+                                If lngRecordLoop + LoopIndex2 < TableDataTable.Rows.Count Then
+                                    objTable.AddCell(StdardTableCell(MyDataTable_1.Rows(0), TableDataTable.Rows(lngRecordLoop + LoopIndex2), Nothing, 0))
+                                Else
+                                    objTable.AddCell(String.Empty)
+                                End If
                             Next
                         Else
                             objTable.AddCell(StdardTableCell(MyDataTable_1.Rows(0), Nothing, Nothing, 0))
@@ -146,9 +151,8 @@ Partial Public Class clsiTextSharpClass
                         End If
                     Next
 
-                    ' Any failure in this block, such as an empty column or id list making a
-                    ' filter invalid, is swallowed. Unless the final delete loop has started,
-                    ' MyCellDataTable then keeps all of this table's cells.
+                    ' Any failure in this block is swallowed. Unless the final delete loop
+                    ' has started, MyCellDataTable then keeps all of this table's cells.
                     Try
                         Dim strCellId As String = String.Empty
                         MyTempDataTable = ReportFormDT1.DefaultView.ToTable(True, "RowNo")
@@ -197,11 +201,13 @@ Partial Public Class clsiTextSharpClass
                                 strTempString1 &= MyDataTable_2.Rows(LoopIndex4).Item("ColumnNo")
                             Next
 
-                            MyDataView = New DataView(MyDataTable_1)
-                            MyDataView.RowFilter = "ColumnNo in (" & strTempString1 & ") And RowNo in (" & strTempString & ")"
-                            For Each oneView As DataRowView In MyDataView
-                                oneView.Delete()
-                            Next
+                            If strTempString1 <> String.Empty Then
+                                MyDataView = New DataView(MyDataTable_1)
+                                MyDataView.RowFilter = "ColumnNo in (" & strTempString1 & ") And RowNo in (" & strTempString & ")"
+                                For Each oneView As DataRowView In MyDataView
+                                    oneView.Delete()
+                                Next
+                            End If
                             ' AcceptChanges makes the deletions final, so later loops over
                             ' Rows do not meet rows in the Deleted state, which throw when
                             ' their values are read.
@@ -219,7 +225,9 @@ Partial Public Class clsiTextSharpClass
                         MyDataView = New DataView(MyCellDataTable)
                         ' Drops every cell of the table that did not survive the filtering
                         ' above, leaving only the cells on the report form.
-                        MyDataView.RowFilter = "CellId Not in (" & strCellId & ")"
+                        If strCellId <> String.Empty Then
+                            MyDataView.RowFilter = "CellId Not in (" & strCellId & ")"
+                        End If
                         For Each oneView As DataRowView In MyDataView
                             oneView.Delete()
                         Next
