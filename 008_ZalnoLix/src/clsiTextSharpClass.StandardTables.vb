@@ -19,7 +19,7 @@ Partial Public Class clsiTextSharpClass
     ''' <summary>
     ''' Fills objStdTable from the stored layout cells of the table at TableIndex, in RowNo then
     ''' ColumnNo order. It returns Nothing when the table has no cells or when any step throws,
-    ''' because the Catch is empty.
+    ''' because the Catch only logs the error.
     ''' </summary>
     Private Function StandardTable(ByVal objStdTable As PdfPTable, ByVal TableIndex As Integer, ByVal TableDataTable As DataTable) As PdfPTable
         'Standard Table is Actual Report Table with label text populating Tables
@@ -64,13 +64,13 @@ Partial Public Class clsiTextSharpClass
                         Try
                             ' Pads the rest of the row with blanks so that the row is complete and
                             ' can be removed whole.
-                            For LoopIndex2 = CellLoopIndex + 1 To MyTempDataTable.Rows.Count - 1
-                                objStdTable.AddCell(" ")
-                            Next
+                            objStdTable.CompleteRow()
                             objStdTable.Rows.RemoveAt(objStdTable.Rows.Count - 1)
-                            ' This leaves the whole cell loop, so no later layout cells are added
-                            ' to this table.
-                            Exit For
+                            strLabelText = String.Empty
+                            ' This skips the rest of the suppressed row, and later rows are still
+                            ' added to this table.
+                            CellLoopIndex += MyCellDataTable.Select("RowNo=" & MyCellDataTable.Rows(CellLoopIndex)("RowNo") & " AND ColumnNo>" & MyCellDataTable.Rows(CellLoopIndex)("ColumnNo")).Count
+                            Continue For
                         Catch
                         End Try
                     End If
@@ -79,6 +79,7 @@ Partial Public Class clsiTextSharpClass
 
             Return objStdTable
         Catch ex As Exception
+            WriteErrorLogFile(clsReports_Tables.Rows(TableIndex)("TableNo") & "|StandardTable|" & ex.Message)
         Finally
             ' The span list is disposed on every path, including the early return.
             If Not MyRowColSpanDataTable Is Nothing Then MyRowColSpanDataTable.Dispose()
@@ -141,9 +142,12 @@ Partial Public Class clsiTextSharpClass
             'Add Extra 30 rows to allow for report body to print
             For LoopIndex1 = 1 To 30
                 For CellLoopIndex = intCellsPerPage To MyCellDataTable.Rows.Count - 1
-                    ' Unlike in the header loop, a cell with no controls is not caught here, and
-                    ' the exception leaves the method.
-                    MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                    ' As in the header loop, a cell with no controls is skipped.
+                    Try
+                        MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     If MyCellDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyCellDataTable.Rows(CellLoopIndex)("ColSpan") Then
                         'Add cell data to list if action to take place later (rowspan, colspan, MKT conversion etc)
                         RowSpanColSpan_Add_Rows(MyCellDataTable.Rows(CellLoopIndex))
@@ -170,7 +174,11 @@ Partial Public Class clsiTextSharpClass
                     'Add Extra row to allow for report body to print
                     For LoopIndex1 = 1 To 1
                         For CellLoopIndex = intCellsPerPage To MyCellDataTable.Rows.Count - 1
-                            MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                            Try
+                                MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyCellDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                            Catch ex As Exception
+                                Continue For
+                            End Try
                             If MyCellDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyCellDataTable.Rows(CellLoopIndex)("ColSpan") Then
                                 'Add cell data to list if action to take place later (rowspan, colspan, MKT conversion etc)
                                 RowSpanColSpan_Add_Rows(MyCellDataTable.Rows(CellLoopIndex))
@@ -212,7 +220,11 @@ Partial Public Class clsiTextSharpClass
                         For CellLoopIndex = 0 To CellLoopCount
 
                             'Check if current cell is start of rowspan or colspan, if so to upper left or lower right (or left mid)
-                            MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                            Try
+                                MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                            Catch ex As Exception
+                                Continue For
+                            End Try
                             If MyTempDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyTempDataTable.Rows(CellLoopIndex)("ColSpan") Then
                                 'Add cell data to list if action to take place later (rowspan, colspan, MKT conversion etc)
                                 RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))

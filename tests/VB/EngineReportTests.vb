@@ -17,7 +17,7 @@ Public Class EngineReportTests
         Return lngId
     End Function
 
-    Private Function DefineReport(strOutput As String, Optional strSourceInsert As String = Nothing) As Long
+    Private Function DefineReport(strOutput As String, Optional strSourceInsert As String = Nothing, Optional strTable As String = "'DAT', 2, 2, NULL, 0, 1", Optional objCells As Object()() = Nothing) As Long
         TestHome.Prepare()
         ' The plant's data source: an SQLite file with one column per tag.
         Dim strSource As String = Path.Combine(strDir, "Plant.db")
@@ -27,8 +27,9 @@ Public Class EngineReportTests
 
         Dim lngSourceId As Long = Insert(If(strSourceInsert, "INSERT INTO Source_Config (SourceType, SourceAlias, SourceServer, DataTable) VALUES ('SQL LITE', 'Plant', '" & strSource & "', 'ProcessLog')"))
         Dim lngReportId As Long = Insert("INSERT INTO Reports (ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES ('Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', '" & strOutput & "')")
-        Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, TableType, ReportSection, TableSrNo, TableRows, TableCols, TablePadding, TableAlignment, CustomFunction) VALUES (" & lngReportId & ", 1, 'DAT', 'DS', 1, 2, 2, '2', 1, '')")
-        For Each objCell As Object() In New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}}
+        ' strTable: TableType, TableRows, TableCols, SummarySectionDisplay, SummaryTableRows, PivotDateCols.
+        Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, ReportSection, TableSrNo, TablePadding, TableAlignment, CustomFunction, TableType, TableRows, TableCols, SummarySectionDisplay, SummaryTableRows, PivotDateCols) VALUES (" & lngReportId & ", 1, 'DS', 1, '2', 1, '', " & strTable & ")")
+        For Each objCell As Object() In If(objCells, New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}})
             Dim lngCellId As Long = Insert("INSERT INTO Reports_Tables_Cells (TableId, ReportId, RowNo, RowSpan, ColumnNo, ColSpan, CellBgColor, CellBorder, CellAlignment, CellWidth, CellHeight, CellPadding, ControlAlignment, CellRotation) VALUES (" & lngTableId & ", " & lngReportId & ", " & objCell(0) & ", 0, " & objCell(1) & ", 0, 'White', 15, 32, 40, 0, '2,2,2,2', 32, 0)")
             Dim lngControlId As Long = Insert("INSERT INTO Reports_Tables_Cells_Controls (CellId, ReportId, ControlType) VALUES (" & lngCellId & ", " & lngReportId & ", " & objCell(2) & ")")
             Dim strTagConfigId As String = "NULL"
@@ -109,6 +110,41 @@ Public Class EngineReportTests
                 Assert.Contains(strText, lstCells)
             Next
         End Using
+    End Sub
+
+    Private Shared Function PageText(lngReportId As Long) As String
+        Dim objReport As New clsCreateReport_1_1
+        objReport.CreateReport(lngReportId, "R", New System.ComponentModel.BackgroundWorker, True)
+        Return Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(modDeclaration.pdfPath).GetPageContent(1))
+    End Function
+
+    <Fact>
+    Public Sub CreateReport_SuppressesOnlyTheMarkedRowOfAStandardTable()
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'STD', 3, 2, NULL, 0, 1", New Object()() {New Object() {0, 0, 380, "A", ""}, New Object() {0, 1, 380, "B", ""},
+            New Object() {1, 0, 380, "{SUPRESSROW}", ""}, New Object() {1, 1, 380, "C", ""}, New Object() {2, 0, 380, "D", ""}, New Object() {2, 1, 380, "E", ""}}))
+        For Each strText As String In {"A", "B", "D", "E"}
+            Assert.Contains("(" & strText & ")", strPage)
+        Next
+        Assert.DoesNotContain("(C)", strPage)
+        Assert.DoesNotContain("SUPRESSROW", strPage)
+    End Sub
+
+    <Fact>
+    Public Sub CreateReport_SummarisesTheMeanKineticTemperatureInCelsius()
+        ' exp(-1000 / (T + 273.15)) of 21.5 and 22.75 averages back to 22.1259 degrees.
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'SUT', 3, 1, 'B', 1, 1", New Object()() {New Object() {0, 0, 380, "Temperature", ""},
+            New Object() {1, 0, 342, "", "TT101"}, New Object() {2, 0, 371, "", ""}}))
+        Assert.Contains("(22.13)", strPage)
+    End Sub
+
+    <Fact>
+    Public Sub CreateReport_KeepsTheCellsOfADatePivotWithFewerRowsThanDates()
+        ' Three date columns, two data rows: the third column is left blank and the Pressure row still prints.
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'DPT', 2, 2, NULL, 0, 3", New Object()() {New Object() {0, 0, 380, "Temperature", ""},
+            New Object() {0, 1, 342, "", "TT101"}, New Object() {1, 0, 380, "Pressure", ""}, New Object() {1, 1, 342, "", "PT102"}}))
+        For Each strText As String In {"Temperature", "Pressure", "21.50", "22.75", "1.25", "1.50"}
+            Assert.Contains("(" & strText & ")", strPage)
+        Next
     End Sub
 
     <Fact>
