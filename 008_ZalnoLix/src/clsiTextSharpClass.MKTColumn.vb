@@ -18,8 +18,10 @@ Partial Public Class clsiTextSharpClass
         ' no cell has RowNo=1, and nothing here catches it.
         MyTempDataTable = MyCellDataTable.Select("RowNo=1", "ColumnNo").CopyToDataTable
         For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
+            If clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).Length = 0 Then Continue For
             MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex).Item("CellId")).CopyToDataTable
             For ControlLoopIndex = 0 To MyControlDataTable.Rows.Count - 1
+                MyControlTagDataTable = Nothing
                 Try
                     strQuery = "ControlId=" & MyControlDataTable.Rows(ControlLoopIndex).Item("ControlId")
 
@@ -54,26 +56,26 @@ Partial Public Class clsiTextSharpClass
                         strLabelText = "MKT Value"
                     Else
                         strColName = GetDataTableColumnName(MyControlTagDataTable.Rows(0), MyMKTDataTable, "S", "")
+                        Dim MyControlMKTDataTable As System.Data.DataTable = MyMKTDataTable
 
                         If strColName <> String.Empty Then
                             Try
-                                ' This replaces MyMKTDataTable itself, so the narrowing carries
-                                ' over to every later control. If no row matches, the error is
-                                ' swallowed and the table is left unfiltered.
-                                MyMKTDataTable = MyMKTDataTable.Select(strColName & " Is Not NULL").CopyToDataTable
+                                ' The narrowing applies to this control only. If no row matches,
+                                ' the error is swallowed and the table is left unfiltered.
+                                MyControlMKTDataTable = MyMKTDataTable.Select(strColName & " Is Not NULL").CopyToDataTable
                             Catch ex As Exception
 
                             End Try
                         End If
                         strColName = GetDataTableColumnName(MyControlTagDataTable.Rows(0), MyMKTDataTable, "E", "")
 
-                        dblTempValue = (From x In MyMKTDataTable Select Convert.ToDouble(x(strColName).ToString().Trim())).Sum().ToString()
+                        dblTempValue = (From x In MyControlMKTDataTable Select Convert.ToDouble(x(strColName).ToString().Trim())).Sum().ToString()
                         ' A sum of zero or less would make the logarithm undefined, so the value
                         ' falls back to 0.
                         If dblTempValue > 0 Then
                             ' Example: a mean of 0.0369 gives -ln = 3.30, then 1000/3.30 = 303.0,
                             ' minus 273 = 30.0.
-                            dblTempValue = -System.Math.Log(dblTempValue / MyMKTDataTable.Rows.Count)
+                            dblTempValue = -System.Math.Log(dblTempValue / MyControlMKTDataTable.Rows.Count)
                             dblTempValue = 1000 / dblTempValue
                             dblTempValue = dblTempValue - 273
                             strLabelText = dblTempValue.ToString()
@@ -95,7 +97,11 @@ Partial Public Class clsiTextSharpClass
                     strLabelText = "MKT Error"
                 End Try
 
-                objPhrase = New Phrase(strLabelText, GetPdfFonts(MyControlTagDataTable.Rows(0).Item("ControlFonts"), MyControlTagDataTable.Rows(0).Item("ControlColor")))
+                If MyControlTagDataTable Is Nothing Then
+                    objPhrase = New Phrase(strLabelText)
+                Else
+                    objPhrase = New Phrase(strLabelText, GetPdfFonts(MyControlTagDataTable.Rows(0).Item("ControlFonts"), MyControlTagDataTable.Rows(0).Item("ControlColor")))
+                End If
                 objParagraph = New Paragraph()
                 objParagraph.Add(objPhrase)
                 objParagraph = ParagraphAlignment(objParagraph, MyTempDataTable.Rows(CellLoopIndex).Item("CellAlignment"))
