@@ -115,13 +115,17 @@ Partial Public Class clsiTextSharpClass
             For Me.LoopIndex1 = 1 To 30
                 If clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") = "B" Or
                     clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") = "BS" Then
-                    MyTempDataTable = MyCellDataTable.Select("RowNo=" & objDataTable.HeaderRows - 1, "ColumnNo").CopyToDataTable
+                    MyTempDataTable = MyCellDataTable.Select("RowNo=" & CInt(MyCellDataTable.Rows(MyCellDataTable.Rows.Count - 1)("RowNo") - clsReports_Tables.Rows(TableIndex)("SummaryTableRows")), "ColumnNo").CopyToDataTable
                 Else
                     MyTempDataTable = MyCellDataTable.Select("RowNo>" & clsReports_Tables.Rows(TableIndex)("SummaryTableRows"), "ColumnNo").CopyToDataTable
                 End If
                 For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
 
-                    MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                    Try
+                        MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                    Catch ex As Exception
+                        Continue For
+                    End Try
 
                     If MyTempDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyTempDataTable.Rows(CellLoopIndex)("ColSpan") Then
                         RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))
@@ -158,7 +162,11 @@ Partial Public Class clsiTextSharpClass
                         If clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") <> "TS" And clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") <> "BS" Then
                             For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
 
-                                MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                                Try
+                                    MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                                Catch ex As Exception
+                                    Continue For
+                                End Try
 
                                 If MyTempDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyTempDataTable.Rows(CellLoopIndex)("ColSpan") Then
                                     RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))
@@ -188,7 +196,11 @@ Partial Public Class clsiTextSharpClass
                         UpdateProgressBar(LoopIndex1, TableDataTable.Rows.Count, objBackgroundWorker)
                         If clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") <> "TS" And clsReports_Tables.Rows(TableIndex)("SummarySectionDisplay") <> "BS" Then
                             For CellLoopIndex = 0 To MyTempDataTable.Rows.Count - 1
-                                MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                                Try
+                                    MyControlDataTable = clsReports_Tables_Cells_Controls.Select("CellId=" & MyTempDataTable.Rows(CellLoopIndex)("CellId")).CopyToDataTable
+                                Catch ex As Exception
+                                    Continue For
+                                End Try
                                 If MyTempDataTable.Rows(CellLoopIndex)("RowSpan") > 0 Or MyTempDataTable.Rows(CellLoopIndex)("ColSpan") Then
                                     RowSpanColSpan_Add_Rows(MyTempDataTable.Rows(CellLoopIndex))
                                 Else

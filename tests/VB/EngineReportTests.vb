@@ -147,6 +147,41 @@ Public Class EngineReportTests
         Next
     End Sub
 
+    Private Shared ReadOnly objSummaryCells As Object()() = {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""},
+        New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}, New Object() {2, 0, 380, "Total", ""}, New Object() {2, 1, 380, "End", ""}}
+
+    <Theory>
+    <InlineData("B")>
+    <InlineData("BS")>
+    Public Sub SummaryTable_PreviewRepeatsTheDataRowAboveABottomSummary(strSummary As String)
+        Dim objPreview As New clsCreateReport
+        objPreview.CreateReport(DefineReport("PDF", Nothing, "'SUT', 3, 2, '" & strSummary & "', 1, 1", objSummaryCells), "P", New System.ComponentModel.BackgroundWorker)
+        Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(modDeclaration.pdfPath).GetPageContent(1))
+        Assert.Contains("(Tag Val)", strPage)
+        Assert.Contains("(Total)", strPage)
+    End Sub
+
+    <Fact>
+    Public Sub SummaryTable_KeepsTheRecordsAfterADataCellWithoutControl()
+        Dim lngReportId As Long = DefineReport("PDF", Nothing, "'SUT', 3, 2, 'B', 1, 1", objSummaryCells)
+        Dim lngCellId As Long = modDeclaration.Reports_Tables_Cells_DT.Select("RowNo=1 AND ColumnNo=1")(0)("CellId")
+        modDeclaration.Reports_Tables_Cells_Controls_DT.Select("CellId=" & lngCellId)(0).Delete()
+        modDeclaration.Reports_Tables_Cells_Controls_DT.AcceptChanges()
+        Assert.Contains("(22.75)", PageText(lngReportId))
+    End Sub
+
+    <Fact>
+    Public Sub Last24HourControl_ShowsAnErrorForATagNoLongerConfigured()
+        Dim lngReportId As Long = DefineReport("PDF")
+        Dim lngCellId As Long = modDeclaration.Reports_Tables_Cells_DT.Select("RowNo=1 AND ColumnNo=1")(0)("CellId")
+        Dim drControl As DataRow = modDeclaration.Reports_Tables_Cells_Controls_DT.Select("CellId=" & lngCellId)(0)
+        drControl("ControlType") = ControlTypes.Last_24Hour_Min_Value
+        modDeclaration.Reports_Tables_Cells_Controls_Tags_DT.Select("ControlId=" & drControl("ControlId"))(0)("TagConfigId") = 9999
+        Dim strPage As String = PageText(lngReportId)
+        Assert.Contains("(22.75)", strPage)
+        Assert.Contains("(Tag Val Error)", strPage)
+    End Sub
+
     <Fact>
     Public Sub EvalProvider_GroupsEqualRankedOperatorsLeftToRight()
         Dim objEval As New EvalProvider
