@@ -131,7 +131,7 @@ Partial Public Class clsiTextSharpClass
 
                                 ' Placeholder replacement only runs when no column matched and
                                 ' field 6 is OPCGOOD in any letter case.
-                                FormulaInputValue = FormulaInputValue.Replace("OPCGOOD", strValue).Replace("OpcGood", strValue).Replace("opcGood", strValue).Replace("Opcgood", strValue).Replace("OPCgood", strValue).Replace("OPCGood", strValue)
+                                FormulaInputValue = Microsoft.VisualBasic.Strings.Replace(FormulaInputValue, "OPCGOOD", strValue, 1, -1, CompareMethod.Text)
 
                                 If strFormulaArray(8).ToUpper.Contains("{TAGVALUE}") Then
                                     FormulaInputValue = FormulaInputValue.Replace("{TAGVALUE}", strValue).Replace("{TagValue}", strValue).Replace("{tagvalue}", strValue).Replace("{tagValue}", strValue).Replace("{Tagvalue}", strValue)
@@ -170,6 +170,7 @@ Partial Public Class clsiTextSharpClass
 
                             End If
                         Catch ex As Exception
+                            WriteErrorLogFile("ExecuteFormula OldValue TagConfigId:-" & strFormulaArray(2) & vbCrLf & ex.Message)
                         End Try
 
                     End If
