@@ -262,7 +262,7 @@ Partial Public Class clsiTextSharpClass
                     Catch ex As Exception
                         WriteErrorLogFile("Graph_Create_Bar_Chart(0)" & vbNewLine & ex.Message)
                         strLabelText = ("Tag Val Error")
-                        Exit Function
+                        Return strLabelText
                     End Try
                 End If
             ElseIf intControlType = ControlTypes.Min_Value Or intControlType = ControlTypes.Max_Value Or intControlType = ControlTypes.Avg_Value Or intControlType = ControlTypes.Sum_Value Or intControlType = ControlTypes.Count_Value Then
