@@ -46,9 +46,9 @@ Partial Public Class clsiTextSharpClass
         LocalTempCell = New PdfPCell
         LocalTempCell.AddElement(objParagraph)
         LocalTempCell.Border = 0
-        LocalTempTable.AddCell(LocalTempCell)
         LocalTempCell.HorizontalAlignment = iTextSharp.text.Rectangle.ALIGN_LEFT
         LocalTempCell.VerticalAlignment = PdfPCell.ALIGN_MIDDLE
+        LocalTempTable.AddCell(LocalTempCell)
 
         objImage = iTextSharp.text.Image.GetInstance(objTemplate)
         objImage.Border = iTextSharp.text.Rectangle.NO_BORDER
