@@ -1786,7 +1786,8 @@ NextLineOfCode:
             End If
 
         Catch ex As Exception
-
+            intTableCols = -1
+            WriteErrorLogFile("TableCell_TagConfigId:- " & ex.Message)
         End Try
     End Sub
 

@@ -317,7 +317,7 @@ Partial Public Class clsiTextSharpClass
                 ' Each entry needs at least four pipe-separated fields. Field 2 is compared with
                 ' this table's TableId, field 0 feeds the column filter, and field 3 feeds the
                 ' control or graph tag filter. An entry with fewer fields throws and the catch
-                ' ends the scan. intTableCols then stays -1 unless an earlier entry matched.
+                ' ends the scan; the catch logs it and sets intTableCols back to -1.
                 strFormulaArray = strTemp(LoopIndex4).Split("|")                                          ' TagConfigId|Col No|Table Id
                 If strFormulaArray(2) = clsReports_Tables.Rows(TableIndex).Item("TableId") Then
                     If strTempString <> String.Empty Then strTempString += ","
@@ -401,7 +401,7 @@ Partial Public Class clsiTextSharpClass
                 ' This replaces the cell set loaded by the constructor for the whole instance.
                 ' CreateTable and any later table built by this object see only the cells of the
                 ' tables the query returned. CopyToDataTable throws when nothing matches; the
-                ' catch absorbs it and intTableCols stays 1.
+                ' catch logs it and sets intTableCols back to -1.
                 clsReports_Tables_Cells = Reports_Tables_Cells_DT.Select(strQuery).CopyToDataTable
                 MyTempDataTable = clsReports_Tables_Cells.DefaultView.ToTable(True, "ColumnNo")
                 ' The column count is the number of distinct ColumnNo values left; for example,
@@ -412,6 +412,8 @@ Partial Public Class clsiTextSharpClass
                 intTableCols = 1
             End If
         Catch ex As Exception
+            intTableCols = -1
+            WriteErrorLogFile("TableCell_TagConfigId:- " & ex.Message)
         End Try
     End Sub
 #End Region
