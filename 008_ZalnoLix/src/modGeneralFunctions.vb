@@ -144,7 +144,7 @@ Public Module modGeneralFunctions
         Dim dsValue As DataSet
         Dim dtRow As DataRow
         Try
-            dsValue = GetSQLLiteDataSet(strQuery, strConfigDBName)
+            dsValue = GetSQLLiteDataSet(strQuery, strActiveDb)
             If IsNothing(dsValue) Then Return
             dtRow = dsValue.Tables(0).NewRow()
             ' The placeholder row takes value 0, so 0 must not be a real key. The query must
@@ -304,6 +304,11 @@ Public Module modGeneralFunctions
         Catch ex As Exception
             UpdateScheduleLog("CSVToDataTable:- " & ex.Message)
             GoTo CleanUp1
+        Finally
+            If objStreamReader IsNot Nothing Then
+                objStreamReader.Close()
+                objStreamReader = Nothing
+            End If
         End Try
 CleanUp1:
     End Function
@@ -329,10 +334,10 @@ CleanUp1:
         Dim SplitResult As String()
 
         Dim indexer As Integer = 0
-        ' If the first character of the CSV line is a comma (,)
+        ' If the CSV line starts with the delimiter
         ' add an empty match because the regex will not catch
         ' the first empty entry
-        If csvText Like ",*" Then
+        If Not String.IsNullOrEmpty(delimiter) AndAlso csvText.StartsWith(delimiter, StringComparison.Ordinal) Then
             ReDim Preserve SplitResult(indexer)
             SplitResult(indexer) = ""
             indexer += 1
