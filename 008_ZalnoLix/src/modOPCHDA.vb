@@ -4,6 +4,7 @@ Imports Opc.Ua
 Imports AldeBex_Functions.modGeneralFunctions
 Imports System.Security.AccessControl
 Imports System.Security.Principal
+Imports System.Collections.Generic
 
 ''' <summary>
 ''' Module-level state is shared by every caller: one HDA server connection, plus the column list,
@@ -43,6 +44,8 @@ Public Module modOPCHDA
             HDA_WinCCOPCServer.Connect()
             strResult = "OK"
         Catch ex As Exception
+            If Not HDA_WinCCOPCServer Is Nothing Then HDA_WinCCOPCServer.Dispose()
+            If Not HDA_COMFactory Is Nothing Then HDA_COMFactory.Dispose()
             strResult = ex.Message
         End Try
         Return strResult
@@ -62,6 +65,7 @@ Public Module modOPCHDA
         Try
             If IsNothing(HDA_WinCCOPCServer) = False Then
                 If HDA_WinCCOPCServer.IsConnected = True Then
+                    ReleaseAllItems()
                     ' One more slot than there are tags, so strErrorTag(0) exists even for an
                     ' empty tag list. It stays Nothing only when no tag failed.
                     ReDim strErrorTag(strTagPath.Length)
@@ -151,6 +155,7 @@ Public Module modOPCHDA
                         ' branch returns before reaching it.
                         HDA_WinCCOPCServer.ReleaseItems(ItemsList)
                     Else
+                        ReleaseAllItems()
                         Return Nothing
                     End If
                 End If
@@ -170,5 +175,18 @@ Public Module modOPCHDA
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Releases every item currently held in the server's item collection.
+    ''' </summary>
+    Private Sub ReleaseAllItems()
+        Dim lstItems As New List(Of Opc.ItemIdentifier)
+        For Each iItem As Opc.ItemIdentifier In HDA_WinCCOPCServer.Items
+            lstItems.Add(iItem)
+        Next
+        If lstItems.Count > 0 Then
+            HDA_WinCCOPCServer.ReleaseItems(lstItems.ToArray())
+        End If
     End Sub
 End Module
