@@ -85,8 +85,8 @@ SELECT DISTINCT TagConfigId from Reports_Tables_Cells_Controls_Tags_Graph WHERE 
         End If
     End Function
     ''' <summary>
-    ''' Returns 1 when auditing is off, meaning AuditLog is empty or "N". Otherwise it returns 0
-    ''' whether or not the insert succeeded. Single quotes are doubled so the text values stay
+    ''' Returns 1 when auditing is off, meaning AuditLog is empty or "N". Otherwise it returns 0,
+    ''' or -1 when the insert failed. Single quotes are doubled so the text values stay
     ''' inside their SQL literals.
     ''' </summary>
     Public Function UpdateUserAuditTrail(intUserId As Integer, strLoginName As String, strUserName As String, strEventParameter As String, strOldVal As String, strNewVal As String, strComments As String) As Integer
@@ -94,9 +94,9 @@ SELECT DISTINCT TagConfigId from Reports_Tables_Cells_Controls_Tags_Graph WHERE 
             If ApplicationSetup_DT.Rows(0)("AuditLog") & "" = String.Empty Or ApplicationSetup_DT.Rows(0)("AuditLog") & "" = "N" Then Return 1
             strQuery = "INSERT INTO Log_Audit(LogDate,UserId,LoginName,UserName,Parameter,OldValue,NewValue,Comments)"
             strQuery &= "VALUES('" & TranslateDateTime(Now()) & "'," & intUserId & ", '" & Replace(strLoginName, "'", "''") & "','" & Replace(strUserName, "'", "''") & "','" & Replace(strEventParameter, "'", "''") & "','" & Replace(strOldVal, "'", "''") & "','" & Replace(strNewVal, "'", "''") & "','" & Replace(strComments, "'", "''") & "')"
-            InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True)
+            If InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True) = 0 Then Return -1
         Catch ex As Exception
-
+            Return -1
         End Try
     End Function
     Public Sub GetLogSQLConnectionString()
