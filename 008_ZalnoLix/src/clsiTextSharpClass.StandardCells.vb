@@ -87,15 +87,17 @@ Partial Public Class clsiTextSharpClass
                             strQuery += " AND TagConfigId='" & TableDataTableRow("TagConfigId") & "'"
                         End If
                         If MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.ReportTag_Multiple And ReportDisplayFormat = "P" Then
-                            MyControlTagDataRow = clsReports_Tables_Cells_Controls_Tags.Select(strQuery, String.Empty).First.ItemArray
+                            MyControlTagDataRow = clsReports_Tables_Cells_Controls_Tags.Select(strQuery, String.Empty).Take(1).ToArray()
                         Else
                             MyControlTagDataRow = clsReports_Tables_Cells_Controls_Tags.Select(strQuery, String.Empty)
                         End If
 
-                        ' If the fallback also finds nothing, MyControlTagDataTable keeps the rows
-                        ' from the previous control or call.
+                        ' If the fallback also finds nothing, MyControlTagDataTable is left empty
+                        ' and the control is skipped.
                         If MyControlTagDataRow.Length > 0 Then
                             MyControlTagDataTable = MyControlTagDataRow.CopyToDataTable()
+                        Else
+                            MyControlTagDataTable = clsReports_Tables_Cells_Controls_Tags.Clone()
                         End If
                     End If
                 Catch ex As Exception
@@ -152,7 +154,7 @@ Partial Public Class clsiTextSharpClass
                 End If
                 ' Only the first matching setting row decides visibility and supplies every
                 ' setting used below.
-                If CInt(MyControlTagDataTable.Rows(0).Item("ControlVisibility")) = 1 Then
+                If MyControlTagDataTable.Rows.Count > 0 AndAlso CInt(MyControlTagDataTable.Rows(0).Item("ControlVisibility")) = 1 Then
                     TempPdfCell = New PdfPCell
                     TempPdfCell.Border = 0
                     If MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.LeftLogo Or MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.RightLogo Then
@@ -173,7 +175,7 @@ Partial Public Class clsiTextSharpClass
                             TableAlignment(LocalTempTable, MyCellDataRow("CellAlignment"))
                         End If
                     ElseIf MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.Graph Then
-                        If MyControlTagDataTable.Rows(ControlLoopIndex).Item("GraphType") = "L" Then
+                        If MyControlTagDataTable.Rows(0).Item("GraphType") = "L" Then
                             If MyControlDataTable.Rows.Count = 1 Then
                                 objPdfCell.AddElement(Graph_Create_Line_Chart(MyControlTagDataTable.Rows(0), MyCellDataRow, TableDataTable))
                             Else
@@ -326,7 +328,7 @@ Partial Public Class clsiTextSharpClass
                                             strTempString = MyFormulaDataTable.Rows(0)(strTemp(0))
                                         Catch ex1 As Exception
                                             strTempString = "{" & strTemp(0) & "}"
-                                            WriteErrorLogFile("FormulaField" + ex.Message)
+                                            WriteErrorLogFile("FormulaField" + ex1.Message)
                                         End Try
                                     End Try
                                     If strTemp.Length >= 2 Then
@@ -383,6 +385,7 @@ Partial Public Class clsiTextSharpClass
             ' The nested table is used only when the cell has more than one control and more than
             ' one of them is visible.
             If MyControlDataTable.Rows.Count > 1 AndAlso intVisibleControl > 1 Then
+                TempPdfTable.CompleteRow()
                 objPdfCell.AddElement(TempPdfTable)
             End If
 
