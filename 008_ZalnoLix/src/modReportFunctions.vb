@@ -227,10 +227,11 @@ Public Module modReportFunctions
             End If
             ' The System.Drawing style integer is passed straight through; its bold, italic,
             ' underline and strikeout bits match iText's font style bits. Any failure, such as a
-            ' bad color string, returns Nothing.
-            objFont = FontFactory.GetFont(objSystemFont.FontFamily.ToString, objSystemFont.Size, objSystemFont.Style, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
+            ' bad color string, is logged and gives Arial 9.75.
+            objFont = FontFactory.GetFont(objSystemFont.FontFamily.Name, objSystemFont.Size, objSystemFont.Style, New BaseColor(FontColor.R, FontColor.G, FontColor.B))
         Catch sysex As Exception
-
+            WriteErrorLogFile("GetPdfFonts" & vbCrLf & sysex.Message)
+            objFont = FontFactory.GetFont("Arial", 9.75F)
         End Try
         GetPdfFonts = objFont
     End Function
@@ -349,7 +350,7 @@ Public Module modReportFunctions
             If MyDataTable_1 IsNot Nothing Then MyDataTable_1.Dispose()
             If MyDataTable_2 IsNot Nothing Then MyDataTable_2.Dispose()
         Catch ex As Exception
-
+            WriteErrorLogFile("CreateTable" & vbCrLf & ex.Message)
         End Try
         Return objTable
     End Function
@@ -414,6 +415,7 @@ Public Module modReportFunctions
 
                     If objNewTable IsNot Nothing Then
                         objPdfCell.AddElement(objNewTable)
+                        objNewTable = Nothing
                     Else
                         objParagraph = New Paragraph
                         objParagraph.Add(objPhrase)
@@ -438,7 +440,7 @@ Public Module modReportFunctions
             objPdfCell.Border = MyDataRow("CellBorder")
 
             ' CellPadding holds left, top, right and bottom separated by commas. Fewer than four
-            ' parts throws, and the whole cell becomes Nothing.
+            ' parts throws; the error is logged and the cell keeps what was built so far.
             If New Padding(MyDataRow("CellPadding")).All Then
                 objPdfCell.PaddingLeft = MyDataRow("CellPadding").ToString.Split(",")(0)
                 objPdfCell.PaddingTop = MyDataRow("CellPadding").ToString.Split(",")(1)
@@ -462,7 +464,7 @@ Public Module modReportFunctions
             If MyDataRow("ColSpan") > 0 Then objPdfCell.Colspan = Val(MyDataRow("ColSpan"))
             If MyDataRow("RowSpan") > 0 Then objPdfCell.Rowspan = Val(MyDataRow("RowSpan"))
         Catch ex As Exception
-            objPdfCell = Nothing
+            WriteErrorLogFile("CreatePDFCell" & vbCrLf & ex.Message)
         End Try
         Return objPdfCell
     End Function
@@ -670,7 +672,7 @@ Public Module modReportFunctions
         If strPaperSize = "DEMY_QUARTO" Then GetPaperSize = New Rectangle(620, 782)
         If strPaperSize = "EXECUTIVE" Then GetPaperSize = PageSize.EXECUTIVE
         If strPaperSize = "FLSA" Then GetPaperSize = PageSize.FLSA
-        If strPaperSize = "FLSE" Then GetPaperSize = PageSize.FLSA
+        If strPaperSize = "FLSE" Then GetPaperSize = PageSize.FLSE
         If strPaperSize = "HALFLETTER" Then GetPaperSize = PageSize.HALFLETTER
         If strPaperSize = "LEDGER" Then GetPaperSize = PageSize.LEDGER
         If strPaperSize = "LEGAL" Then GetPaperSize = PageSize.LEGAL
@@ -803,13 +805,12 @@ Public Module modReportFunctions
 
     ''' <summary>
     ''' The strType argument is ignored and recomputed from the format. More than three parts
-    ''' separated by / space - . or : gives date and time. Otherwise a first part containing dd
-    ''' gives date only, and anything else is treated as time only, so a format starting with MM
-    ''' yields a time string.
+    ''' separated by / space - . or : gives date and time. Otherwise a first part containing dd,
+    ''' MM or a year gives date only, and anything else is treated as time only.
     ''' </summary>
     Public Function FormatDateTime(ByVal strValue As Object, Optional ByVal strDateFormat As String = "", Optional ByVal strType As String = "DTT") As String
         Dim strRetValue As String = String.Empty
-        If IsDBNull(strValue) Then strRetValue = "NUll"
+        If IsDBNull(strValue) Then Return "NUll"
         strRetValue = TranslateDateTime(strValue)
         strValue = TranslateDateTime(strValue)
 
@@ -818,7 +819,7 @@ Public Module modReportFunctions
         If strSplit.Length > 3 Then
             strType = "DTT"
         Else
-            If InStr(strSplit(0), "DD") Or InStr(strSplit(0), "dd") Then
+            If InStr(strSplit(0), "DD") Or InStr(strSplit(0), "dd") Or InStr(strSplit(0), "MM") Or InStr(strSplit(0), "y") Or InStr(strSplit(0), "Y") Then
                 strType = "DT"
             Else
                 strType = "TT"
@@ -973,17 +974,7 @@ Public Module modReportFunctions
         If months = 0 AndAlso years = 0 Then
             days = span.Days
         Else
-            Dim onlyD1 = New DateTime(d1.Year, d1.Month, d1.Day)
-            Dim onlyD2 = New DateTime(d2.Year, d2.Month, d2.Day)
-            Dim cycles As Integer = (onlyD1 - onlyD2).TotalDays
-
-            If cycles > span.Days Then
-                cycles = (onlyD1.AddMonths(-1) - onlyD2).TotalDays
-            End If
-
-            days = span.Days - cycles
-
-
+            days = (d1 - d2.AddMonths(years * 12 + months)).Days
         End If
         ' Get the time difference
         hours = span.Hours

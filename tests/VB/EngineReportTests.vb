@@ -183,6 +183,29 @@ Public Class EngineReportTests
     End Sub
 
     <Fact>
+    Public Sub CreateReport_SkipsAControlThatHasNoSettings()
+        ' A second label in the Temperature header cell with no Reports_Tables_Cells_Controls_Tags row.
+        Dim lngReportId As Long = DefineReport("PDF")
+        Dim drCell As DataRow = modDeclaration.Reports_Tables_Cells_DT.Select("RowNo=0 AND ColumnNo=0")(0)
+        Insert("INSERT INTO Reports_Tables_Cells_Controls (CellId, ReportId, ControlType) VALUES (" & drCell("CellId") & ", " & lngReportId & ", 380)")
+        modDeclaration.Reports_Tables_Cells_Controls_DT = modSQLite.GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls where ReportId=" & lngReportId, modDeclaration.strConfigDBName, False)
+        Dim objReport As New clsCreateReport_1_1
+        objReport.CreateReport(lngReportId, "R", New System.ComponentModel.BackgroundWorker, True)
+
+        Dim strPage As String = Text.Encoding.ASCII.GetString(New iTextSharp.text.pdf.PdfReader(modDeclaration.pdfPath).GetPageContent(1))
+        Assert.Equal(1, Text.RegularExpressions.Regex.Matches(strPage, "\(Temperature\)").Count)
+    End Sub
+
+    <Fact>
+    Public Sub ReportFunctions_FormatDatesPageSizesAndFontsAsConfigured()
+        Assert.Equal("2024-01-05", modReportFunctions.FormatDateTime("2024-01-05 10:20:30", "yyyy-MM-dd"))
+        Assert.Equal("01/05/2024", modReportFunctions.FormatDateTime("2024-01-05 10:20:30", "MM/dd/yyyy"))
+        Assert.Equal(648.0F, modReportFunctions.GetPaperSize("FLSE").Width)
+        ' A custom colour as the designer stores it: the Color.Name of an ARGB colour.
+        Assert.NotNull(modReportFunctions.GetPdfFonts("Arial, 9pt", "ff804000"))
+    End Sub
+
+    <Fact>
     Public Sub EvalProvider_GroupsEqualRankedOperatorsLeftToRight()
         Dim objEval As New EvalProvider
         Assert.Equal(3.0, objEval.Eval("8-3-2"))
