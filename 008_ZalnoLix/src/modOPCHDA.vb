@@ -4,7 +4,6 @@ Imports Opc.Ua
 Imports AldeBex_Functions.modGeneralFunctions
 Imports System.Security.AccessControl
 Imports System.Security.Principal
-Imports System.Collections.Generic
 
 ''' <summary>
 ''' Module-level state is shared by every caller: one HDA server connection, plus the column list,
