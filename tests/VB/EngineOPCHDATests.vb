@@ -27,22 +27,4 @@ Public Class EngineOPCHDATests
         Assert.Equal("1.5", dtPivot.Rows(0)("[9]"))
     End Sub
 
-    <Fact>
-    Public Sub ReadTagValue_AfterAnUnknownTag_ReadsOnTheSameConnection()
-        File.WriteAllLines(Path.Combine(TestHome.Prepare(), "ProcessData.csv"), {"TagName,TimeStamp,Value,Quality", "TT101,2024-01-05 10:00:00,20,Good"})
-        Dim dtTags As New DataTable
-        dtTags.Columns.Add("TagConfigId", GetType(Long))
-        dtTags.Columns.Add("TagPath")
-        dtTags.Rows.Add(7L, "TT101")
-        dtTags.Rows.Add(11L, "FT103")
-        Dim objHDA As New clsOPCHDA
-        Dim objServer As Opc.Hda.Server = objHDA.ConnectOPCServer("opchda://localhost/Plant", False)
-        Assert.Null(objHDA.ReadTagValue(dtTags, "2024-01-05 10:00:00", "2024-01-05 10:01:00", 60, objServer, Nothing, "", False))
-        dtTags.Rows.RemoveAt(1)
-
-        Dim dtValues As DataTable = objHDA.ReadTagValue(dtTags, "2024-01-05 10:00:00", "2024-01-05 10:01:00", 60, objServer, Nothing, "", False)
-
-        Assert.Equal("20", dtValues.Rows(0)("TagValue"))
-    End Sub
-
 End Class

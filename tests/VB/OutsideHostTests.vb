@@ -55,6 +55,9 @@ Public Class OutsideHostTests
 
         Assert.Null(dtValues)
         Assert.Equal("TAG IS INVALID FT103", strError)
+        ' The refused read leaves no item on the server, so the next read on the same connection works.
+        dtTags.Rows.RemoveAt(2)
+        Assert.Equal("20", objHDA.ReadTagValue(dtTags, "2024-01-05 10:00:00", "2024-01-05 10:02:00", 60, objServer, Nothing, "", False).Select("TagConfigId=7")(0)("TagValue"))
     End Sub
 
     <Fact>

@@ -123,26 +123,15 @@ Public Class SourcesTests
         frmOPC.cmdConnectivity.PerformClick()
         AldeBexUi.Pump()
         Assert.Equal("OPC SERVER CONNECTED SUCCESSFULLY", AldeBexUi.Messages.Last)
+        ' Each check asks once whether to trust the server's certificate.
+        frmOPC.cmdConnectivity.PerformClick()
+        AldeBexUi.Pump()
+        Assert.Equal(2, AldeBexUi.Messages.Where(Function(m) m.StartsWith("The server certificate could not be validated: CN=ProcessData")).Count)
 
         frmOPC.txtOPCAlias.Text = "Plant UA"
         frmOPC.cmbBadQuality.SelectedIndex = 0
         Save(frmOPC)
         Assert.Equal("opc.tcp://localhost:4840/", AldeBexUi.Query("Select SourceServer From Source_Config Where SourceType='OPC UA' And SourceAlias='Plant UA'").Rows(0)(0))
-        frmOPC.Close()
-    End Sub
-
-    <Fact>
-    Public Sub OPCConfig_AsksOncePerConnectBeforeTrustingTheUAServerCertificate()
-        Start()
-        File.WriteAllLines(Path.Combine(Application.StartupPath, "ProcessData.csv"), {"TT101,2024-01-05 10:00:00,20,Good"})
-        Dim frmOPC As AldeBex.OPC_Config = AldeBexUi.OpenMenu("OPC_Config")
-        frmOPC.cmbSourceType.SelectedItem = "OPC UA"
-        frmOPC.txtOPCServer.Text = "opc.tcp://localhost:4840/"
-        frmOPC.cmdConnectivity.PerformClick()
-        AldeBexUi.Pump()
-        frmOPC.cmdConnectivity.PerformClick()
-        AldeBexUi.Pump()
-        Assert.Equal(2, AldeBexUi.Messages.Where(Function(m) m.StartsWith("The server certificate could not be validated: CN=ProcessData")).Count)
         frmOPC.Close()
     End Sub
 
