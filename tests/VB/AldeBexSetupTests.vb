@@ -99,8 +99,7 @@ Public Class AldeBexSetupTests
         Dim grdRow = frmRights.grdAccess.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("MenuName").Value & "" = "Shift Master")
         grdRow.Cells("MenuShowRight").Value = False
         frmRights.cmdUpdate.PerformClick()
-        Dim strMenu As String = AldeBex.modFunctions.ProjectAccess_ListData(1)
-        Dim dtMenu As DataTable = AldeBexUi.Query(strMenu)
+        Dim dtMenu As DataTable = AldeBexUi.Query(AldeBex.modFunctions.ProjectAccess_ListData(1))
         Assert.Equal("False", dtMenu.Select("MenuCommand='Shift_Master'")(0)("MenuShowRight"))
         Assert.Equal("True", dtMenu.Select("MenuCommand='Units'")(0)("MenuShowRight"))
     End Sub
