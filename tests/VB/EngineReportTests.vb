@@ -29,7 +29,7 @@ Public Class EngineReportTests
         Dim lngReportId As Long = Insert("INSERT INTO Reports (ReportName, ReportAlias, ReportCode, ReportType, PageMarigns, PageSize, ReportOutput) VALUES ('Plant Log', 'Plant Log', 'PL-1', 'DL', '20,20,20,20', 'A4', '" & strOutput & "')")
         ' strTable: TableType, TableRows, TableCols, SummarySectionDisplay, SummaryTableRows, PivotDateCols.
         Dim lngTableId As Long = Insert("INSERT INTO Reports_Tables (ReportId, TableNo, ReportSection, TableSrNo, TablePadding, TableAlignment, CustomFunction, TableType, TableRows, TableCols, SummarySectionDisplay, SummaryTableRows, PivotDateCols) VALUES (" & lngReportId & ", 1, 'DS', 1, '2', 1, '', " & strTable & ")")
-        For Each objCell As Object() In If(objCells, New Object()() {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""}, New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}})
+        For Each objCell As Object() In If(objCells, New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""}, New Object() {0, 1, Control_Type.TextLabel, "Pressure", ""}, New Object() {1, 0, Control_Type.TagId, "", "TT101"}, New Object() {1, 1, Control_Type.TagId, "", "PT102"}})
             Dim lngCellId As Long = Insert("INSERT INTO Reports_Tables_Cells (TableId, ReportId, RowNo, RowSpan, ColumnNo, ColSpan, CellBgColor, CellBorder, CellAlignment, CellWidth, CellHeight, CellPadding, ControlAlignment, CellRotation) VALUES (" & lngTableId & ", " & lngReportId & ", " & objCell(0) & ", 0, " & objCell(1) & ", 0, 'White', 15, 32, 40, 0, '2,2,2,2', 32, 0)")
             Dim lngControlId As Long = Insert("INSERT INTO Reports_Tables_Cells_Controls (CellId, ReportId, ControlType) VALUES (" & lngCellId & ", " & lngReportId & ", " & objCell(2) & ")")
             Dim strTagConfigId As String = "NULL"
@@ -120,8 +120,8 @@ Public Class EngineReportTests
 
     <Fact>
     Public Sub CreateReport_SuppressesOnlyTheMarkedRowOfAStandardTable()
-        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'STD', 3, 2, NULL, 0, 1", New Object()() {New Object() {0, 0, 380, "A", ""}, New Object() {0, 1, 380, "B", ""},
-            New Object() {1, 0, 380, "{SUPRESSROW}", ""}, New Object() {1, 1, 380, "C", ""}, New Object() {2, 0, 380, "D", ""}, New Object() {2, 1, 380, "E", ""}}))
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'STD', 3, 2, NULL, 0, 1", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "A", ""}, New Object() {0, 1, Control_Type.TextLabel, "B", ""},
+            New Object() {1, 0, Control_Type.TextLabel, "{SUPRESSROW}", ""}, New Object() {1, 1, Control_Type.TextLabel, "C", ""}, New Object() {2, 0, Control_Type.TextLabel, "D", ""}, New Object() {2, 1, Control_Type.TextLabel, "E", ""}}))
         For Each strText As String In {"A", "B", "D", "E"}
             Assert.Contains("(" & strText & ")", strPage)
         Next
@@ -132,23 +132,23 @@ Public Class EngineReportTests
     <Fact>
     Public Sub CreateReport_SummarisesTheMeanKineticTemperatureInCelsius()
         ' exp(-1000 / (T + 273.15)) of 21.5 and 22.75 averages back to 22.1259 degrees.
-        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'SUT', 3, 1, 'B', 1, 1", New Object()() {New Object() {0, 0, 380, "Temperature", ""},
-            New Object() {1, 0, 342, "", "TT101"}, New Object() {2, 0, 371, "", ""}}))
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'SUT', 3, 1, 'B', 1, 1", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""},
+            New Object() {1, 0, Control_Type.TagId, "", "TT101"}, New Object() {2, 0, Control_Type.MKTValue, "", ""}}))
         Assert.Contains("(22.13)", strPage)
     End Sub
 
     <Fact>
     Public Sub CreateReport_KeepsTheCellsOfADatePivotWithFewerRowsThanDates()
         ' Three date columns, two data rows: the third column is left blank and the Pressure row still prints.
-        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'DPT', 2, 2, NULL, 0, 3", New Object()() {New Object() {0, 0, 380, "Temperature", ""},
-            New Object() {0, 1, 342, "", "TT101"}, New Object() {1, 0, 380, "Pressure", ""}, New Object() {1, 1, 342, "", "PT102"}}))
+        Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'DPT', 2, 2, NULL, 0, 3", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""},
+            New Object() {0, 1, Control_Type.TagId, "", "TT101"}, New Object() {1, 0, Control_Type.TextLabel, "Pressure", ""}, New Object() {1, 1, Control_Type.TagId, "", "PT102"}}))
         For Each strText As String In {"Temperature", "Pressure", "21.50", "22.75", "1.25", "1.50"}
             Assert.Contains("(" & strText & ")", strPage)
         Next
     End Sub
 
-    Private Shared ReadOnly objSummaryCells As Object()() = {New Object() {0, 0, 380, "Temperature", ""}, New Object() {0, 1, 380, "Pressure", ""},
-        New Object() {1, 0, 342, "", "TT101"}, New Object() {1, 1, 342, "", "PT102"}, New Object() {2, 0, 380, "Total", ""}, New Object() {2, 1, 380, "End", ""}}
+    Private Shared ReadOnly objSummaryCells As Object()() = {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""}, New Object() {0, 1, Control_Type.TextLabel, "Pressure", ""},
+        New Object() {1, 0, Control_Type.TagId, "", "TT101"}, New Object() {1, 1, Control_Type.TagId, "", "PT102"}, New Object() {2, 0, Control_Type.TextLabel, "Total", ""}, New Object() {2, 1, Control_Type.TextLabel, "End", ""}}
 
     <Theory>
     <InlineData("B")>
