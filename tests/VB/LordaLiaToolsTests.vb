@@ -243,10 +243,10 @@ Public Class LordaLiaToolsTests
     Public Sub AutoReportViewer_ListsSearchesAndDeletesTheReportFolder()
         AldeBexUi.Prepare()
         Dim strRoot As String = Root("Reports")
-        Dim strMonth As String = Path.Combine(strRoot, "Data_Log", "Line_1")
-        Directory.CreateDirectory(strMonth)
+        Dim strUnitFolder As String = Path.Combine(strRoot, "Data_Log", "Line_1")
+        Directory.CreateDirectory(strUnitFolder)
         For Each strFile As String In {"Log_01012024.pdf", "Log_02012024.pdf", "Log_03012024.pdf"}
-            File.WriteAllText(Path.Combine(strMonth, strFile), "%PDF")
+            File.WriteAllText(Path.Combine(strUnitFolder, strFile), "%PDF")
         Next
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("UPDATE ApplicationSetup SET FilePath='" & strRoot & "'", "Config_DB.db", False)
 
@@ -268,7 +268,7 @@ Public Class LordaLiaToolsTests
             objRow.Cells("checkBoxColumn").Value = objRow.Cells(0).Value <> "Log_02012024.pdf"
         Next
         frmViewer.btnDelete.PerformClick()
-        Assert.Equal({"Log_02012024.pdf"}, Directory.GetFiles(strMonth).Select(Function(f) Path.GetFileName(f)).ToArray)
+        Assert.Equal({"Log_02012024.pdf"}, Directory.GetFiles(strUnitFolder).Select(Function(f) Path.GetFileName(f)).ToArray)
         Assert.Equal(1, frmViewer.dgvFileDtl.Rows.Count)
         frmViewer.Hide()
         frmViewer.Dispose()
