@@ -91,7 +91,7 @@ Public Class TorreNia
 
                     ' The part before | must convert to an Integer; otherwise the catch returns
                     ' the sorted source.
-                    Dim inti As Integer = strCustPara.Split("|")(0)
+                    Dim intDelaySec As Integer = strCustPara.Split("|")(0)
                     Targetdt = Sourcedt.Clone
                     Dim ObjTime As Date
                     Dim row As DataRow
@@ -100,7 +100,7 @@ Public Class TorreNia
                             ' Example: a change at 10:00:00 with 5 seconds looks for the row at
                             ' 10:00:05. Without an exact row nothing is added, and the next row
                             ' with the same value is tried.
-                            ObjTime = DateAdd(DateInterval.Second, inti, Convert.ToDateTime(Sourcedt.Rows(i)("LogDateTime")))
+                            ObjTime = DateAdd(DateInterval.Second, intDelaySec, Convert.ToDateTime(Sourcedt.Rows(i)("LogDateTime")))
                             row = Sourcedt.Select("LogDateTime='" + ObjTime + "'").FirstOrDefault()
                             If row Is Nothing = False Then
                                 Targetdt.ImportRow(row)
