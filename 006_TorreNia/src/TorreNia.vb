@@ -2326,12 +2326,12 @@ Public Class TorreNia
         Dim ReturnTable As DataTable = Nothing
         Try
             If strRenameType = "T" Then
-                For str As Integer = 1 To dt.Columns.Count - 1
-                    dt.Columns(str).ColumnName = "TId_" + dt.Columns(str).ColumnName.Replace("[", String.Empty).Replace("]", String.Empty).ToString()
+                For intCol As Integer = 1 To dt.Columns.Count - 1
+                    dt.Columns(intCol).ColumnName = "TId_" + dt.Columns(intCol).ColumnName.Replace("[", String.Empty).Replace("]", String.Empty).ToString()
                 Next
             ElseIf strRenameType = "A" Then
-                For str As Integer = 1 To dt.Columns.Count - 1
-                    dt.Columns(str).ColumnName = dt.Columns(str).ColumnName.Replace("TId_", "[") + "]".ToString()
+                For intCol As Integer = 1 To dt.Columns.Count - 1
+                    dt.Columns(intCol).ColumnName = dt.Columns(intCol).ColumnName.Replace("TId_", "[") + "]".ToString()
                 Next
             End If
         Catch ex As Exception
