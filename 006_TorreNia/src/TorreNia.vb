@@ -141,7 +141,7 @@ Public Class TorreNia
             If Not Sourcedt Is Nothing Then
                 If Sourcedt.Rows.Count > 0 Then
                     Try
-                        Dim ErrorDesc As String = String.Empty
+                        Dim strCheckColumn As String = String.Empty
                         ' The layout is PROCESS,delay|PHASE,early,delay|COMMFAIL,delay: exactly 3
                         ' groups of 2, 3 and 2 parts. Only the process and phase columns are
                         ' checked against the table.
@@ -155,18 +155,18 @@ Public Class TorreNia
                             blnValidationCheck = False
                         End If
                         If blnValidationCheck Then
-                            ErrorDesc = strColumnName.Split("|")(0).Split(",")(0)
-                            If Not ErrorDesc = String.Empty Then
+                            strCheckColumn = strColumnName.Split("|")(0).Split(",")(0)
+                            If Not strCheckColumn = String.Empty Then
                                 ' Source columns carry bracketed names at this point, e.g. [45].
                                 ' An empty name skips the check.
-                                If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                     strErrMsg = "Process Change Column Not Found In Source Table"
                                     blnValidationCheck = False
                                 End If
                             End If
-                            ErrorDesc = strColumnName.Split("|")(1).Split(",")(0)
-                            If Not ErrorDesc = String.Empty Then
-                                If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                            strCheckColumn = strColumnName.Split("|")(1).Split(",")(0)
+                            If Not strCheckColumn = String.Empty Then
+                                If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                     strErrMsg = "Phase Name Column Not Found In Source Table"
                                     blnValidationCheck = False
                                 End If
@@ -847,7 +847,7 @@ Public Class TorreNia
                 If Not Sourcedt Is Nothing Then
                     If Sourcedt.Rows.Count > 0 Then
                         Try
-                            Dim ErrorDesc As String = String.Empty
+                            Dim strCheckColumn As String = String.Empty
                             ' Three groups of one name each are required. Only the process and
                             ' phase columns are checked.
                             If Not strColumnName.Split("|").Length = 3 Then
@@ -860,16 +860,16 @@ Public Class TorreNia
                                 blnValidationCheck = False
                             End If
                             If blnValidationCheck Then
-                                ErrorDesc = strColumnName.Split("|")(0)
-                                If Not ErrorDesc = String.Empty Then
-                                    If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                strCheckColumn = strColumnName.Split("|")(0)
+                                If Not strCheckColumn = String.Empty Then
+                                    If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                         strErrMsg = "Process Change Column Not Found In Source Table"
                                         blnValidationCheck = False
                                     End If
                                 End If
-                                ErrorDesc = strColumnName.Split("|")(1)
-                                If Not ErrorDesc = String.Empty Then
-                                    If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                strCheckColumn = strColumnName.Split("|")(1)
+                                If Not strCheckColumn = String.Empty Then
+                                    If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                         strErrMsg = "Phase Name Column Not Found In Source Table"
                                         blnValidationCheck = False
                                     End If
@@ -1197,7 +1197,7 @@ Public Class TorreNia
                 If Not Sourcedt Is Nothing Then
                     If Sourcedt.Rows.Count > 0 Then
                         Try
-                            Dim ErrorDesc As String = String.Empty
+                            Dim strCheckColumn As String = String.Empty
                             ' Two groups are required: three comma parts, then one. Only the
                             ' process column is checked.
                             If Not strColumnName.Split("|").Length = 2 Then
@@ -1208,9 +1208,9 @@ Public Class TorreNia
                                 blnValidationCheck = False
                             End If
                             If blnValidationCheck Then
-                                ErrorDesc = strColumnName.Split("|")(0).Split(",")(0)
-                                If Not ErrorDesc = String.Empty Then
-                                    If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                strCheckColumn = strColumnName.Split("|")(0).Split(",")(0)
+                                If Not strCheckColumn = String.Empty Then
+                                    If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                         strErrMsg = "Process Change Column Not Found In Source Table"
                                         blnValidationCheck = False
                                     End If
@@ -1446,7 +1446,7 @@ Public Class TorreNia
                 If Not Sourcedt Is Nothing Then
                     If Sourcedt.Rows.Count > 0 Then
                         Try
-                            Dim ErrorDesc As String = String.Empty
+                            Dim strCheckColumn As String = String.Empty
                             If Not strColumnName.Split("|").Length = 2 Then
                                 blnValidationCheck = False
                             ElseIf Not strColumnName.Split("|")(0).Split(",").Length = 3 Then
@@ -1455,9 +1455,9 @@ Public Class TorreNia
                                 blnValidationCheck = False
                             End If
                             If blnValidationCheck Then
-                                ErrorDesc = strColumnName.Split("|")(0).Split(",")(0)
-                                If Not ErrorDesc = String.Empty Then
-                                    If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                strCheckColumn = strColumnName.Split("|")(0).Split(",")(0)
+                                If Not strCheckColumn = String.Empty Then
+                                    If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                         strErrMsg = "Process Change Column Not Found In Source Table"
                                         blnValidationCheck = False
                                     End If
@@ -1663,7 +1663,7 @@ Public Class TorreNia
                 If Not Sourcedt Is Nothing Then
                     If Sourcedt.Rows.Count > 0 Then
                         Try
-                            Dim ErrorDesc As String = String.Empty
+                            Dim strCheckColumn As String = String.Empty
                             If Not strColumnName.Split("|").Length = 2 Then
                                 blnValidationCheck = False
                             ElseIf Not strColumnName.Split("|")(0).Split(",").Length = 3 Then
@@ -1672,9 +1672,9 @@ Public Class TorreNia
                                 blnValidationCheck = False
                             End If
                             If blnValidationCheck Then
-                                ErrorDesc = strColumnName.Split("|")(0).Split(",")(0)
-                                If Not ErrorDesc = String.Empty Then
-                                    If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                strCheckColumn = strColumnName.Split("|")(0).Split(",")(0)
+                                If Not strCheckColumn = String.Empty Then
+                                    If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                         strErrMsg = "Process Change Column Not Found In Source Table"
                                         blnValidationCheck = False
                                     End If
@@ -1772,16 +1772,16 @@ Public Class TorreNia
             If Not Sourcedt Is Nothing Then
                 If Sourcedt.Rows.Count > 0 Then
                     Try
-                        Dim ErrorDesc As String = String.Empty
+                        Dim strCheckColumn As String = String.Empty
                         If Not strColumnName.Split("|").Length = 1 Then
                             blnValidationCheck = False
                         ElseIf Not strColumnName.Split("|")(0).Split(",").Length = 3 Then
                             blnValidationCheck = False
                         End If
                         If blnValidationCheck Then
-                            ErrorDesc = strColumnName.Split("|")(0).Split(",")(0)
-                            If Not ErrorDesc = String.Empty Then
-                                If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                            strCheckColumn = strColumnName.Split("|")(0).Split(",")(0)
+                            If Not strCheckColumn = String.Empty Then
+                                If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                     strErrMsg = "Process Change Column Not Found In Source Table"
                                     blnValidationCheck = False
                                 End If
@@ -2087,7 +2087,7 @@ Public Class TorreNia
                 If Not Sourcedt Is Nothing Then
                     If Sourcedt.Rows.Count > 0 Then
                         Try
-                            Dim ErrorDesc As String = String.Empty
+                            Dim strCheckColumn As String = String.Empty
                             If Not strColumnName = String.Empty Then
                                 If strColumnName.Split("|").Length > 0 Then
                                     For splt As Integer = 0 To strColumnName.Split("|").Length - 1
@@ -2100,14 +2100,14 @@ Public Class TorreNia
                                                 blnValidationCheck = False
                                                 Exit For
                                             End If
-                                            ErrorDesc = String.Empty
+                                            strCheckColumn = String.Empty
                                         ElseIf strColumnName.Split("|")(splt).Trim().ToUpper().Contains("@PR") Then
                                             If Not strColumnName.Split("|")(splt).Split("@").Length = 3 Then
                                                 blnValidationCheck = False
                                                 Exit For
                                             End If
                                             If strColumnName.Split("|")(splt).Split("@")(strColumnName.Split("|")(splt).Split("@").Length - 1).Trim.ToUpper = "PR" Then
-                                                ErrorDesc = strColumnName.Split("|")(splt).Split("@")(0)
+                                                strCheckColumn = strColumnName.Split("|")(splt).Split("@")(0)
                                             End If
                                             ' The prefix is added now because the name is only
                                             ' used after the rename below.
@@ -2118,13 +2118,13 @@ Public Class TorreNia
 
                                         Else
                                             If Not strColumnName.Split("|")(splt).Split(",")(strColumnName.Split("|")(splt).Split(",").Length - 1).Trim().ToUpper = "CF" Then
-                                                ErrorDesc = strColumnName.Split("|")(splt).Split(",")(0)
+                                                strCheckColumn = strColumnName.Split("|")(splt).Split(",")(0)
                                             End If
                                         End If
 
                                         If blnValidationCheck Then
-                                            If Not ErrorDesc = String.Empty Then
-                                                If Not Sourcedt.Columns.Contains("[" + ErrorDesc + "]") Then
+                                            If Not strCheckColumn = String.Empty Then
+                                                If Not Sourcedt.Columns.Contains("[" + strCheckColumn + "]") Then
                                                     strErrMsg = "Provided Column Not Found In Source Table"
                                                     blnValidationCheck = False
                                                 End If
