@@ -1,11 +1,11 @@
 Public Module modGeneralFunctions
 
-    Public Function TranslateDateTime(ByVal strValue As Object) As String
+    Public Function TranslateDateTime(ByVal objValue As Object) As String
         'date time conversion to yyyy-MM-dd HH:mm:ss, the text every caller splits or parses back with CDate
-        If IsDBNull(strValue) OrElse IsNothing(strValue) OrElse strValue.ToString = String.Empty Then
+        If IsDBNull(objValue) OrElse IsNothing(objValue) OrElse objValue.ToString = String.Empty Then
             Return String.Empty
         End If
-        Return CDate(strValue).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        Return CDate(objValue).ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Public Sub WriteErrorLogFileXml(ByVal strSection As String, ByVal strSource As String, ByVal strParameter As String, ByVal strConnectionString As String, ByVal strQuery As String, ByVal strValue As String, ByVal strError As String)
