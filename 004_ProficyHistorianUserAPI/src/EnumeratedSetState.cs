@@ -217,8 +217,7 @@ namespace Proficy.Historian.UserAPI
             this.AdministratorSecurityGroup = InSet.AdministratorSecurityGroup;
             this.AssignEnumeratedSetState(InSet.EnumeratedState);
             this.Description = InSet.Description;
-            IHU_TIMESTAMP LastModifiedTime = new IHU_TIMESTAMP(InSet.LastModifiedTime);
-            this.LastModified = LastModifiedTime;
+            this.LastModified = new IHU_TIMESTAMP(InSet.LastModifiedTime);
             this.LastModifiedUser = InSet.LastModifiedUser;
         }
         /// <summary>Convert unmanaged to managed</summary>
