@@ -14,10 +14,9 @@ namespace BradaRo
             try
             {
                 object[] parObj = new object[3];
-                Type _thisType = this.GetType();
 
                 // Invoke Method
-                MethodInfo theMethod = _thisType.GetMethod(strMethodName, BindingFlags.NonPublic | BindingFlags.Instance);
+                MethodInfo theMethod = this.GetType().GetMethod(strMethodName, BindingFlags.NonPublic | BindingFlags.Instance);
                 parObj[0] = strEventMsg;
                 parObj[1] = strConnectionString;
                 parObj[2] = intTimeOffSet;
