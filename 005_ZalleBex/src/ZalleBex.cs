@@ -13,8 +13,7 @@ namespace ZalleBex
             try
             {
                 object[] args = new object[2];
-                System.Type thisType = this.GetType();
-                System.Reflection.MethodInfo theMethod = thisType.GetMethod(strMethodName, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+                System.Reflection.MethodInfo theMethod = this.GetType().GetMethod(strMethodName, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
                 args[0] = dt;
                 args[1] = dtOutput;
                 if (theMethod != null)
