@@ -10,15 +10,15 @@ Partial Public Class clsiTextSharpClass
 
         ' When ReportDisplayFormat is "P", only the label is returned and no data is read.
         If ReportDisplayFormat = "P" Then
-            If SummaryType = 364 Then 'Min Value
+            If SummaryType = Control_Type.MinValue Then 'Min Value
                 GetMinMaxAvgSumMKTValue = "Min Value"
-            ElseIf SummaryType = 365 Then 'Max Value
+            ElseIf SummaryType = Control_Type.MaxValue Then 'Max Value
                 GetMinMaxAvgSumMKTValue = "Max Value"
-            ElseIf SummaryType = 366 Then
+            ElseIf SummaryType = Control_Type.AvgValue Then
                 GetMinMaxAvgSumMKTValue = "Avg Value"
-            ElseIf SummaryType = 367 Then
+            ElseIf SummaryType = Control_Type.SumValue Then
                 GetMinMaxAvgSumMKTValue = "Sum Value"
-            ElseIf SummaryType = 371 Then
+            ElseIf SummaryType = Control_Type.MKTValue Then
                 GetMinMaxAvgSumMKTValue = "MKT Value"
             End If
         Else
@@ -175,19 +175,19 @@ Partial Public Class clsiTextSharpClass
                         If LoopIndex6 = 4 Then strColName = "[" & MyDataTable_2.Rows(0).Item("TagConfigId").ToString & "]"
                         If LoopIndex6 = 5 Then strColName = "[" & MyDataTable_2.Rows(0).Item("TagId").ToString & "]"
                         If LoopIndex6 = 6 Then strColName = MyDataTable_2.Rows(0).Item("TagId").ToString
-                        If SummaryType = 364 Then
+                        If SummaryType = Control_Type.MinValue Then
                             strTempString1 = "Min Error"
                             GetMinMaxAvgSumMKTValue = TableDataTable.AsEnumerable().Min(Function(x) Convert.ToDouble(x(strColName).ToString().Trim)).ToString()
-                        ElseIf SummaryType = 365 Then
+                        ElseIf SummaryType = Control_Type.MaxValue Then
                             strTempString1 = "Max Error"
                             GetMinMaxAvgSumMKTValue = TableDataTable.AsEnumerable().Max(Function(x) Convert.ToDouble(x(strColName).ToString().Trim)).ToString()
-                        ElseIf SummaryType = 366 Then
+                        ElseIf SummaryType = Control_Type.AvgValue Then
                             strTempString1 = "Avg Error"
                             GetMinMaxAvgSumMKTValue = TableDataTable.AsEnumerable().Average(Function(x) Convert.ToDouble(x(strColName).ToString().Trim)).ToString()
-                        ElseIf SummaryType = 367 Then
+                        ElseIf SummaryType = Control_Type.SumValue Then
                             strTempString1 = "Sum Error"
                             GetMinMaxAvgSumMKTValue = TableDataTable.AsEnumerable().Sum(Function(x) Convert.ToDouble(x(strColName).ToString().Trim)).ToString()
-                        ElseIf SummaryType = 371 Then 'mkt
+                        ElseIf SummaryType = Control_Type.MKTValue Then 'mkt
                             strTempString1 = "MKT Error"
                             ' Mean kinetic temperature, first pass: sums exp(-1000 / (T + 273.15))
                             ' over every row, with T read as degrees Celsius. For example, a
