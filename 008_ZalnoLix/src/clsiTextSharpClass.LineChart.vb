@@ -218,22 +218,22 @@ Partial Public Class clsiTextSharpClass
 
                 If MyTempDataTable.Select("Series_Axsis='P'").Count = 0 AndAlso (MyTempDataTable.Select("Series_Axsis='P2'").Count > 0 Or MyTempDataTable.Select("Series_Axsis='P3'").Count > 0) Then
                     If MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "P2" Then
-                        .AxisY.Title = CType(MyControlDataRow("Axis_Y_P2_Title").ToString(), String)
+                        .AxisY.Title = MyControlDataRow("Axis_Y_P2_Title").ToString()
                     ElseIf MyTempDataTable.Rows(0)("Series_Axsis").ToString() = "P3" Then
-                        .AxisY.Title = CType(MyControlDataRow("Axis_Y_P3_Title").ToString(), String)
+                        .AxisY.Title = MyControlDataRow("Axis_Y_P3_Title").ToString()
                     End If
                 Else
-                    .AxisY.Title = CType(MyControlDataRow("Axis_Y_P_Title").ToString(), String)
+                    .AxisY.Title = MyControlDataRow("Axis_Y_P_Title").ToString()
                 End If
 
                 If MyTempDataTable.Select("Series_Axsis='S'").Count = 0 AndAlso (MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Or MyTempDataTable.Select("Series_Axsis='S3'").Count > 0) Then
                     If MyTempDataTable.Select("Series_Axsis='S2'").Count > 0 Then
-                        .AxisY2.Title = CType(MyControlDataRow("Axis_Y_S2_Title").ToString(), String)
+                        .AxisY2.Title = MyControlDataRow("Axis_Y_S2_Title").ToString()
                     ElseIf MyTempDataTable.Select("Series_Axsis='S3'").Count > 0 Then
-                        .AxisY2.Title = CType(MyControlDataRow("Axis_Y_S3_Title").ToString(), String)
+                        .AxisY2.Title = MyControlDataRow("Axis_Y_S3_Title").ToString()
                     End If
                 Else
-                    .AxisY2.Title = CType(MyControlDataRow("Axis_Y_S_Title").ToString(), String)
+                    .AxisY2.Title = MyControlDataRow("Axis_Y_S_Title").ToString()
                 End If
 
                 .AxisX.MajorGrid.LineWidth = 0
@@ -368,7 +368,7 @@ Partial Public Class clsiTextSharpClass
                         YAxsispMin = CType(MyControlDataRow("Axis_Y_" & MyTempDataTable.Rows(LoopCounter)("Series_Axsis").ToString() & "_Lower_Limt").ToString(), Double)
                     End If
 
-                    CreateYAxis(objChart, objChart.ChartAreas(0), objChart.Series(LoopCounter), CType(MyControlDataRow("Axis_Y_" & MyTempDataTable.Rows(LoopCounter)("Series_Axsis").ToString() & "_Title").ToString(), String),
+                    CreateYAxis(objChart, objChart.ChartAreas(0), objChart.Series(LoopCounter), MyControlDataRow("Axis_Y_" & MyTempDataTable.Rows(LoopCounter)("Series_Axsis").ToString() & "_Title").ToString(),
                                     YAxsisDisplayLimt, YAxsispMax, YAxsispMin, HScale, HOffSet)
                 Next
             End If
