@@ -348,7 +348,7 @@ Partial Public Class clsiTextSharpClass
             'if more than one controls are placed in the cell i.e. more than one row is found, then create new table and add all controls to that particular table
             If MyTempDataTable.Rows.Count > 1 Then
                 objTable = New PdfPTable(1)
-                objTable.DefaultCell.Border = 0
+                objTable.DefaultCell.Border = iTextSharp.text.Rectangle.NO_BORDER
                 objTable.WidthPercentage = 100
             End If
 
@@ -394,16 +394,16 @@ Partial Public Class clsiTextSharpClass
                                                         GetPdfFonts(MyTempDataTable.Rows(LoopIndex)("ControlFonts"),
                                                                    MyTempDataTable.Rows(LoopIndex)("ControlColor")))
                                 objLastPageNumberTable = New PdfPTable(2)
-                                objLastPageNumberTable.DefaultCell.Border = 0
+                                objLastPageNumberTable.DefaultCell.Border = iTextSharp.text.Rectangle.NO_BORDER
                                 objLastPageNumberTable.WidthPercentage = 100
                                 'Write Page number
                                 objLastPageNumberTable.AddCell(objPhrase)
                                 'Write Last Page Number
                                 Dim imgPageNumber As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(objTemplate)
-                                imgPageNumber.Border = 0
+                                imgPageNumber.Border = iTextSharp.text.Rectangle.NO_BORDER
                                 imgPageNumber.ScaleToFit(15, 15)
                                 Dim TempPdfCell As New PdfPCell
-                                TempPdfCell.Border = 0
+                                TempPdfCell.Border = iTextSharp.text.Rectangle.NO_BORDER
                                 TempPdfCell.HorizontalAlignment = iTextSharp.text.Element.ALIGN_LEFT
                                 TempPdfCell.AddElement(imgPageNumber)
                                 objLastPageNumberTable.AddCell(TempPdfCell)
@@ -426,7 +426,7 @@ Partial Public Class clsiTextSharpClass
                                 TempPdfCell = New PdfPCell
                                 TempPdfCell.AddElement(objParagraph)
                                 TempPdfCell = CellAlignment(TempPdfCell, MyDataRow("CellAlignment"))
-                                TempPdfCell.Border = 0
+                                TempPdfCell.Border = iTextSharp.text.Rectangle.NO_BORDER
                                 objTable.AddCell(TempPdfCell)
                             Else
                                 objPdfCell.AddElement(objParagraph)
