@@ -45,7 +45,7 @@ Partial Public Class clsiTextSharpClass
 
         LocalTempCell = New PdfPCell
         LocalTempCell.AddElement(objParagraph)
-        LocalTempCell.Border = 0
+        LocalTempCell.Border = iTextSharp.text.Rectangle.NO_BORDER
         LocalTempCell.HorizontalAlignment = iTextSharp.text.Rectangle.ALIGN_LEFT
         LocalTempCell.VerticalAlignment = PdfPCell.ALIGN_MIDDLE
         LocalTempTable.AddCell(LocalTempCell)
