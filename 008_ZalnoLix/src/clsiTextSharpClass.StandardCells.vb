@@ -43,7 +43,7 @@ Partial Public Class clsiTextSharpClass
             End If
             ' DefaultCell applies only to cells the table creates itself. The PdfPCell objects
             ' added below set their own Border.
-            TempPdfTable.DefaultCell.Border = 0
+            TempPdfTable.DefaultCell.Border = iTextSharp.text.Rectangle.NO_BORDER
             TempPdfTable.WidthPercentage = 100
             TempPdfTable = TableAlignment(TempPdfTable, MyCellDataRow("CellAlignment"))
             For ControlLoopIndex = 0 To MyControlDataTable.Rows.Count - 1
@@ -156,7 +156,7 @@ Partial Public Class clsiTextSharpClass
                 ' setting used below.
                 If MyControlTagDataTable.Rows.Count > 0 AndAlso CInt(MyControlTagDataTable.Rows(0).Item("ControlVisibility")) = 1 Then
                     TempPdfCell = New PdfPCell
-                    TempPdfCell.Border = 0
+                    TempPdfCell.Border = iTextSharp.text.Rectangle.NO_BORDER
                     If MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.LeftLogo Or MyControlDataTable.Rows(ControlLoopIndex).Item("ControlType") = Control_Type.RightLogo Then
                         ' With a single control, the logo image becomes the cell itself and
                         ' replaces objPdfCell.
