@@ -189,7 +189,7 @@ Partial Public Class clsiTextSharpClass
                             ' stay.
                             strQuery = "Select RTC.CellId,ColumnNo,RowNo,ControlType from Reports_Tables_Cells RTC Inner Join " &
                                     "Reports_Tables_Cells_Controls RTCC ON RTC.CellId=RTCC.CellId " &
-                                    "WHERE ControlType = " & 342 & " And TableId=" & clsReports_Tables.Rows(TableIndex).Item("TableId").ToString &
+                                    "WHERE ControlType = " & Control_Type.TagId & " And TableId=" & clsReports_Tables.Rows(TableIndex).Item("TableId").ToString &
                                     " And RowNo in (" & strTempString & ") And  RTC.ColumnNo Not IN (" & strTempString1 & ") And ControlType =342"
 
                             MyDataTable_2 = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
