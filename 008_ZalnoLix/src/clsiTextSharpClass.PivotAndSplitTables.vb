@@ -294,7 +294,7 @@ Partial Public Class clsiTextSharpClass
                     End Try
                     'AS WE HAVE TO DO HORIZONTAL COPY WE WILL BE MAKING EACH ROUND WORK AS ROWNO
                     If LoopIndex2 Mod 2 = 0 Then
-                        objTable = New PdfPTable(CInt(MyTempDataTable.Rows.Count.ToString))
+                        objTable = New PdfPTable(MyTempDataTable.Rows.Count)
                         ' Leaves 80 points of the page width outside the table.
                         objTable.TotalWidth = objdocument.PageSize.Width - 80               ' allows columns to expand in left and right directions
                         objTable.DefaultCell.Padding = clsReports_Tables.Rows(TableIndex).Item("TablePadding").ToString
