@@ -776,33 +776,33 @@ Public Class clsCreateXLReport
     ''' </summary>
     Private Sub CellBorder(ByVal objCell As IXLCell, ByVal CellBorder As Integer)
         'None = 0 Top = 1 Bottom = 2 Left = 4 Right = 8 Outside = 15
-        If CellBorder = 0 Then
+        If CellBorder = Cell_Border.NO_BORDER Then
             objCell.Style.Border.OutsideBorder = XLBorderStyleValues.None
-        ElseIf CellBorder = 1 Then
+        ElseIf CellBorder = Cell_Border.TOP_BORDER Then
             objCell.Style.Border.TopBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 2 Then
+        ElseIf CellBorder = Cell_Border.BOTTOM_BORDER Then
             objCell.Style.Border.BottomBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 4 Then
+        ElseIf CellBorder = Cell_Border.LEFT_BORDER Then
             objCell.Style.Border.LeftBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 8 Then
+        ElseIf CellBorder = Cell_Border.RIGHT_BORDER Then
             objCell.Style.Border.RightBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 15 Then
+        ElseIf CellBorder = Cell_Border.BOX Then
             objCell.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
         End If
     End Sub
     Private Sub CellsBorder(ByVal objCell As IXLRange, ByVal CellBorder As Integer)
         'None = 0 Top = 1 Bottom = 2 Left = 4 Right = 8 Outside = 15
-        If CellBorder = 0 Then
+        If CellBorder = Cell_Border.NO_BORDER Then
             objCell.Style.Border.OutsideBorder = XLBorderStyleValues.None
-        ElseIf CellBorder = 1 Then
+        ElseIf CellBorder = Cell_Border.TOP_BORDER Then
             objCell.Style.Border.TopBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 2 Then
+        ElseIf CellBorder = Cell_Border.BOTTOM_BORDER Then
             objCell.Style.Border.BottomBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 4 Then
+        ElseIf CellBorder = Cell_Border.LEFT_BORDER Then
             objCell.Style.Border.LeftBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 8 Then
+        ElseIf CellBorder = Cell_Border.RIGHT_BORDER Then
             objCell.Style.Border.RightBorder = XLBorderStyleValues.Thin
-        ElseIf CellBorder = 15 Then
+        ElseIf CellBorder = Cell_Border.BOX Then
             objCell.Style.Border.OutsideBorder = XLBorderStyleValues.Thin
         End If
     End Sub
