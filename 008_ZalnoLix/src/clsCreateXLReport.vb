@@ -701,31 +701,31 @@ Public Class clsCreateXLReport
     Sub CellAlignment(ByVal objCell As IXLCell, ByVal CellAligment As Integer)
         'Top Left = 1   Top Center = 2   Top Right = 4   Middle Left = 16   Middle Center = 32
         'Middle Right = 64   Bottom Left = 256   Bottom Center = 512   Bottom Right = 1024
-        If CellAligment = 512 Then
+        If CellAligment = ContentAlignment.BottomCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 256 Then
+        ElseIf CellAligment = ContentAlignment.BottomLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 1024 Then
+        ElseIf CellAligment = ContentAlignment.BottomRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 32 Then
+        ElseIf CellAligment = ContentAlignment.MiddleCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 16 Then
+        ElseIf CellAligment = ContentAlignment.MiddleLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 64 Then
+        ElseIf CellAligment = ContentAlignment.MiddleRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 2 Then
+        ElseIf CellAligment = ContentAlignment.TopCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
-        ElseIf CellAligment = 1 Then
+        ElseIf CellAligment = ContentAlignment.TopLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
-        ElseIf CellAligment = 4 Then
+        ElseIf CellAligment = ContentAlignment.TopRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
         Else
@@ -737,31 +737,31 @@ Public Class clsCreateXLReport
     Sub CellsAlignment(ByVal objCell As IXLRange, ByVal CellAligment As Integer)
         'Top Left = 1   Top Center = 2   Top Right = 4   Middle Left = 16   Middle Center = 32
         'Middle Right = 64   Bottom Left = 256   Bottom Center = 512   Bottom Right = 1024
-        If CellAligment = 512 Then
+        If CellAligment = ContentAlignment.BottomCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 256 Then
+        ElseIf CellAligment = ContentAlignment.BottomLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 1024 Then
+        ElseIf CellAligment = ContentAlignment.BottomRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Bottom
-        ElseIf CellAligment = 32 Then
+        ElseIf CellAligment = ContentAlignment.MiddleCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 16 Then
+        ElseIf CellAligment = ContentAlignment.MiddleLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 64 Then
+        ElseIf CellAligment = ContentAlignment.MiddleRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Center
-        ElseIf CellAligment = 2 Then
+        ElseIf CellAligment = ContentAlignment.TopCenter Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
-        ElseIf CellAligment = 1 Then
+        ElseIf CellAligment = ContentAlignment.TopLeft Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Left
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
-        ElseIf CellAligment = 4 Then
+        ElseIf CellAligment = ContentAlignment.TopRight Then
             objCell.Style.Alignment.Horizontal = XLAlignmentHorizontalValues.Right
             objCell.Style.Alignment.Vertical = XLAlignmentVerticalValues.Top
         Else
