@@ -1397,18 +1397,18 @@ Public Class clsCreateXLReport
     Private Function GetMinMaxAvgSumMKTValue(ByVal MyCellDataRow As DataRow, ByVal MyControlDataRow As DataRow, ByVal TableDataTable As DataTable, ByVal SummaryType As Integer) As String
         ' Returns a label instead of a number in preview ("Min Value" and so on) and on each
         ' failure. "DNA" remains for a preview of an unlisted type.
-        Dim strSummaryError As String = "DNA"
+        Dim strSummaryValue As String = "DNA"
         If ReportDisplayFormat = "P" Then
             If SummaryType = Control_Type.MinValue Then
-                strSummaryError = "Min Value"
+                strSummaryValue = "Min Value"
             ElseIf SummaryType = Control_Type.MaxValue Then
-                strSummaryError = "Max Value"
+                strSummaryValue = "Max Value"
             ElseIf SummaryType = Control_Type.AvgValue Then
-                strSummaryError = "Avg Value"
+                strSummaryValue = "Avg Value"
             ElseIf SummaryType = Control_Type.SumValue Then
-                strSummaryError = "Sum Value"
+                strSummaryValue = "Sum Value"
             ElseIf SummaryType = Control_Type.MKTValue Then
-                strSummaryError = "MKT Value"
+                strSummaryValue = "MKT Value"
             End If
         Else
             If strReportSection = "DS" Then
@@ -1416,7 +1416,7 @@ Public Class clsCreateXLReport
                     MyDataTable_1 = clsReports_Tables_Cells.Select("CellId=" & MyCellDataRow("CellId")).CopyToDataTable
                 Catch ex As Exception
                     WriteErrorLogFile("SC Error" & vbCrLf & ex.Message)
-                    strSummaryError = "SC Error"
+                    strSummaryValue = "SC Error"
                     GoTo NextLineOfCode
                 End Try
                 intColNo = MyDataTable_1.Rows(0)("ColumnNo").ToString
@@ -1424,7 +1424,7 @@ Public Class clsCreateXLReport
                     MyDataTable_2 = clsReports_Tables.Select("TableId=" & MyCellDataRow("TableId")).CopyToDataTable
                 Catch ex As Exception
                     WriteErrorLogFile("SC Error" & vbCrLf & ex.Message)
-                    strSummaryError = "SC Error"
+                    strSummaryValue = "SC Error"
                     GoTo NextLineOfCode
                 End Try
                 ' Picks the layout row that holds the data cell whose tag this summary aggregates.
@@ -1442,14 +1442,14 @@ Public Class clsCreateXLReport
                     MyDataTable_2 = clsReports_Tables_Cells.Select("ColumnNo=" & MyDataTable_1.Rows(0)("ColumnNo") & " And RowNo=" & intRowNo & " And TableId=" & MyDataTable_1.Rows(0)("TableId")).CopyToDataTable
                 Catch ex As Exception
                     WriteErrorLogFile("SC TC Error" & vbCrLf & ex.Message)
-                    strSummaryError = "SC TC Error"
+                    strSummaryValue = "SC TC Error"
                     GoTo NextLineOfCode
                 End Try
                 Try
                     MyDataTable_1 = clsReports_Tables_Cells_Controls.Select("CellId=" & MyDataTable_2.Rows(0)("CellId")).CopyToDataTable
                 Catch ex As Exception
                     WriteErrorLogFile("SC TCC Error" & vbCrLf & ex.Message)
-                    strSummaryError = "SC TCC Error"
+                    strSummaryValue = "SC TCC Error"
                     GoTo NextLineOfCode
                 End Try
                 Try
@@ -1472,7 +1472,7 @@ Public Class clsCreateXLReport
                     MyDataTable_2 = clsReports_Tables_Cells_Controls_Tags.Select(strQuery, " ControlTagId Desc,TagConfigId DESC").CopyToDataTable
                 Catch ex As Exception
                     WriteErrorLogFile("SC TC Error" & vbCrLf & ex.Message)
-                    strSummaryError = "SC TC Error"
+                    strSummaryValue = "SC TC Error"
                     GoTo NextLineOfCode
                 End Try
 
@@ -1496,7 +1496,7 @@ Public Class clsCreateXLReport
             End If
             If strTempString <> String.Empty Then
                 WriteErrorLogFile("Removing Null Value" & vbCrLf & strTempString)
-                strSummaryError = "Summary Error"
+                strSummaryValue = "Summary Error"
                 GoTo NextLineOfCode
             End If
             ' Tries six spellings of the tag's column in turn: TagPath, [TagPath], TagConfigId,
@@ -1528,16 +1528,16 @@ Public Class clsCreateXLReport
                     End If
                     If SummaryType = Control_Type.MinValue Then
                         strTempString1 = "Min Error"
-                        strSummaryError = TableDataTable.AsEnumerable.Min(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
+                        strSummaryValue = TableDataTable.AsEnumerable.Min(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
                     ElseIf SummaryType = Control_Type.MaxValue Then
                         strTempString1 = "Max Error"
-                        strSummaryError = TableDataTable.AsEnumerable.Max(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
+                        strSummaryValue = TableDataTable.AsEnumerable.Max(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
                     ElseIf SummaryType = Control_Type.AvgValue Then
                         strTempString1 = "Avg Error"
-                        strSummaryError = TableDataTable.AsEnumerable.Average(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
+                        strSummaryValue = TableDataTable.AsEnumerable.Average(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
                     ElseIf SummaryType = Control_Type.SumValue Then
                         strTempString1 = "Sum Error"
-                        strSummaryError = TableDataTable.AsEnumerable.Sum(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
+                        strSummaryValue = TableDataTable.AsEnumerable.Sum(Function(x) Convert.ToDouble(x.Item(strColName).ToString.Trim)).ToString
                     ElseIf SummaryType = Control_Type.MKTValue Then
                         ' Mean kinetic temperature with a factor of 1000. Each reading T in °C
                         ' adds exp(-1000/(T+273.15)) to the sum. The lines below take -ln(sum/n),
@@ -1548,22 +1548,22 @@ Public Class clsCreateXLReport
                         '-----------------------------------------------------------------------------------------------
                         'Calculateing MKT VAlue of Selected Column
                         '------------------------------------------------------------------------------------------------
-                        strSummaryError = TableDataTable.AsEnumerable.Sum(Function(x) Math.Exp((-1000) / (Convert.ToDouble(x.Item(strColName).ToString.Trim) + 273.15))).ToString
+                        strSummaryValue = TableDataTable.AsEnumerable.Sum(Function(x) Math.Exp((-1000) / (Convert.ToDouble(x.Item(strColName).ToString.Trim) + 273.15))).ToString
                         ' A sum of exponentials is positive whenever there is at least one row. A
                         ' sum of zero therefore means the filtered table was empty, and the result
                         ' is then 0.
-                        If CDbl(strSummaryError) > 0 Then
+                        If CDbl(strSummaryValue) > 0 Then
                             Try
-                                dblTempValue = -Math.Log(CDbl(strSummaryError) / (TableDataTable.Rows.Count))
+                                dblTempValue = -Math.Log(CDbl(strSummaryValue) / (TableDataTable.Rows.Count))
                                 dblTempValue = (1000) / (dblTempValue)
                                 dblTempValue = dblTempValue - 273.15
-                                strSummaryError = dblTempValue.ToString
+                                strSummaryValue = dblTempValue.ToString
                             Catch ex As Exception
-                                strSummaryError = 0
+                                strSummaryValue = 0
                                 WriteErrorLogFile("CACLULATING MKT VALUE" & vbCrLf & ex.Message)
                             End Try
                         Else
-                            strSummaryError = 0
+                            strSummaryValue = 0
                         End If
                     End If
 
@@ -1576,22 +1576,22 @@ NextIteration:
             Next
             If strTempString <> String.Empty Then
                 WriteErrorLogFile(strTempString1 & vbCrLf & strTempString)
-                strSummaryError = strTempString1
+                strSummaryValue = strTempString1
             Else
-                If IsNumeric(strSummaryError) Then
+                If IsNumeric(strSummaryValue) Then
                     ' A positive ControlFormat rounds to that many decimals. FormatNumber then
                     ' pads, and with grouping off it writes no thousands separator: 1234.5 with
                     ' format 2 gives "1234.50".
                     If MyDataTable_2.Rows(0)("ControlFormat") > 0 Then
-                        strSummaryError = Math.Round(CDbl(strSummaryError), CInt(MyDataTable_2.Rows(0)("ControlFormat")))
+                        strSummaryValue = Math.Round(CDbl(strSummaryValue), CInt(MyDataTable_2.Rows(0)("ControlFormat")))
                     End If
-                    strSummaryError = FormatNumber(strSummaryError, MyDataTable_2.Rows(0)("ControlFormat"), , , TriState.False)
+                    strSummaryValue = FormatNumber(strSummaryValue, MyDataTable_2.Rows(0)("ControlFormat"), , , TriState.False)
                 End If
-                GetMinMaxAvgSumMKTValue = strSummaryError
+                GetMinMaxAvgSumMKTValue = strSummaryValue
             End If
         End If
 NextLineOfCode:
-        Return strSummaryError
+        Return strSummaryValue
     End Function
 
     ''' <summary>
