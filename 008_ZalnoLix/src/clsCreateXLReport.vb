@@ -100,7 +100,7 @@ Public Class clsCreateXLReport
     Public Function CreateWorkbook(ByVal SheetName As String) As XLWorkbook
         Dim wb As New XLWorkbook
         Try
-            Dim ws As IXLWorksheet = wb.Worksheets.Add(SheetName)
+            wb.Worksheets.Add(SheetName)
             Return wb
         Catch ex As Exception
             Return wb
