@@ -244,7 +244,6 @@ Public Class clsPageHeader
     ''' </summary>
     Public Overrides Sub OnOpenDocument(writer As PdfWriter, document As Document)
         Try
-            Dim PageSize As DateTime = DateTime.Now
             bf = BaseFont.CreateFont(BaseFont.TIMES_ROMAN, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
             cb = writer.DirectContent
             headerTemplate = cb.CreateTemplate(100, 100)
