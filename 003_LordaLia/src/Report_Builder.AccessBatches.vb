@@ -19,7 +19,7 @@ Partial Public Class Report_Builder
             ' AND IS HANDLED BELOW.
             Try
                 'GET ALL THE BATCH CONTROLS FOR THE SELECTED SOURCE
-                MyDataTable = Reports_Tag_DataTable.Select("ControlType=" & 20 & " OR ControlType=" & 26).CopyToDataTable()
+                MyDataTable = Reports_Tag_DataTable.Select("ControlType=" & Control_Type.BatchNo & " OR ControlType=" & Control_Type.BatchId).CopyToDataTable()
             Catch ex As Exception
                 MyDataTable = Nothing
             End Try

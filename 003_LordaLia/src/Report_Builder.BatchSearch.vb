@@ -80,9 +80,9 @@ Partial Public Class Report_Builder
                 ' Batch sources are the rows with ControlType 20 or 26, and lot sources those with
                 ' 224 or 225. CopyToDataTable throws when no row matches, and the Catch below
                 ' reports that as an undefined source.
-                MySourceTypeDataTable = Reports_Tag_DataTable.Select("ControlType=" & 20 & " OR ControlType=" & 26).CopyToDataTable
+                MySourceTypeDataTable = Reports_Tag_DataTable.Select("ControlType=" & Control_Type.BatchNo & " OR ControlType=" & Control_Type.BatchId).CopyToDataTable
             ElseIf sender.name.ToString.ToUpper.Contains("LOT") Then
-                MySourceTypeDataTable = Reports_Tag_DataTable.Select("ControlType=" & 224 & " OR ControlType=" & 225).CopyToDataTable
+                MySourceTypeDataTable = Reports_Tag_DataTable.Select("ControlType=" & Control_Type.LotNo & " OR ControlType=" & Control_Type.LotId).CopyToDataTable
             End If
 
             ' Only the first matching row's SourceType picks the source. A value not listed here
