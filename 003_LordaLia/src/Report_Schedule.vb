@@ -150,23 +150,23 @@ Public NotInheritable Class Report_Schedule
     ''' logged before the next id is tried.
     ''' </summary>
     Private Sub GenerateReport(strFromDateTime As String, strToDateTIme As String, ByVal MyDataRow As DataRow)
-        Dim lngTotalRows As Integer
-        For lngTotalRows = 0 To strReportIds.Length - 1
+        Dim intReportLoop As Integer
+        For intReportLoop = 0 To strReportIds.Length - 1
             Try
-                UpdateScheduleLog("LOOP FOR Report:- " & strReportIds(lngTotalRows).ToString, "Schedule")
+                UpdateScheduleLog("LOOP FOR Report:- " & strReportIds(intReportLoop).ToString, "Schedule")
 
 #Region "Populate datatable to store the report details from configdb"
-                Reports_DT = GetSQLiteDataTable("SELECT * FROM Reports where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
-                Reports_Tables_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
-                Reports_Tables_Cells_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
+                Reports_DT = GetSQLiteDataTable("SELECT * FROM Reports where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
+                Reports_Tables_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
+                Reports_Tables_Cells_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
 
-                Reports_Tables_Cells_Controls_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
+                Reports_Tables_Cells_Controls_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
 
                 Reports_Tables_Cells_Controls_Tags_DT = GetSQLiteDataTable("SELECT RTCCT.*,TC.TagName,TC.TagPath FROM Reports_Tables_Cells_Controls_Tags RTCCT Left Outer Join 
           Tag_Configuration TC on TC.TagConfigId=RTCCT.TagConfigId
-          where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
+          where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
 
-                Reports_Tables_Cells_Controls_Graph_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls_Tags_Graph where ReportId=" & strReportIds(lngTotalRows), strConfigDBName, True)
+                Reports_Tables_Cells_Controls_Graph_DT = GetSQLiteDataTable("SELECT * FROM Reports_Tables_Cells_Controls_Tags_Graph where ReportId=" & strReportIds(intReportLoop), strConfigDBName, True)
 
                 Reports_Modules_DT = GetSQLiteDataTable("SELECT * FROM Reports_Modules where ReportType='" & Reports_DT.Rows(0).Item("ReportType") & "'", strConfigDBName, True)
                 ' Row 0 is created if missing, because every later step reads and writes Rows(0)
@@ -180,7 +180,7 @@ Public NotInheritable Class Report_Schedule
                 ReportFormDataTable.Rows(0).Item("FromDateTime") = TranslateDateTime(strFromDateTime)
                 ReportFormDataTable.Rows(0).Item("ToDateTime") = TranslateDateTime(strToDateTIme)
 
-                ReportFormDataTable.Rows(0).Item("ReportId") = strReportIds(lngTotalRows)
+                ReportFormDataTable.Rows(0).Item("ReportId") = strReportIds(intReportLoop)
                 ReportFormDataTable.Rows(0).Item("ReportType") = Reports_DT.Rows(0).Item("ReportType").ToString
                 ' Concatenating with "" turns DBNull into an empty string. A missing
                 ' Reports_Modules row throws here and fails only this report.
@@ -433,7 +433,7 @@ Public NotInheritable Class Report_Schedule
 #End Region
 
             Catch ex As Exception
-                UpdateScheduleLog("ERROR WHILE PROCESSING REPORT ID:- " & strReportIds(lngTotalRows).ToString & vbNewLine & ex.Message.ToString, "Schedule")
+                UpdateScheduleLog("ERROR WHILE PROCESSING REPORT ID:- " & strReportIds(intReportLoop).ToString & vbNewLine & ex.Message.ToString, "Schedule")
             End Try
         Next
     End Sub
