@@ -86,8 +86,8 @@ Public NotInheritable Class Report_Schedule
     ''' </summary>
     Private Sub PopulateTagDataTable()
         Try
-            Dim strControlWhereClause1 As String = String.Empty
-            Dim strControlWhereClause2 As String = String.Empty
+            Dim strWhereCondition As String = String.Empty
+            Dim strTotalizerGraphQuery As String = String.Empty
             strQuery = "SELECT RTCCT.ControlTagId,RTCCT.TagConfigId,RTCCT.UnitId,ControlType,TagPath,TagId,TagGroup,RTCCT.ControlText,
             SC.*,RT.*,RTC.RowNo,RTC.ColumnNo,RT.ReportSection,RT.SummaryTableRows,SummarySectionDisplay
             FROM Reports_Tables_Cells_Controls_Tags RTCCT 
@@ -100,17 +100,17 @@ Public NotInheritable Class Report_Schedule
             ' Sub_UnitId wins over UnitId, and tags with no unit (NULL, '0' or '') are always
             ' included. With neither set, only tags without a unit are taken.
             If ReportFormDataTable.Rows(0)("Sub_UnitId") <> String.Empty Then
-                strControlWhereClause1 = strControlWhereClause1 & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
+                strWhereCondition = strWhereCondition & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
                 Or (RTCCT.UnitId  Is NULL Or RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             ElseIf ReportFormDataTable.Rows(0)("Sub_UnitId") = String.Empty And ReportFormDataTable.Rows(0)("UnitId") <> String.Empty Then
-                strControlWhereClause1 = strControlWhereClause1 & " And (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
+                strWhereCondition = strWhereCondition & " And (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
                 Or (RTCCT.UnitId  Is NULL Or RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             Else
-                strControlWhereClause1 = strControlWhereClause1 & " And (RTCCT.UnitId Is NULL Or RTCCT.UnitId ='0' or RTCCT.UnitId='')"
+                strWhereCondition = strWhereCondition & " And (RTCCT.UnitId Is NULL Or RTCCT.UnitId ='0' or RTCCT.UnitId='')"
             End If
 
-            strControlWhereClause2 = String.Empty
-            strControlWhereClause2 = strControlWhereClause2 & " SELECT RTCCG.GraphTagId,RTCCG.TagConfigId,RTCCT.UnitId,ControlType,TagPath,TagId,TagGroup,RTCCG.Series_Title,
+            strTotalizerGraphQuery = String.Empty
+            strTotalizerGraphQuery = strTotalizerGraphQuery & " SELECT RTCCG.GraphTagId,RTCCG.TagConfigId,RTCCT.UnitId,ControlType,TagPath,TagId,TagGroup,RTCCG.Series_Title,
             SC.*,RT.*,RTC.RowNo,RTC.ColumnNo,RT.ReportSection,RT.SummaryTableRows,SummarySectionDisplay
             FROM Reports_Tables_Cells_Controls_Tags_Graph RTCCG 
             INNER JOIN Reports_Tables_Cells_Controls_Tags RTCCT ON RTCCT.ControlTagId=RTCCG.ControlTagId
@@ -123,29 +123,29 @@ Public NotInheritable Class Report_Schedule
 
             ' The same unit filter for the graph part, applied to the UnitId of the parent control
             ' tag.
-            Dim strControlWhereClause3 As String = String.Empty
+            Dim strTotalizerGraphQueryWhereCondition As String = String.Empty
             If ReportFormDataTable.Rows(0)("Sub_UnitId") <> String.Empty Then
-                strControlWhereClause3 = strControlWhereClause3 & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
+                strTotalizerGraphQueryWhereCondition = strTotalizerGraphQueryWhereCondition & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
                 Or (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             ElseIf ReportFormDataTable.Rows(0)("Sub_UnitId") = String.Empty And ReportFormDataTable.Rows(0)("UnitId") <> String.Empty Then
-                strControlWhereClause3 = strControlWhereClause3 & " AND  (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
+                strTotalizerGraphQueryWhereCondition = strTotalizerGraphQueryWhereCondition & " AND  (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
                 Or (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             Else
-                strControlWhereClause3 = strControlWhereClause3 & " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
+                strTotalizerGraphQueryWhereCondition = strTotalizerGraphQueryWhereCondition & " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
             End If
 
             Dim strSQL As String = ""
             ' Both parts must return the same number and order of columns for UNION ALL, so change
             ' them together.
-            strSQL = strQuery & strControlWhereClause1 & " UNION ALL " & strControlWhereClause2 & strControlWhereClause3 & " ORDER BY TableSrNo,RowNo,ColumnNo"
+            strSQL = strQuery & strWhereCondition & " UNION ALL " & strTotalizerGraphQuery & strTotalizerGraphQueryWhereCondition & " ORDER BY TableSrNo,RowNo,ColumnNo"
 
 
             Reports_Tag_DataTable = GetSQLiteDataTable(strSQL, strConfigDBName)
             ' If the unit filter matches nothing, falls back to tags without a unit.
             If Reports_Tag_DataTable.Rows.Count = 0 Then
-                strControlWhereClause1 = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
-                strControlWhereClause3 = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
-                strSQL = strQuery & strControlWhereClause1 & " UNION ALL " & strControlWhereClause2 & strControlWhereClause3 & " ORDER BY TableSrNo,RowNo,ColumnNo"
+                strWhereCondition = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
+                strTotalizerGraphQueryWhereCondition = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
+                strSQL = strQuery & strWhereCondition & " UNION ALL " & strTotalizerGraphQuery & strTotalizerGraphQueryWhereCondition & " ORDER BY TableSrNo,RowNo,ColumnNo"
                 Reports_Tag_DataTable = GetSQLiteDataTable(strSQL, strConfigDBName)
             End If
         Catch ex As Exception
