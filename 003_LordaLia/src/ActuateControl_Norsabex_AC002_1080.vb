@@ -438,7 +438,7 @@ Public Class ActuateControl_Norsabex_AC002_1080
     ''' </summary>
     Private Sub PopulateTagDataTable()
         Try
-            Dim hdnRecipeSection As String = String.Empty
+            Dim strWhereCondition As String = String.Empty
             strQuery = "SELECT RTCCT.ControlTagId,RTCCT.TagConfigId,RTCCT.UnitId,RTCCT.ProductId,ControlType,TagPath,TagId,TagGroup,RTCCT.ControlText,
             SC.*,RT.*,RTC.RowNo,RTC.ColumnNo,RT.ReportSection,RT.SummaryTableRows,SummarySectionDisplay,RTCCT.ControlFormat,RTCCT.ControlDataPosition,RTCCT.DataPosition_Condition,RTCCT.TagType,RTCCT.ControlId
             FROM Reports_Tables_Cells_Controls_Tags RTCCT 
@@ -453,13 +453,13 @@ Public Class ActuateControl_Norsabex_AC002_1080
             ' kept. With neither set, only tags without a unit match. GenerateReport blanks both
             ' fields, so scheduled runs take the last branch.
             If ReportFormDataTable.Rows(0)("Sub_UnitId") <> String.Empty Then
-                hdnRecipeSection = hdnRecipeSection & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
+                strWhereCondition = strWhereCondition & " AND (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("Sub_UnitId") & "
                 Or (RTCCT.UnitId  Is NULL Or RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             ElseIf ReportFormDataTable.Rows(0)("Sub_UnitId") = String.Empty And ReportFormDataTable.Rows(0)("UnitId") <> String.Empty Then
-                hdnRecipeSection = hdnRecipeSection & " And (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
+                strWhereCondition = strWhereCondition & " And (RTCCT.UnitId=" & ReportFormDataTable.Rows(0)("UnitId") & "
                 Or (RTCCT.UnitId  Is NULL Or RTCCT.UnitId='0' or RTCCT.UnitId=''))"
             Else
-                hdnRecipeSection = hdnRecipeSection & " And (RTCCT.UnitId Is NULL Or RTCCT.UnitId ='0' or RTCCT.UnitId='')"
+                strWhereCondition = strWhereCondition & " And (RTCCT.UnitId Is NULL Or RTCCT.UnitId ='0' or RTCCT.UnitId='')"
             End If
 
             'OPC TAG LIST QUERY APPEND
@@ -488,13 +488,13 @@ Public Class ActuateControl_Norsabex_AC002_1080
                 OpctagFilterStr &= " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
             End If
 
-            Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & hdnRecipeSection & " UNION ALL " & OpcTagStr & OpctagFilterStr & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
+            Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & strWhereCondition & " UNION ALL " & OpcTagStr & OpctagFilterStr & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
             ' When the unit filter finds nothing, the query is retried with only tags that have no
             ' unit.
             If Reports_Tag_DataTable.Rows.Count = 0 Then
-                hdnRecipeSection = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
+                strWhereCondition = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
                 OpctagFilterStr = " AND (RTCCT.UnitId  IS NULL OR RTCCT.UnitId='0' or RTCCT.UnitId='')"
-                Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & hdnRecipeSection & " UNION ALL " & OpcTagStr & OpctagFilterStr & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
+                Reports_Tag_DataTable = GetSQLiteDataTable(strQuery & strWhereCondition & " UNION ALL " & OpcTagStr & OpctagFilterStr & " ORDER BY TableSrNo,RowNo,ColumnNo", strConfigDBName, True)
             End If
 
         Catch Ex As Exception
