@@ -128,19 +128,19 @@ Partial Public Class Report_Builder
         Try
             If Not frmTagSelection.MyTagDataTable Is Nothing AndAlso frmTagSelection.MyTagDataTable.Rows.Count > 0 Then
                 Dim Columncount As Long
-                Dim ColRowCell, ControlNo, LatestCellId As Long
+                Dim DytTableId, ControlNo, LatestCellId As Long
                 Dim MySourceTable As DataTable = frmTagSelection.MyTagDataTable.Copy
 
                 'Get Last Column No to be inserted
-                ColRowCell = Reports_Tables_DT.Select("TableType='DYT'").FirstOrDefault!TableId
+                DytTableId = Reports_Tables_DT.Select("TableType='DYT'").FirstOrDefault!TableId
                 ' If no DYT table exists, FirstOrDefault returns Nothing and the TableId access
                 ' throws. The catch then logs it.
-                If ColRowCell > 0 Then
+                If DytTableId > 0 Then
 
-                    Columncount = Reports_Tables_Cells_DT.Select("TableId=" & ColRowCell, "ColumnNo DESC").FirstOrDefault!ColumnNo
+                    Columncount = Reports_Tables_Cells_DT.Select("TableId=" & DytTableId, "ColumnNo DESC").FirstOrDefault!ColumnNo
                     Dim newRow, newRowSub As DataRow
-                    Dim MyRowObj As Array = Reports_Tables_Cells_DT.Select("TableId=" & ColRowCell & " AND RowNo=0").FirstOrDefault.ItemArray.Clone
-                    Dim MyRowObj2 As Array = Reports_Tables_Cells_DT.Select("TableId=" & ColRowCell & " AND RowNo=1").FirstOrDefault.ItemArray.Clone
+                    Dim MyRowObj As Array = Reports_Tables_Cells_DT.Select("TableId=" & DytTableId & " AND RowNo=0").FirstOrDefault.ItemArray.Clone
+                    Dim MyRowObj2 As Array = Reports_Tables_Cells_DT.Select("TableId=" & DytTableId & " AND RowNo=1").FirstOrDefault.ItemArray.Clone
                     ' LatestCellId is taken before any new cells are added. The controls and tags
                     ' loops count up from it, so they land on the same CellIds as the new cells.
                     LatestCellId = Reports_Tables_Cells_DT.Rows(Reports_Tables_Cells_DT.Rows.Count - 1).Item("CellId")
@@ -184,8 +184,8 @@ Partial Public Class Report_Builder
                     Dim arrColRow(1) As String
                     ' These are the template cells of column 1. Their controls and tags are the
                     ' rows cloned for every new column.
-                    arrColRow(0) = Reports_Tables_Cells_DT.Select("TableId=" & ColRowCell & " AND RowNo=0 AND ColumnNo=1").FirstOrDefault.Item("CellId")
-                    arrColRow(1) = Reports_Tables_Cells_DT.Select("TableId=" & ColRowCell & " AND RowNo=1 AND ColumnNo=1").FirstOrDefault.Item("CellId")
+                    arrColRow(0) = Reports_Tables_Cells_DT.Select("TableId=" & DytTableId & " AND RowNo=0 AND ColumnNo=1").FirstOrDefault.Item("CellId")
+                    arrColRow(1) = Reports_Tables_Cells_DT.Select("TableId=" & DytTableId & " AND RowNo=1 AND ColumnNo=1").FirstOrDefault.Item("CellId")
 
 
                     'Inserting into Controls table
