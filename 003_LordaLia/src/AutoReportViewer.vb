@@ -388,7 +388,7 @@ Public Class AutoReportViewer
         Me.Controls.Remove(chekHeader)
     End Sub
 
-    Private Sub cmdClose_Click(sender As System.Object, e As System.EventArgs) Handles Me.FormClosed
+    Private Sub AutoReportViewer_FormClosed(sender As System.Object, e As System.EventArgs) Handles Me.FormClosed
         Application.Exit()
     End Sub
 
