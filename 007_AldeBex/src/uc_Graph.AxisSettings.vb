@@ -191,14 +191,14 @@ Partial Public Class uc_Graph
     Private Sub cmdLegend_Font_Click(sender As Object, e As EventArgs) Handles cmdLegend_Font.Click
         ' The font is kept as FontConverter's string form, such as "Arial, 9.75pt", and is
         ' converted to a Font to seed the dialog, then converted back after OK.
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
         'Convert String to Font
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
 
         ' With empty text, the dialog opens on its own default font.
         If txtLegend_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtLegend_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtLegend_Font.Text), Font)
         End If
 
         objFonts = objFontDialog.ShowDialog()
@@ -206,7 +206,7 @@ Partial Public Class uc_Graph
         ' Cancel leaves the text box unchanged.
         If objFonts = Windows.Forms.DialogResult.OK Then
             'Converting Font To String
-            txtLegend_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtLegend_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     ''' <summary>
@@ -214,75 +214,75 @@ Partial Public Class uc_Graph
     ''' box. Each click creates a new dialog in objFontDialog.
     ''' </summary>
     Private Sub cmdAxis_X_Title_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_X_Title_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_X_Title_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_X_Title_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_X_Title_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_X_Title_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_X_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     Private Sub cmdAxis_X_Label_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_X_Label_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_X_Label_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_X_Label_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_X_Label_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_X_Label_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_X_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     Private Sub cmdAxis_Y_P_Title_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_Y_P_Title_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_Y_P_Title_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_Y_P_Title_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_P_Title_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_Y_P_Title_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_Y_P_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     Private Sub cmdAxis_Y_P_Label_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_Y_P_Label_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_Y_P_Label_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_Y_P_Label_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_P_Label_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_Y_P_Label_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_Y_P_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     Private Sub cmdAxis_Y_S_Title_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_Y_S_Title_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_Y_S_Title_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_Y_S_Title_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_S_Title_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_Y_S_Title_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_Y_S_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     Private Sub cmdAxis_Y_S_Label_Font_Click(sender As Object, e As EventArgs) Handles cmdAxis_Y_S_Label_Font.Click
-        Dim intFontConverter As FontConverter
+        Dim objFontConverter As FontConverter
         objFontDialog = New FontDialog()
-        intFontConverter = New FontConverter()
+        objFontConverter = New FontConverter()
         If txtAxis_Y_S_Label_Font.Text <> String.Empty Then
-            objFontDialog.Font = TryCast(intFontConverter.ConvertFromString(txtAxis_Y_S_Label_Font.Text), Font)
+            objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_S_Label_Font.Text), Font)
         End If
         objFonts = objFontDialog.ShowDialog()
         If objFonts = Windows.Forms.DialogResult.OK Then
-            txtAxis_Y_S_Label_Font.Text = intFontConverter.ConvertToString(objFontDialog.Font)
+            txtAxis_Y_S_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
     ''' <summary>
