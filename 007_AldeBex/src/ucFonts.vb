@@ -22,7 +22,7 @@ Public Class ucFonts
         modFunctions.DisplayPleaseWaitControl(modFunctions.frmWait, False)
     End Sub
 
-    Private objFonts As DialogResult
+    Private objFontDialogResult As DialogResult
     Private objFontDialog As FontDialog
     Private Sub cmdFontDetails_Click(sender As Object, e As EventArgs) Handles cmdFontDetails.Click
         objFontDialog = New FontDialog
@@ -31,8 +31,8 @@ Public Class ucFonts
             objFontDialog.Font = TryCast(fontconverter.ConvertFromString(txtFonts.Text), Font)
         End If
 
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtFonts.Text = fontconverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub

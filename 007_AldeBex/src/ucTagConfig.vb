@@ -21,7 +21,7 @@ Public Class ucTagConfig
     Private ucFormula As ucFormula
     Dim MyReportDataTable As DataTable
     Dim tmpTbl As DataTable
-    Dim objFonts As DialogResult
+    Dim objFontDialogResult As DialogResult
     Dim objFontDialog As FontDialog
     Dim objFont As Font
     Dim strFont() As String
@@ -344,8 +344,8 @@ Public Class ucTagConfig
         If txtFonts.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtFonts.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtFonts.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub

@@ -201,10 +201,10 @@ Partial Public Class uc_Graph
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtLegend_Font.Text), Font)
         End If
 
-        objFonts = objFontDialog.ShowDialog()
+        objFontDialogResult = objFontDialog.ShowDialog()
 
         ' Cancel leaves the text box unchanged.
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             'Converting Font To String
             txtLegend_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
@@ -220,8 +220,8 @@ Partial Public Class uc_Graph
         If txtAxis_X_Title_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_X_Title_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_X_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
@@ -232,8 +232,8 @@ Partial Public Class uc_Graph
         If txtAxis_X_Label_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_X_Label_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_X_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
@@ -244,8 +244,8 @@ Partial Public Class uc_Graph
         If txtAxis_Y_P_Title_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_P_Title_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_Y_P_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
@@ -256,8 +256,8 @@ Partial Public Class uc_Graph
         If txtAxis_Y_P_Label_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_P_Label_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_Y_P_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
@@ -268,8 +268,8 @@ Partial Public Class uc_Graph
         If txtAxis_Y_S_Title_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_S_Title_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_Y_S_Title_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub
@@ -280,8 +280,8 @@ Partial Public Class uc_Graph
         If txtAxis_Y_S_Label_Font.Text <> String.Empty Then
             objFontDialog.Font = TryCast(objFontConverter.ConvertFromString(txtAxis_Y_S_Label_Font.Text), Font)
         End If
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then
             txtAxis_Y_S_Label_Font.Text = objFontConverter.ConvertToString(objFontDialog.Font)
         End If
     End Sub

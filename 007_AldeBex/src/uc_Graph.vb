@@ -133,10 +133,10 @@ Partial Public Class uc_Graph
     Dim dtY_S_Multiple_Limit As DataTable
 
     ''' <summary>
-    ''' This holds a DialogResult, not a font. As an enum field it starts at DialogResult.None
-    ''' (value 0) until a dialog result is stored in it.
+    ''' As an enum field it starts at DialogResult.None (value 0) until a dialog result is stored
+    ''' in it.
     ''' </summary>
-    Dim objFonts As DialogResult
+    Dim objFontDialogResult As DialogResult
     ''' <summary>
     ''' Starts as Nothing; any use before a FontDialog is assigned throws a NullReferenceException.
     ''' </summary>
