@@ -293,20 +293,20 @@ Public Class clsScheduleTask
     ''' throws.
     ''' </summary>
     Public Function GetTask(strTaskName As String) As Task
-        Dim objReports As Task
+        Dim objFoundTask As Task
 
         Try
             objTaskService = New TaskService
             objTask = objTaskService.RootFolder.GetTasks(Nothing).Where(Function(A) A.Name.ToLower = strTaskName.ToLower).FirstOrDefault
-            objReports = objTask
+            objFoundTask = objTask
 
         Catch ex As Exception
-            objReports = Nothing
+            objFoundTask = Nothing
         Finally
             If objTaskService IsNot Nothing Then objTaskService.Dispose()
         End Try
 
-        Return objReports
+        Return objFoundTask
     End Function
 
 
