@@ -5,7 +5,7 @@ Imports Aldebex_Class
 Module modFunctions
 
     Dim strAuditQuery, strQuery As String
-    Public intApplicationType As Integer = 0 ' 0-Development Tool,1-Run Time Tool
+    Public intApplicationType As Integer = enmApplicationType.Development_Tool ' 0-Development Tool,1-Run Time Tool
     ''' <summary>
     ''' Trims the text and removes single quotes completely, so "it's " becomes "its".
     ''' </summary>
