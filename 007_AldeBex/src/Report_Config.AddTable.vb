@@ -90,7 +90,7 @@ Partial Public Class Report_Config
     Private Function GetReportSection() As String
 
         GetReportSection = String.Empty
-        If intApplicationType = 2 Then
+        If intApplicationType = modDeclaration.enmApplicationType.Web_Report_Applicaiton Then
             If tbReport.SelectedIndex = 0 Then
                 GetReportSection = "RH"
             End If
@@ -130,7 +130,7 @@ Partial Public Class Report_Config
     Private Function GetReportSectionTitle() As String
 
         GetReportSectionTitle = String.Empty
-        If intApplicationType = 2 Then
+        If intApplicationType = modDeclaration.enmApplicationType.Web_Report_Applicaiton Then
             If tbReport.SelectedIndex = 0 Then
                 GetReportSectionTitle = "Report Header"
             End If

@@ -258,7 +258,7 @@ Partial Public Class Report_Config
     Private Function GetTableFromId(lngTableId As Long) As TableLayoutPanel
         GetTableFromId = Nothing
         Try
-            If intApplicationType = 2 Then
+            If intApplicationType = modDeclaration.enmApplicationType.Web_Report_Applicaiton Then
                 If tbReport.SelectedIndex = 0 Then
                     GetTableFromId = flpRH.Controls.Find("tbl_" & lngTableId, True)(0)
                 End If

@@ -30,7 +30,7 @@ Partial Public Class Report_Config
         Dim colWidth As Integer
         Dim intVisibleTabs As Integer = 6
 
-        If intApplicationType = 2 Then
+        If intApplicationType = modDeclaration.enmApplicationType.Web_Report_Applicaiton Then
             intVisibleTabs = 2
         End If
 

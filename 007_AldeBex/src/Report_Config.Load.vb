@@ -122,7 +122,7 @@ Partial Public Class Report_Config
         tbReport.Height = pnlMain.Height - 75
         tbReport.Width = pnlMain.Width - lstReports.Width - 15
 
-        If intApplicationType = 2 Then
+        If intApplicationType = modDeclaration.enmApplicationType.Web_Report_Applicaiton Then
             cmdDynamicTable.Visible = True
             ' Index 0 is removed three times because each removal shifts the later tabs down. This
             ' drops the PH, PHL and PHR tabs from the seven-tab order PH, PHL, PHR, RH, DS, RF,
