@@ -306,7 +306,7 @@ Partial Public Class Report_Config
                         If MyDataTable.Rows(0)("ControlType") & "" <> String.Empty Then
                             ControlType = MyDataTable.Rows(0)("ControlType")
                         Else
-                            ControlType = 380
+                            ControlType = Control_Type.TextLabel
                         End If
                     End If
 
@@ -342,18 +342,18 @@ Partial Public Class Report_Config
                             ObjSubMenuItem = New ToolStripMenuItem
                             ' The name prefix tells mnuTableProperties_Click the control type: 1
                             ' al_, 2 au_, 120 gl_, 342 tag_, anything else ctl_.
-                            If ControlType = 120 Then
+                            If ControlType = Control_Type.Graph Then
                                 ObjSubMenuItem.Text = " Graph Settings"
                             Else
                                 ObjSubMenuItem.Text = " Update Settings"
                             End If
-                            If ControlType = 1 Then
+                            If ControlType = Control_Type.AlarmTag Then
                                 ObjSubMenuItem.Name = "al_" & MyDataTable.Rows(intCtr)("ControlId").ToString
-                            ElseIf ControlType = 2 Then
+                            ElseIf ControlType = Control_Type.AuditTag Then
                                 ObjSubMenuItem.Name = "au_" & MyDataTable.Rows(intCtr)("ControlId").ToString
-                            ElseIf ControlType = 120 Then
+                            ElseIf ControlType = Control_Type.Graph Then
                                 ObjSubMenuItem.Name = "gl_" & MyDataTable.Rows(intCtr)("ControlId").ToString
-                            ElseIf ControlType = 342 Then
+                            ElseIf ControlType = Control_Type.TagId Then
                                 ObjSubMenuItem.Name = "tag_" & MyDataTable.Rows(intCtr)("ControlId").ToString
                             Else
                                 ObjSubMenuItem.Name = "ctl_" & MyDataTable.Rows(intCtr)("ControlId").ToString

@@ -40,7 +40,7 @@ Partial Public Class Report_Config
             'Id of Control used to identify it in TagConfig table
             objTagConfig.lblReportName.Text = "Control Id: -" & CType(objTagConfig.lngControlId, String)
             'Set the type of control as being a graph control
-            objGraph.intControlType = 120
+            objGraph.intControlType = Control_Type.Graph
             objTagConfig.strReportType = CType(cmbReportType.SelectedValue, String)
             'Loads Resposible Controls
             objTagConfig.Timer1.Enabled = True
@@ -51,7 +51,7 @@ Partial Public Class Report_Config
             ' The rest of the name after "gl_" must be numeric, or CLng throws.
             objGraph.lngControlId = CLng(sender.name.ToString.Replace("gl_", String.Empty))
             objGraph.lngRecordId = Me.lngRecordId
-            objGraph.intControlType = 120
+            objGraph.intControlType = Control_Type.Graph
             objGraph.strReportType = CType(cmbReportType.SelectedValue, String)
             objGraph.Location = New Point(5, 8)
             objGraph.Visible = True
