@@ -211,7 +211,7 @@ Partial Public Class Report_Config
 
 #Region "Mouse Events"
 
-    Private Sub GetSelectedTextBoxes()
+    Private Sub GetSelectedTables()
         Dim MainTable As List(Of TableLayoutPanel) = New List(Of TableLayoutPanel)
         Dim Ids As String = String.Empty
         For Each ctrl As Control In flpPH.Controls
@@ -247,7 +247,7 @@ Partial Public Class Report_Config
         flpPH.Invalidate()
 
         ' Selection is collected only on mouse up, after the final rectangle has been set.
-        GetSelectedTextBoxes()
+        GetSelectedTables()
     End Sub
 
     Private Sub flpPH_MouseMove(sender As Object, e As MouseEventArgs) Handles flpPH.MouseMove
