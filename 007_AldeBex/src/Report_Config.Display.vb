@@ -216,7 +216,7 @@ Partial Public Class Report_Config
         Dim Ids As String = String.Empty
         For Each ctrl As Control In flpPH.Controls
             If TypeOf ctrl Is TableLayoutPanel Then
-                Dim txtBox As TableLayoutPanel = DirectCast(ctrl, TableLayoutPanel)
+                Dim tblPanel As TableLayoutPanel = DirectCast(ctrl, TableLayoutPanel)
 
                 ' A table counts as selected on any overlap with the rectangle, not only when
                 ' fully enclosed.
@@ -226,7 +226,7 @@ Partial Public Class Report_Config
                     If Ids <> String.Empty Then
                         Ids = Ids & ","
                     End If
-                    MainTable.Add(txtBox)
+                    MainTable.Add(tblPanel)
                     Ids = Ids & ctrl.Name.ToString
                 End If
             End If
