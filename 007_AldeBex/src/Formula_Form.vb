@@ -39,7 +39,7 @@ Public Class Formula_Form
     ''' Receives "Y" only when the box is ticked and the user confirms; otherwise it is left empty.
     ''' </summary>
     Public txtUpdateSimilarUnit As TextBox
-    Dim objFonts As DialogResult
+    Dim objFontDialogResult As DialogResult
     Dim objFontDialog As FontDialog
     Dim MyFormulaDatTable As DataTable
 #End Region
@@ -50,8 +50,8 @@ Public Class Formula_Form
         ' The font is round-tripped through FontConverter's string form. MaxLength limits typing
         ' only and does not cut text set from code.
         If txtFonts.Text <> String.Empty Then objFontDialog.Font = TryCast(converter.ConvertFromString(txtFonts.Text), System.Drawing.Font)
-        objFonts = objFontDialog.ShowDialog()
-        If objFonts = Windows.Forms.DialogResult.OK Then txtFonts.Text = converter.ConvertToString(objFontDialog.Font)
+        objFontDialogResult = objFontDialog.ShowDialog()
+        If objFontDialogResult = Windows.Forms.DialogResult.OK Then txtFonts.Text = converter.ConvertToString(objFontDialog.Font)
     End Sub
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
         Me.Close()
