@@ -226,7 +226,7 @@ NextIndex:
 
                     End Try
                     If IsNothing(MyTableTagString) OrElse MyTableTagString.Rows.Count = 0 Then Continue For
-                    If MyNewDatatable.Columns(indexLoop1).ColumnName.ToString.StartsWith(GetControlType(91) & "_") Then
+                    If MyNewDatatable.Columns(indexLoop1).ColumnName.ToString.StartsWith(GetControlType(Control_Type.EventEndDateTime) & "_") Then
                         MyInActiveDataTable = TableDataTable.Select("Active=0 AND EventAssociationID='" & MyActiveDataTable.Rows(indexLoop)("EventAssociationID").ToString & "'", MyTableTagString.Rows(0)("TagName").ToString & " DESC").CopyToDataTable
                         MyNewDataRow(indexLoop1) = MyInActiveDataTable.Rows(0)(MyTableTagString.Rows(0)("TagName"))
 

@@ -32,11 +32,12 @@ Partial Public Class clsCreateReport_1_1
                                 ColHeaderStr = GetControlType(MyDataTable2.Rows(0)("ControlType")) & "_" & MyDataTable2.Rows(0)("ControlId")
                                 If tempDataTable.Columns.Contains(ColHeaderStr) = False Then tempDataTable.Columns.Add(ColHeaderStr)
                                 tempDataTable.AcceptChanges()
-                                ' Type codes 90 and 91 mark the start-time and end-time columns;
-                                ' if either is absent its index stays 0.
-                                If tempDataTable.Columns(EventsIndexLoop1).ToString.Split("_")(0) = GetControlType(90) Then
+                                ' The EventStartDateTime and EventEndDateTime control types mark
+                                ' the start-time and end-time columns; if either is absent its
+                                ' index stays 0.
+                                If tempDataTable.Columns(EventsIndexLoop1).ToString.Split("_")(0) = GetControlType(Control_Type.EventStartDateTime) Then
                                     ColumnNoStartTime = EventsIndexLoop1
-                                ElseIf tempDataTable.Columns(EventsIndexLoop1).ToString.Split("_")(0) = GetControlType(91) Then
+                                ElseIf tempDataTable.Columns(EventsIndexLoop1).ToString.Split("_")(0) = GetControlType(Control_Type.EventEndDateTime) Then
                                     ColumnNoEndTime = EventsIndexLoop1
                                 End If
                             Next
@@ -68,7 +69,7 @@ Partial Public Class clsCreateReport_1_1
                                             End Try
                                             If Not IsNothing(MyDataTable3) Then
                                                 If MyDataTable3.Rows.Count > 0 Then
-                                                    If tempDataTable.Columns(EventsIndexLoop2).ColumnName.ToString.Split("_")(0) = GetControlType(91) Then
+                                                    If tempDataTable.Columns(EventsIndexLoop2).ColumnName.ToString.Split("_")(0) = GetControlType(Control_Type.EventEndDateTime) Then
                                                         If (MyReports_Tables.Rows(lngStartTimeHeaderCol)("EventEndTimeWhereField1") & "") <> String.Empty Then
                                                             EndTimeWhereClause = SQLWhereCaluse(MyReports_Tables.Rows(lngStartTimeHeaderCol), "EventEndTime", FilterSourceEvents.Rows(EventsIndexLoop1))
                                                             ' The end time is not read from the event row. The
