@@ -237,18 +237,18 @@ Partial Public Class clsCreateReport_1_1
         Try
             ' The codes are 19 min, 20 max, 21 average, 22 count, 18 sum and 8 last; any other
             ' code gives the first row.
-            If AggregateType = 19 Then ''Min
+            If AggregateType = ControlDataPosition.Min_Value Then ''Min
                 ' A null value, or an empty table for Min, Max, Average, First or Last, throws.
                 ' The error is logged and an empty string is returned.
                 TempStr = MyDataTable.AsEnumerable.Min(Function(u) u.Field(Of Double)(TagConfigId.ToString)).ToString
-            ElseIf AggregateType = 20 Then ''Max
+            ElseIf AggregateType = ControlDataPosition.Max_Value Then ''Max
                 TempStr = MyDataTable.AsEnumerable.Max(Function(u) u.Field(Of Double)(TagConfigId.ToString)).ToString
-            ElseIf AggregateType = 21 Then ''Avg
+            ElseIf AggregateType = ControlDataPosition.Avg_Value Then ''Avg
                 TempStr = MyDataTable.AsEnumerable.Average(Function(tc) tc.Field(Of Double)(TagConfigId.ToString)).ToString
-            ElseIf AggregateType = 22 Then ''Cnt
+            ElseIf AggregateType = ControlDataPosition.Count_Value Then ''Cnt
                 ' Count includes only rows whose value is above zero, not every row.
                 TempStr = MyDataTable.AsEnumerable.Count(Function(u) u(TagConfigId.ToString) > 0).ToString
-            ElseIf AggregateType = 18 Then ''Sum
+            ElseIf AggregateType = ControlDataPosition.Sum_Value Then ''Sum
                 TempStr = MyDataTable.AsEnumerable.Sum(Function(tc) tc.Field(Of Double)(TagConfigId.ToString)).ToString
             ElseIf AggregateType = 8 Then ''Last
                 TempStr = MyDataTable.Rows(MyDataTable.Rows.Count - 1)(TagConfigId.ToString).ToString
