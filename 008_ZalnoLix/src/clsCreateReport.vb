@@ -122,7 +122,7 @@ Public Class clsCreateReport
             pdfDoc.Open()
 
             blnDataLoop = False
-            For intMainLoop = 3 To 5
+            For intMainLoop = Report_Sections.Report_Header To Report_Sections.Report_Footer
 
                 Try
                     strReportSection = GetReportSection(intMainLoop)

@@ -137,7 +137,7 @@ Partial Public Class clsCreateReport_1_1
                 ''' <summary>
                 ''' CREATE REPORT SECTIONS WISE DOCUMENT
                 ''' </summary>
-                For intMainLoop = 3 To 5
+                For intMainLoop = Report_Sections.Report_Header To Report_Sections.Report_Footer
 
                     Try
                         strReportSection = GetReportSection(intMainLoop)

@@ -160,7 +160,7 @@ Partial Public Class clsCreateReport_1_1
                 blnDataLoop = False
                 ' The PDF output covers only sections 3 to 5, while the Excel output walks
                 ' sections 0 to 5.
-                For intMainLoop = 3 To 5
+                For intMainLoop = Report_Sections.Report_Header To Report_Sections.Report_Footer
                     Try
                         strReportSection = GetReportSection(intMainLoop)
                         WriteErrorLogFileXml("Report Processing", String.Empty, strReportSection + " Section Printing Started", String.Empty, String.Empty, TranslateDateTime(Now), String.Empty)
@@ -278,7 +278,7 @@ NextStep:
                 Dim WB As XLWorkbook = objXL.CreateWorkbook("Sheet1")
                 Dim oWs As IXLWorksheet = WB.Worksheet("Sheet1")
 
-                For intMainLoop = 0 To 5
+                For intMainLoop = Report_Sections.Page_Header To Report_Sections.Report_Footer
                     Try
                         strReportSection = GetReportSection(intMainLoop)
                         strQuery = "ReportId=" & ReportId & " And ReportSection='" & strReportSection & "'"
