@@ -467,7 +467,7 @@ NextIndex:
                             If strQuery.Contains("PIVOT") Then
                                 strQuery = strQuery & " WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & strFromDateTime & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & strFromDateTime & "')"
                             Else
-                                strQuery = "SELECT * FROM ( " & vbNewLine & "SELECT *,DATEADD(MINUTE,(DATEDIFF(MINUTE, '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & CStr((intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60) & ",'1990-01-01T00:00:00') As RefDate FROM ( " & vbNewLine & strQuery & vbNewLine & " ) RT ) LT WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate"
+                                strQuery = "SELECT * FROM ( " & vbNewLine & "SELECT *,DATEADD(MINUTE,(DATEDIFF(MINUTE, '1990-01-01T00:00:00', CONVERT(CHAR(16), LogDateTime,20)) /" & (intLogInterval / 60).ToString & "  ) * " & intLogInterval / 60 & ",'1990-01-01T00:00:00') As RefDate FROM ( " & vbNewLine & strQuery & vbNewLine & " ) RT ) LT WHERE CONVERT(CHAR(16), LogDateTime,20) = RefDate"
                                 strQuery = "SELECT * FROM ( " & vbNewLine & strQuery & " ) LT  WHERE CAST(CONVERT(CHAR(16), CONVERT(VARCHAR(23),LOGDATETIME,121),20) AS datetime) = DATEADD(SECOND,(DATEDIFF(SECOND, '" & strFromDateTime & "', LOGDATETIME) /" & intLogInterval & ") *" & intLogInterval & ",'" & strFromDateTime & "')"
 
                             End If
