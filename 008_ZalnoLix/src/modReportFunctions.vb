@@ -249,7 +249,7 @@ Public Module modReportFunctions
                 objSystemFont = TryCast(cvt.ConvertFromString(strFontDetails), System.Drawing.Font)
             End If
             objBrush = New SolidBrush(Color.Black)
-            objFont = CType(objSystemFont, System.Drawing.Font)
+            objFont = objSystemFont
         Catch sysex As Exception
 
         End Try
