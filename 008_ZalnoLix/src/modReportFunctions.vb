@@ -98,88 +98,88 @@ Public Module modReportFunctions
     ''' horizontal and 4, 5, 6 for top, middle, bottom. Unknown codes give centered and middle.
     ''' </summary>
     Public Function CellAlignment(ByVal objCell As PdfPCell, ByVal CellAligment As Integer) As PdfPCell
-        If CellAligment = 512 Then
-            objCell.HorizontalAlignment = 1
-            objCell.VerticalAlignment = 6
-        ElseIf CellAligment = 256 Then
-            objCell.HorizontalAlignment = 0
-            objCell.VerticalAlignment = 6
-        ElseIf CellAligment = 1024 Then
-            objCell.HorizontalAlignment = 2
-            objCell.VerticalAlignment = 6
-        ElseIf CellAligment = 32 Then
-            objCell.HorizontalAlignment = 1
-            objCell.VerticalAlignment = 5
-        ElseIf CellAligment = 16 Then
-            objCell.HorizontalAlignment = 0
-            objCell.VerticalAlignment = 5
-        ElseIf CellAligment = 64 Then
-            objCell.HorizontalAlignment = 2
-            objCell.VerticalAlignment = 5
-        ElseIf CellAligment = 2 Then
-            objCell.HorizontalAlignment = 1
-            objCell.VerticalAlignment = 4
-        ElseIf CellAligment = 1 Then
-            objCell.HorizontalAlignment = 0
-            objCell.VerticalAlignment = 4
-        ElseIf CellAligment = 4 Then
-            objCell.HorizontalAlignment = 2
-            objCell.VerticalAlignment = 4
+        If CellAligment = ContentAlignment.BottomCenter Then
+            objCell.HorizontalAlignment = Element.ALIGN_CENTER
+            objCell.VerticalAlignment = Element.ALIGN_BOTTOM
+        ElseIf CellAligment = ContentAlignment.BottomLeft Then
+            objCell.HorizontalAlignment = Element.ALIGN_LEFT
+            objCell.VerticalAlignment = Element.ALIGN_BOTTOM
+        ElseIf CellAligment = ContentAlignment.BottomRight Then
+            objCell.HorizontalAlignment = Element.ALIGN_RIGHT
+            objCell.VerticalAlignment = Element.ALIGN_BOTTOM
+        ElseIf CellAligment = ContentAlignment.MiddleCenter Then
+            objCell.HorizontalAlignment = Element.ALIGN_CENTER
+            objCell.VerticalAlignment = Element.ALIGN_MIDDLE
+        ElseIf CellAligment = ContentAlignment.MiddleLeft Then
+            objCell.HorizontalAlignment = Element.ALIGN_LEFT
+            objCell.VerticalAlignment = Element.ALIGN_MIDDLE
+        ElseIf CellAligment = ContentAlignment.MiddleRight Then
+            objCell.HorizontalAlignment = Element.ALIGN_RIGHT
+            objCell.VerticalAlignment = Element.ALIGN_MIDDLE
+        ElseIf CellAligment = ContentAlignment.TopCenter Then
+            objCell.HorizontalAlignment = Element.ALIGN_CENTER
+            objCell.VerticalAlignment = Element.ALIGN_TOP
+        ElseIf CellAligment = ContentAlignment.TopLeft Then
+            objCell.HorizontalAlignment = Element.ALIGN_LEFT
+            objCell.VerticalAlignment = Element.ALIGN_TOP
+        ElseIf CellAligment = ContentAlignment.TopRight Then
+            objCell.HorizontalAlignment = Element.ALIGN_RIGHT
+            objCell.VerticalAlignment = Element.ALIGN_TOP
         Else
-            objCell.HorizontalAlignment = 1
-            objCell.VerticalAlignment = 5
+            objCell.HorizontalAlignment = Element.ALIGN_CENTER
+            objCell.VerticalAlignment = Element.ALIGN_MIDDLE
         End If
 
         Return objCell
     End Function
 
     Public Function TableAlignment(ByVal objTable As PdfPTable, ByVal CellAligment As Integer) As PdfPTable
-        If CellAligment = 512 Then
-            objTable.HorizontalAlignment = 1
-        ElseIf CellAligment = 256 Then
-            objTable.HorizontalAlignment = 0
-        ElseIf CellAligment = 1024 Then
-            objTable.HorizontalAlignment = 2
-        ElseIf CellAligment = 32 Then
-            objTable.HorizontalAlignment = 1
-        ElseIf CellAligment = 16 Then
-            objTable.HorizontalAlignment = 0
-        ElseIf CellAligment = 64 Then
-            objTable.HorizontalAlignment = 2
-        ElseIf CellAligment = 2 Then
-            objTable.HorizontalAlignment = 1
-        ElseIf CellAligment = 1 Then
-            objTable.HorizontalAlignment = 0
-        ElseIf CellAligment = 4 Then
-            objTable.HorizontalAlignment = 2
+        If CellAligment = ContentAlignment.BottomCenter Then
+            objTable.HorizontalAlignment = Element.ALIGN_CENTER
+        ElseIf CellAligment = ContentAlignment.BottomLeft Then
+            objTable.HorizontalAlignment = Element.ALIGN_LEFT
+        ElseIf CellAligment = ContentAlignment.BottomRight Then
+            objTable.HorizontalAlignment = Element.ALIGN_RIGHT
+        ElseIf CellAligment = ContentAlignment.MiddleCenter Then
+            objTable.HorizontalAlignment = Element.ALIGN_CENTER
+        ElseIf CellAligment = ContentAlignment.MiddleLeft Then
+            objTable.HorizontalAlignment = Element.ALIGN_LEFT
+        ElseIf CellAligment = ContentAlignment.MiddleRight Then
+            objTable.HorizontalAlignment = Element.ALIGN_RIGHT
+        ElseIf CellAligment = ContentAlignment.TopCenter Then
+            objTable.HorizontalAlignment = Element.ALIGN_CENTER
+        ElseIf CellAligment = ContentAlignment.TopLeft Then
+            objTable.HorizontalAlignment = Element.ALIGN_LEFT
+        ElseIf CellAligment = ContentAlignment.TopRight Then
+            objTable.HorizontalAlignment = Element.ALIGN_RIGHT
         Else
-            objTable.HorizontalAlignment = 1
+            objTable.HorizontalAlignment = Element.ALIGN_CENTER
         End If
 
         Return objTable
     End Function
 
     Public Function ImageAlignment(ByVal objImage As Image, ByVal CellAligment As Integer) As Image
-        If CellAligment = 512 Then
-            objImage.Alignment = 1
-        ElseIf CellAligment = 256 Then
-            objImage.Alignment = 0
-        ElseIf CellAligment = 1024 Then
-            objImage.Alignment = 2
-        ElseIf CellAligment = 32 Then
-            objImage.Alignment = 1
-        ElseIf CellAligment = 16 Then
-            objImage.Alignment = 0
-        ElseIf CellAligment = 64 Then
-            objImage.Alignment = 2
-        ElseIf CellAligment = 2 Then
-            objImage.Alignment = 1
-        ElseIf CellAligment = 1 Then
-            objImage.Alignment = 0
-        ElseIf CellAligment = 4 Then
-            objImage.Alignment = 2
+        If CellAligment = ContentAlignment.BottomCenter Then
+            objImage.Alignment = Image.MIDDLE_ALIGN
+        ElseIf CellAligment = ContentAlignment.BottomLeft Then
+            objImage.Alignment = Image.LEFT_ALIGN
+        ElseIf CellAligment = ContentAlignment.BottomRight Then
+            objImage.Alignment = Image.RIGHT_ALIGN
+        ElseIf CellAligment = ContentAlignment.MiddleCenter Then
+            objImage.Alignment = Image.MIDDLE_ALIGN
+        ElseIf CellAligment = ContentAlignment.MiddleLeft Then
+            objImage.Alignment = Image.LEFT_ALIGN
+        ElseIf CellAligment = ContentAlignment.MiddleRight Then
+            objImage.Alignment = Image.RIGHT_ALIGN
+        ElseIf CellAligment = ContentAlignment.TopCenter Then
+            objImage.Alignment = Image.MIDDLE_ALIGN
+        ElseIf CellAligment = ContentAlignment.TopLeft Then
+            objImage.Alignment = Image.LEFT_ALIGN
+        ElseIf CellAligment = ContentAlignment.TopRight Then
+            objImage.Alignment = Image.RIGHT_ALIGN
         Else
-            objImage.Alignment = 1
+            objImage.Alignment = Image.MIDDLE_ALIGN
         End If
 
         Return objImage
@@ -190,24 +190,24 @@ Public Module modReportFunctions
     ''' paragraph's alignment unchanged.
     ''' </summary>
     Public Function ParagraphAlignment(ByVal objParagraph As Paragraph, ByVal Aligment As Integer) As Paragraph
-        If Aligment = 512 Then
-            objParagraph.Alignment = 1
-        ElseIf Aligment = 256 Then
-            objParagraph.Alignment = 0
-        ElseIf Aligment = 1024 Then
-            objParagraph.Alignment = 2
-        ElseIf Aligment = 32 Then
-            objParagraph.Alignment = 1
-        ElseIf Aligment = 16 Then
-            objParagraph.Alignment = 0
-        ElseIf Aligment = 64 Then
-            objParagraph.Alignment = 2
-        ElseIf Aligment = 2 Then
-            objParagraph.Alignment = 1
-        ElseIf Aligment = 1 Then
-            objParagraph.Alignment = 0
-        ElseIf Aligment = 4 Then
-            objParagraph.Alignment = 2
+        If Aligment = ContentAlignment.BottomCenter Then
+            objParagraph.Alignment = Element.ALIGN_CENTER
+        ElseIf Aligment = ContentAlignment.BottomLeft Then
+            objParagraph.Alignment = Element.ALIGN_LEFT
+        ElseIf Aligment = ContentAlignment.BottomRight Then
+            objParagraph.Alignment = Element.ALIGN_RIGHT
+        ElseIf Aligment = ContentAlignment.MiddleCenter Then
+            objParagraph.Alignment = Element.ALIGN_CENTER
+        ElseIf Aligment = ContentAlignment.MiddleLeft Then
+            objParagraph.Alignment = Element.ALIGN_LEFT
+        ElseIf Aligment = ContentAlignment.MiddleRight Then
+            objParagraph.Alignment = Element.ALIGN_RIGHT
+        ElseIf Aligment = ContentAlignment.TopCenter Then
+            objParagraph.Alignment = Element.ALIGN_CENTER
+        ElseIf Aligment = ContentAlignment.TopLeft Then
+            objParagraph.Alignment = Element.ALIGN_LEFT
+        ElseIf Aligment = ContentAlignment.TopRight Then
+            objParagraph.Alignment = Element.ALIGN_RIGHT
         End If
         Return objParagraph
     End Function
