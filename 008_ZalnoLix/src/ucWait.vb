@@ -1,5 +1,5 @@
 ''' <summary>
-''' The "please wait" panel that 003 and 007 lay over a form (AddPleaseWaitControl) while a long step
+''' The "please wait" panel that LordaLia and AldeBex lay over a form (AddPleaseWaitControl) while a long step
 ''' runs; the callers only centre it, show or hide it and bring it to the front.
 ''' </summary>
 Public Class ucWait
