@@ -354,7 +354,7 @@ Public Class clsPROFICY_HISTORIAN_API
                             lngTagConfigId = dr.Item("TagConfigId")
                         End If
 
-                        ' The JSON round trip copies the API samples into IHUAPI_Class.Values,
+                        ' The JSON round trip copies the API samples into this project's Values,
                         ' whose TimeStamp and Quality members the projection below reads.
                         Dim jsonSerialize = JsonConvert.SerializeObject(multitagvalues(i).Values, Newtonsoft.Json.Formatting.Indented)
                         Dim deserialize = JsonConvert.DeserializeObject(Of Values())(jsonSerialize)
