@@ -100,7 +100,7 @@ Public Class CSV_Config
                 strQuery = strQuery & " VALUES ('" & ReplaceStr1(txtFileName.Text) & "','" & ReplaceStr1(txtSperator.Text) & "','" & IIf(cmbFileAction.SelectedIndex = 0, "M", "C") & "',"
                 strQuery = strQuery & "'SQL_CSV','" & ReplaceStr1(txtSQLAlias.Text.Trim) & "','" & IIf(cmbAuthentication.SelectedIndex = 0, "W", "S") & "'"
                 'SERVER NAME
-                strQuery = strQuery & ",'" & ReplaceStr1(cmbSQLServer.Text.Trim) & "','" & strCSVDBNameSuffix & txtRecordId.Text & "'"
+                strQuery = strQuery & ",'" & ReplaceStr1(cmbSQLServer.Text.Trim) & "','" & strCSVDBNamePrefix & txtRecordId.Text & "'"
 
                 'SQL USER NAME
                 strQuery = strQuery & ",'" & ReplaceStr1(txtSQLUserName.Text.Trim) & "'"
@@ -129,7 +129,7 @@ Public Class CSV_Config
                             System.IO.Directory.CreateDirectory(Application.StartupPath & "\CSV_File_Format\")
                         End If
                         File.Copy(txtFilePath.Text, Application.StartupPath & "\CSV_File_Format\" & txtRecordId.Text & "_" & txtFileName.Text, True)
-                        strQuery = "UPDATE Source_Config SET SourceDataBase='" & strCSVDBNameSuffix & txtRecordId.Text & "'
+                        strQuery = "UPDATE Source_Config SET SourceDataBase='" & strCSVDBNamePrefix & txtRecordId.Text & "'
                     WHERE SourceId=" & txtRecordId.Text
                         UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True)
                         strQuery = objScheduleTask.CreateTask("D", txtSQLAlias.Text, String.Empty, txtRecordId.Text, CDate(TranslateDateTime(Now.AddMinutes(2))), True, cmbPollSchedule.Text)
@@ -289,8 +289,8 @@ Public Class CSV_Config
         End If
         GetSQLConnectionString("MASTER")
         'DELETE CSVDB 
-        strQuery = "Alter Database " & strCSVDBNameSuffix & txtRecordId.Text & " Set Single_User With Rollback Immediate;
-                    Drop Database " & strCSVDBNameSuffix & txtRecordId.Text & ";"
+        strQuery = "Alter Database " & strCSVDBNamePrefix & txtRecordId.Text & " Set Single_User With Rollback Immediate;
+                    Drop Database " & strCSVDBNamePrefix & txtRecordId.Text & ";"
         If UpdateSQLTabelQuery(strQuery, strSQlConnectionString, True) = 0 Then
             Exit Sub
         End If
@@ -748,7 +748,7 @@ Public Class CSV_Config
 
         'CREATE TABLE
         Try
-            GetSQLConnectionString(strCSVDBNameSuffix & txtRecordId.Text)
+            GetSQLConnectionString(strCSVDBNamePrefix & txtRecordId.Text)
             Dim connection2 As SqlConnection = New SqlConnection(strSQlConnectionString)
             strQuery = String.Empty
             For iCol As Integer = 0 To grdCSVStructure.ColumnCount - 1

@@ -32,7 +32,7 @@ Public Module modDeclaration
     Public strAuditSource As String
     Public strMTKSource As String
     Public strShiftSource As String
-    Public strCSVDBNameSuffix As String = "iRAS_CSV_"
+    Public strCSVDBNamePrefix As String = "iRAS_CSV_"
 
     Public strProductCode As String
     Public strCompanyName As String
