@@ -8,24 +8,24 @@ Public NotInheritable Class SplashScreen
         ' it would try to connect again on every tick.
         Me.tmrDatabaseConnection.Enabled = False
 
-        Dim X As String = String.Empty
+        Dim strConnectionError As String = String.Empty
         Dim tmpstr As String = "{12} * 0.00135951"
         tmpstr = tmpstr.Replace("{12}", "1000")
         Dim dt As New DataTable
         Dim result As Object = dt.Compute(tmpstr, "")
 
 
-        X = ConnectSQLiteDatbase()
+        strConnectionError = ConnectSQLiteDatbase()
 
         ' An empty string means the connection succeeded. On failure the error is shown and the
         ' user may retry (the timer is enabled again) or quit.
-        If X = String.Empty Then
+        If strConnectionError = String.Empty Then
             'Check applicaiton setup
             CheckApplicationSetup(True)
 
             LoginForm.Show()
             Me.Hide()
-        ElseIf MessageBox.Show(X, Me.Text, MessageBoxButtons.RetryCancel, MessageBoxIcon.Error) = DialogResult.Retry Then
+        ElseIf MessageBox.Show(strConnectionError, Me.Text, MessageBoxButtons.RetryCancel, MessageBoxIcon.Error) = DialogResult.Retry Then
             Me.tmrDatabaseConnection.Enabled = True
         Else
             Application.Exit()
