@@ -324,7 +324,7 @@ Public Class TableCellControlProperties
                     ' constructor reads them back. Single quotes in the custom function fields are
                     ' doubled for the SQL literal.
                     strQuery = "UPDATE Reports_Tables SET TableSrNo='" & objTableProperties.TableIndex & "',TableRows='" & objTableProperties.RowCount & "',TableCols='" & objTableProperties.ColumnCount & "'
-                   ,TableTitle='" & ReplaceStr1(objTableProperties.Text) & "',PageBreakAfter=" & GetEnumDescription(objTableProperties.PageBreak) & ",SpacingBefore=" & objTableProperties.SpacingBefore & ",SpacingAfter=" & objTableProperties.SpacingAfter & ",TableBorder=" & GetEnumDescription(objTableProperties.TableBorder) & ",TitleBgColor='" & objTableProperties.TitleBgColor.Name & "',TitleBorder=" & GetEnumDescription(objTableProperties.TitleBorder) & ",TitleColor='" & objTableProperties.TitleColor.Name & "',TitleFonts='" & CType(Me.cvt, Object).ConvertToString(objTableProperties.TitleFonts) & "',TtitleAlignment=" & objTableProperties.TtitleAlignment & " ,SummarySectionDisplay='" & GetEnumDescription(objTableProperties.SummarySectionDisplay) & "'
+                   ,TableTitle='" & ReplaceStr1(objTableProperties.Text) & "',PageBreakAfter=" & GetEnumDescription(objTableProperties.PageBreak) & ",SpacingBefore=" & objTableProperties.SpacingBefore & ",SpacingAfter=" & objTableProperties.SpacingAfter & ",TableBorder=" & GetEnumDescription(objTableProperties.TableBorder) & ",TitleBgColor='" & objTableProperties.TitleBgColor.Name & "',TitleBorder=" & GetEnumDescription(objTableProperties.TitleBorder) & ",TitleColor='" & objTableProperties.TitleColor.Name & "',TitleFonts='" & Me.cvt.ConvertToString(objTableProperties.TitleFonts) & "',TtitleAlignment=" & objTableProperties.TtitleAlignment & " ,SummarySectionDisplay='" & GetEnumDescription(objTableProperties.SummarySectionDisplay) & "'
                      ,TableFlowBreak='" & objTableProperties.TableFlowBreak & "'
                      ,SplitColRowsCount='" & objTableProperties.SplitTableRowCount & "'
                      ,PivotDateCols='" & objTableProperties.PivotDateCols & "',Table_Width_Type='" & GetEnumDescription(objTableProperties.TableWidthType) & "',StartSourceId=" & objTableProperties.StartSourceId & " ,CustomFunction='" & Replace(objTableProperties.CustomFunction, "'", "''") & "' ,CustomFunction_Parameter='" & Replace(objTableProperties.CustomFunctionParameter, "'", "''") & "',ChangeValue_ColumnNo=" & objTableProperties.ChangeValueColumnNo & "
@@ -543,7 +543,7 @@ Public Class TableCellControlProperties
             Me.strQuery = Me.strQuery & " VALUES (" & Me.ControlId & "," & Me.ReportId
             Me.strQuery = Me.strQuery & ",'" & ReplaceStr1(objCellControlProperties.Text.Trim) & "'"
             Me.strQuery = Me.strQuery & ",'" & objCellControlProperties.ForeColor.Name & "'"
-            Me.strQuery = Me.strQuery & ",'" & CType(Me.cvt, Object).ConvertToString(objCellControlProperties.Fonts) & "'"
+            Me.strQuery = Me.strQuery & ",'" & Me.cvt.ConvertToString(objCellControlProperties.Fonts) & "'"
             Me.strQuery = Me.strQuery & ",'" & ReplaceStr1(objCellControlProperties.DateFormat) & "')"
             InsertSQLLiteRecordQuery(Me.strQuery, strConfigDBName, True)
 
@@ -584,7 +584,7 @@ Public Class TableCellControlProperties
                 Me.strQuery = "UPDATE Reports_Tables_Cells_Controls_Tags SET "
                 Me.strQuery = Me.strQuery & " ControlText='" & ReplaceStr1(objCellControlProperties.Text.Trim) & "'"
                 Me.strQuery = Me.strQuery & ",ControlColor='" & objCellControlProperties.ForeColor.Name & "'"
-                Me.strQuery = Me.strQuery & ",ControlFonts='" & CType(Me.cvt, Object).ConvertToString(objCellControlProperties.Fonts) & "'"
+                Me.strQuery = Me.strQuery & ",ControlFonts='" & Me.cvt.ConvertToString(objCellControlProperties.Fonts) & "'"
                 Me.strQuery = Me.strQuery & ",ControlText='" & ReplaceStr1(objCellControlProperties.Text.Trim) & "'"
                 Me.strQuery = Me.strQuery & ",ControlFormat = '" & ReplaceStr1(objCellControlProperties.DateFormat) & "'"
                 Me.strQuery = Me.strQuery & ",ModifedBy = '" & strLoginName & "'"
@@ -718,7 +718,7 @@ Public Class TableCellControlProperties
                     If MyDataTable.Rows(0).Item("TitleFonts") & "" <> String.Empty Then
                         ' Font text is written by FontConverter.ConvertToString on save and read
                         ' back here. TryCast yields Nothing if the result is not a Font.
-                        Me.Title_Fonts = TryCast(CType(Me.cvt, Object).ConvertFromString(MyDataTable.Rows(0).Item("TitleFonts").ToString), Font)
+                        Me.Title_Fonts = TryCast(Me.cvt.ConvertFromString(MyDataTable.Rows(0).Item("TitleFonts").ToString), Font)
                     Else
                         Me.Title_Fonts = New Font("Arial", 10, FontStyle.Regular)
                     End If
@@ -1037,7 +1037,7 @@ Public Class TableCellControlProperties
                     Me.MyControlType = MyDataTable.Rows(0).Item("ControlType")
                     Me.Fore_Color = Color.FromName(MyDataTable.Rows(0).Item("ControlColor"))
 
-                    Me.Text_Fonts = TryCast(CType(Me.cvt, Object).ConvertFromString(MyDataTable.Rows(0).Item("ControlFonts").ToString), Font)
+                    Me.Text_Fonts = TryCast(Me.cvt.ConvertFromString(MyDataTable.Rows(0).Item("ControlFonts").ToString), Font)
                     Me.Text = MyDataTable.Rows(0).Item("ControlText") & ""
                     Me.Date_Time = MyDataTable.Rows(0).Item("ControlFormat") & ""
                     ' The text, font and color formulas, as every writer stores them.
