@@ -44,7 +44,7 @@ Partial Public Class Tag_Import
             INNER JOIN Units U On U.UnitId=RTCCT.UnitId
             LEFT OUTER JOIN Products P On P.ProductId=RTCCT.ProductId
             WHERE RTCCT.ReportId=" & strSource_Report_Id & "
-            And ControlType=" & 120 & " Order By RTCCT.ControlId,U.UnitName,P.ProductName"
+            And ControlType=" & Control_Type.Graph & " Order By RTCCT.ControlId,U.UnitName,P.ProductName"
 
 
         MyControls_Tags_Graph = GetSQLiteDataTable(strQuery, strConfigDBName, True)
@@ -58,7 +58,7 @@ Partial Public Class Tag_Import
                         LEFT OUTER JOIN Reports_Tables_Cells_Controls_Tags RTCCT
                         ON RTCCT.ControlId=RTCC.ControlId
                         WHERE RT.ReportId=" & strSource_Report_Id & " AND ReportSection='DS'
-                        AND (ControlType='" & 380 & "')"
+                        AND (ControlType='" & Control_Type.TextLabel & "')"
         MyReportTableHeaderDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, True)
 
         ' Import reads the sheet before the dispatch below. Each Import_ routine can then rely on

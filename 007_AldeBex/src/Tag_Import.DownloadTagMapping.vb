@@ -93,11 +93,11 @@ Partial Public Class Tag_Import
             strQuery = String.Empty
             If strType = "RT" Then
                 ' The control types are compared as text against the ControlType column.
-                strQuery &= " (ControlType='" & 342 & "' Or ControlType='" & 1 & "' Or ControlType='" & 2 & "'
-                        Or ControlType='" & 20 & "')"
+                strQuery &= " (ControlType='" & Control_Type.TagId & "' Or ControlType='" & Control_Type.AlarmTag & "' Or ControlType='" & Control_Type.AuditTag & "'
+                        Or ControlType='" & Control_Type.Batch_Tag & "')"
             Else
-                strQuery &= " (ControlType='" & 366 & "' Or ControlType='" & 365 & "' Or ControlType='" & 364 & "'
-                        Or ControlType='" & 367 & "' Or ControlType='" & 371 & "')"
+                strQuery &= " (ControlType='" & Control_Type.AvgValue & "' Or ControlType='" & Control_Type.MaxValue & "' Or ControlType='" & Control_Type.MinValue & "'
+                        Or ControlType='" & Control_Type.SumValue & "' Or ControlType='" & Control_Type.MKTValue & "')"
             End If
 
             ' When no control of the requested types exists, CopyToDataTable throws and the outer
