@@ -356,7 +356,7 @@ Public NotInheritable Class System_Diagnosis
             ' New page Header
             objWs = objWb.Worksheets.Add(MyDataTableRow.TableName.ToString)
             objWs.FirstRow().FirstCell.InsertData(MyDataTableColumn)
-            objIxl = objWs.Row(Convert.ToInt32(objWs.LastRowUsed().RowNumber() + 1))
+            objIxl = objWs.Row(objWs.LastRowUsed().RowNumber() + 1)
             objIxl.FirstCell.InsertData(MyDataTableRow)
 
             objWb.ColumnWidth = 100
