@@ -51,7 +51,7 @@ Public Class SMTP_Config
         End If
     End Sub
     Private Function ValidateSMTP() As Boolean
-        Dim strReturnValue As Boolean = False
+        Dim blnReturnValue As Boolean = False
         If txtSMTPEmail.Text.Trim = String.Empty Then
             MsgBox("PLEASE ENTER SMTP EMAIL", MsgBoxStyle.Information, Nothing)
             txtSMTPEmail.Focus()
@@ -84,8 +84,8 @@ Public Class SMTP_Config
             txtSMTPSignature.Focus()
             Exit Function
         End If
-        strReturnValue = True
-        Return strReturnValue
+        blnReturnValue = True
+        Return blnReturnValue
     End Function
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
