@@ -377,7 +377,7 @@ Partial Public Class SQL_Config
             txtTimeOffSet.Focus()
             Exit Function
         End If
-        If intApplicationType <> 1 AndAlso txtCustomQuery.Text.Trim = String.Empty Then
+        If intApplicationType <> enmApplicationType.Run_Time_Tool AndAlso txtCustomQuery.Text.Trim = String.Empty Then
             If cmbTableType.SelectedIndex < 0 Then
                 MsgBox("PLEASE SELECT TABLE TYPE", vbInformation)
                 cmbTableType.Focus()
@@ -522,7 +522,7 @@ Partial Public Class SQL_Config
     ''' types keep tags in a tag table and values in rows of the data tables.
     ''' </summary>
     Private Sub cmbTableType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTableType.SelectedIndexChanged
-        If intApplicationType = 1 Then Exit Sub
+        If intApplicationType = enmApplicationType.Run_Time_Tool Then Exit Sub
         Dim blnRowTable As Boolean = Not (cmbTableType.SelectedValue & "" = "C" Or cmbTableType.SelectedValue & "" = "B")
         pnlTagTable.Visible = blnRowTable
         lblTagValueCol.Visible = blnRowTable : cmbTagValueCol.Visible = blnRowTable

@@ -36,7 +36,7 @@ Partial Public Class SQL_Config
         objWhereClause = AddWhereClauseControl(Me)
         ' In application type 1 the table options are hidden and the form is cut to 300 pixels
         ' high.
-        If intApplicationType = 1 Then
+        If intApplicationType = enmApplicationType.Run_Time_Tool Then
             pnlTableType.Visible = False
             pnlDataTabel.Visible = False
             pnlTagTable.Visible = False
