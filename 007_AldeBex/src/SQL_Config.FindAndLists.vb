@@ -36,9 +36,9 @@ Partial Public Class SQL_Config
         End If
         If Not myDataTable Is Nothing Then myDataTable.Dispose()
 
-        ' Reports of a type containing "BH" block the delete only when intBrandId is 3; for other
+        ' Reports of a type containing "BH" block the delete only when intBrandId is intRockWell; for other
         ' brands only tag references are checked.
-        If intBrandId = 3 Then
+        If intBrandId = intRockWell Then
             strQuery = "Select ReportId from Reports where ReportType like '%BH%' and SourceID = " & Val(txtRecordId.Text.Trim)
             myDataTable = GetSQLiteDataTable(strQuery, strConfigDBName, True)
             If Not IsDBNull(myDataTable) Then
