@@ -332,7 +332,7 @@ Public Class TableCellControlProperties
                     UpdateSQLLiteTabelQuery(Me.strQuery, strConfigDBName, True)
                     ' The flow break is set on the section panel only when TableFlowBreak is 1. A
                     ' missing panel is ignored, and the saved settings stay in place.
-                    If objTableProperties.TableFlowBreak = 1 Then
+                    If objTableProperties.TableFlowBreak = Table_Flow_Break.Break_1 Then
                         Try
                             flpSectionFlowPanel = Report_Config.Controls.Find("flp" & Me.ReportSection, True)(0)
                             flpSectionFlowPanel.SetFlowBreak(objTable, True)
@@ -651,9 +651,9 @@ Public Class TableCellControlProperties
         Dim Table_Page_Break As Integer = 0
         Dim Split_Col_Rows_Count As Integer = 25
         Dim Pivot_Date_Cols As Integer = 1
-        Dim Summary_Section As Summary_Display = 0
-        Dim TableFlow_Break As Table_Flow_Break = 0
-        Dim Table_Width_Type As Table_Width_Type = 0
+        Dim Summary_Section As Summary_Display = Summary_Display.Top
+        Dim TableFlow_Break As Table_Flow_Break = Table_Flow_Break.No_Break
+        Dim Table_Width_Type As Table_Width_Type = Table_Width_Type.Auto
         Dim Start_SourceId As Integer = 0
         Dim Custom_Function As String = String.Empty
         Dim Custom_Function_Parameter As String = String.Empty
@@ -1005,7 +1005,7 @@ Public Class TableCellControlProperties
         Dim MyCellTextRise As Double
         Dim MyCellLeading As Double
         Dim MyControlType As Control_Type
-        Dim MyControl_Alignment As Control_Aligment = 0
+        Dim MyControl_Alignment As Control_Aligment = Control_Aligment.Vertical
         Dim lngRecordId As Long
         Dim Fore_Color As Color = Color.Black
         Dim Text_Fonts As Font = New Font("Arial", 10, FontStyle.Regular)
