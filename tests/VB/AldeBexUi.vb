@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Drives 007's own forms in the test host. Prepare copies bin/Data etc. beside the test host, points
+''' Drives AldeBex's own forms in the test host. Prepare copies bin/Data etc. beside the test host, points
 ''' both modDeclaration copies at a fresh copy of this worktree's bin/Data/Config_DB.db (the test host's
 ''' folder may be shared with other checkouts) and starts a timer on the test's thread
 ''' that answers each message box the code shows (Yes / OK, recording its text in Messages) and hands

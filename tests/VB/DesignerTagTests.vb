@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Windows.Forms
 
-''' <summary>The tag screens of 007 (Tag_Config, Tag_Config_Manage, Tag_Grouping, Tag_Import) from the menu.</summary>
+''' <summary>The tag screens of AldeBex (Tag_Config, Tag_Config_Manage, Tag_Grouping, Tag_Import) from the menu.</summary>
 <Collection("AldeBex")>
 Public Class DesignerTagTests
 

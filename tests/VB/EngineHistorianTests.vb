@@ -2,7 +2,7 @@ Imports System.IO
 Imports ZalnoLix
 
 ''' <summary>
-''' clsPROFICY_HISTORIAN_API over 004's user API types and the historian stand-in serving a process-data file.
+''' clsPROFICY_HISTORIAN_API over ProficyHistorianUserAPI's user API types and the historian stand-in serving a process-data file.
 ''' </summary>
 Public Class EngineHistorianTests
 

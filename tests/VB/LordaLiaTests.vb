@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' LordaLia from its start (SplashScreen opening the tool its type names) through Report_Builder and
-''' Report_Viewer, and Schedular.exe as the task runs it, on a copy of Config_DB holding what 007 writes for
+''' Report_Viewer, and Schedular.exe as the task runs it, on a copy of Config_DB holding what AldeBex writes for
 ''' a report: a unit, a Data Log and a Batch report whose DS table shows two tags of an OPC HDA source
 ''' (the stand-in serving ProcessData.csv). Message boxes are answered by AldeBexUi.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports ZalnoLix
 
 ''' <summary>
 ''' The engine's OPC DA and historian Client Access readers over the stand-ins serving a process-data file the
-''' test writes, the OPC HDA reader's refusal of an unknown tag, and 007's task registration over the task
+''' test writes, the OPC HDA reader's refusal of an unknown tag, and AldeBex's task registration over the task
 ''' folder stand-in. (The OPC HDA and user API reads are in EngineOPCHDATests and EngineHistorianTests.)
 ''' </summary>
 Public Class OutsideHostTests

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' 007's source, schedule and diagnosis screens, opened from the menu as the user does. Dialogs the
+''' AldeBex's source, schedule and diagnosis screens, opened from the menu as the user does. Dialogs the
 ''' screens open (the schedule wizard, the save dialog) are answered by OnDialog from a timer.
 ''' </summary>
 <Collection("AldeBex")>

@@ -195,7 +195,7 @@ CREATE TABLE SMTP_Config (SMTPEmail TEXT, SMTPAddress TEXT, SMTPUserName TEXT, S
 -- Seed.
 ---------------------------------------------------------------------------------------------------
 
--- Encrypted with 008 clsCryptography.Encrypt as it stands: ProductCode = Encrypt('ZEL-507-100')
+-- Encrypted with ZalnoLix's clsCryptography.Encrypt as it stands: ProductCode = Encrypt('ZEL-507-100')
 -- (module bits 111111011: Batch, Data Log, MKT, Alarm, Audit, Shift on, E-Signature off, Backup
 -- and Scheduler on; 100 tags), TagCount = Encrypt('100'), ESignature = Encrypt('N'),
 -- UnitSubUnitCount and ClientInstallation = Encrypt('NA'). ActivationKey is empty, so the copy

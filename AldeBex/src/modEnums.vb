@@ -1,5 +1,5 @@
 ''' <summary>
-''' The enumerations the 007 files name and nothing declares. Status columns of this database keep 0
+''' The enumerations the AldeBex files name and nothing declares. Status columns of this database keep 0
 ''' for active (ReportStatus, ScheduleStatus, TagStatus), so Users.UserStatus does the same.
 ''' </summary>
 Partial Module modDeclaration
@@ -16,7 +16,7 @@ Public Enum enmUserStatus
 End Enum
 
 ''' <summary>
-''' Brand ids next to 008's constants intWinCC (1), intVelledex (2), intRockWell (3) and
+''' Brand ids next to ZalnoLix's constants intWinCC (1), intVelledex (2), intRockWell (3) and
 ''' intKahanControls (4).
 ''' </summary>
 Public Enum enmBrandId
