@@ -63,7 +63,7 @@ Public Class CSV_Config
         End If
     End Sub
 
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         ClearAddonControls()
         frmtoolBar.strMode = "A"
@@ -71,7 +71,7 @@ Public Class CSV_Config
         txtSQLAlias.Focus()
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             If ValidateSQL() = False Then
                 Exit Sub
@@ -260,7 +260,7 @@ Public Class CSV_Config
         End Try
     End Sub
 
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         If txtRecordId.Text.Trim = String.Empty Then
             MsgBox("SELECT RECORD TO DELETE", vbInformation)
             Exit Sub
@@ -309,7 +309,7 @@ Public Class CSV_Config
         ClearAddonControls()
     End Sub
 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT To CHANGE To FIND RECORDS MODE ", vbYesNo) = vbNo Then
             Exit Sub
         End If
@@ -327,7 +327,7 @@ Public Class CSV_Config
         frm.ShowDialog()
     End Sub
 
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex)(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
 

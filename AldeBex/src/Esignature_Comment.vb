@@ -68,12 +68,12 @@ Public Class Esignature_Comment
     Private Sub txtTagID_KeyPress(sender As Object, e As KeyPressEventArgs)
 
     End Sub
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         modFunctions.ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
     End Sub
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         If CheckValidation() = False Then Exit Sub
 
         Dim EsignatureGrpId As String = ""
@@ -112,7 +112,7 @@ Public Class Esignature_Comment
             Next
         End If
     End Sub
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         If txtRecordId.Text.Trim = String.Empty Then
             MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
             Exit Sub
@@ -130,7 +130,7 @@ Public Class Esignature_Comment
         txtComment.Focus()
 
     End Sub
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim FindForm As Search_Form
         FindForm = New Search_Form
@@ -188,7 +188,7 @@ Public Class Esignature_Comment
         frmtoolBar.lngRecordIndex = RecordIndex
         frmtoolBar.EditOperation()
     End Sub
-    Private Sub Navigation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(ByVal sender As Object, ByVal e As EventArgs)
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex)(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
     Private Function CheckValidation() As Boolean

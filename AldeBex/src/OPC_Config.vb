@@ -53,14 +53,14 @@ Public Class OPC_Config
         Catch ex As Exception
         End Try
     End Sub
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
         txtOPCAlias.Focus()
         lblSourceId.Text = String.Empty
     End Sub
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             If txtOPCAlias.Text.Trim = String.Empty Then
                 MsgBox("PLEASE ENTER OPC ALIAS", MsgBoxStyle.Information)
@@ -151,7 +151,7 @@ Public Class OPC_Config
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         Try
             If txtRecordId.Text.Trim = String.Empty Then
                 MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
@@ -171,7 +171,7 @@ Public Class OPC_Config
 
         End Try
     End Sub
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim frmSearch As New Search_Form
         frmSearch.strFilterParameter = New String() {"OPC Alias", "OPC Server"}
@@ -186,7 +186,7 @@ Public Class OPC_Config
         frmSearch.Timer1.Enabled = True
         frmSearch.ShowDialog()
     End Sub
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex).Item(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
 

@@ -77,7 +77,7 @@ Public Class Other_Config
         AddHandler frmtoolBar.cmdNext.Click, AddressOf Navigation_Click
         AddHandler frmtoolBar.cmdLast.Click, AddressOf Navigation_Click
     End Sub
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles MyBase.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
@@ -86,7 +86,7 @@ Public Class Other_Config
 
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles MyBase.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
 
             If txtSourceAlias.Text.Trim = String.Empty Then
@@ -172,7 +172,7 @@ Public Class Other_Config
             MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles MyBase.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         Try
             If txtRecordId.Text.Trim = String.Empty Then
                 MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
@@ -195,7 +195,7 @@ Public Class Other_Config
 
         End Try
     End Sub
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles MyBase.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim Search_Form1 = New Search_Form
         Search_Form1.strFilterParameter = New String() {"Source Alias", "File Path"}
@@ -216,7 +216,7 @@ Public Class Other_Config
         Search_Form1.Timer1.Enabled = True
         Search_Form1.ShowDialog()
     End Sub
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles MyBase.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         ' Column 0 of the toolbar's data set holds the record id, and lngRecordIndex must point to
         ' an existing row.
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex)(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)

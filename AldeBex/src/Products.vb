@@ -30,7 +30,7 @@ Public Class Products
         AddHandler frmtoolBar.cmdLast.Click, AddressOf Navigation_Click
     End Sub
 
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
@@ -44,7 +44,7 @@ Public Class Products
         End If
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             If txtName.Text.Trim() = String.Empty Then
                 MsgBox("PLEASE ENTER PRODUCT NAME", MsgBoxStyle.Information)
@@ -111,7 +111,7 @@ Public Class Products
         End Try
     End Sub
 
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         Try
             If txtRecordId.Text.Trim = String.Empty Then
                 MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
@@ -149,7 +149,7 @@ Public Class Products
         End Try
     End Sub
 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = vbNo Then
             Exit Sub
         End If
@@ -172,7 +172,7 @@ Public Class Products
         objSearchForm.ShowDialog()
     End Sub
 
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex)(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
 

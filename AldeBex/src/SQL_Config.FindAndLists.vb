@@ -17,7 +17,7 @@ Partial Public Class SQL_Config
     ''' Deletes the current source only after two reference checks pass, then resets the form to add
     ''' mode whatever the outcome.
     ''' </summary>
-    Private Sub cmdDelete_Click(sender As Object, e As System.EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As System.EventArgs)
 
         If txtRecordId.Text.Trim = String.Empty Then
             MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information, Nothing)
@@ -67,7 +67,7 @@ Partial Public Class SQL_Config
         frmtoolBar.SaveValidate()
         modFunctions.ClearControls(Me)
     End Sub
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo, Nothing) = vbNo Then Exit Sub
         Dim myForm As New Search_Form
         ' Filter captions and filter columns are matched by position, so both arrays must keep the
@@ -86,7 +86,7 @@ Partial Public Class SQL_Config
         myForm.Timer1.Enabled = True
         myForm.ShowDialog()
     End Sub
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         ' Column 0 of the toolbar's current row holds the SourceId that gets reloaded.
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex)(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
@@ -327,7 +327,8 @@ Partial Public Class SQL_Config
         strQuery2 = "Update Source_Config Set SourceAuthentication='" & IIf(cmbAuthentication.SelectedIndex = 0, "W", "S") & "'," & _
                                                                     " SourceServer='" & cmbSQLServer.Text.Trim.Replace("'", "''") & "',SourceDataBase='" & cmbDatabase.Text.Replace("'", "''") & _
                                                                     "',SourceUserName='" & txtSQLUserName.Text.Replace("'", "''") & "',SourcePassword ='" & txtSQLPassword.Text.Replace("'", "''") & "'," & _
-                                                                    " SourceAlias= '" & txtSQLAlias.Text.Trim.Replace("'", "''") & "', SourcePort = '" & txtPort.Text.Trim.Replace("'", "''") & "'"
+                                                                    " SourceAlias= '" & txtSQLAlias.Text.Trim.Replace("'", "''") & "', SourcePort = '" & txtPort.Text.Trim.Replace("'", "''") & "'" & _
+                                                                    " Where SourceId = " & Val(txtRecordId.Text.Trim())
 
         ' The message is shown only when the helper returns 1.
         If UpdateSQLLiteTabelQuery(strQuery2, strConfigDBName, True) = 1 Then

@@ -59,7 +59,7 @@ Partial Public Class SQL_Config
         End If
     End Sub
 
-    Private Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()

@@ -8,7 +8,7 @@ Imports AldeBex_Class.modDeclaration
 Partial Public Class SQL_Config
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
 
         Try
 

@@ -102,14 +102,14 @@ Public Class Tag_Config_Manage
         End Try
 
     End Sub
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         frmtoolBar.strMode = "A"
         frmtoolBar.SaveValidate()
         cmbSourceType.Focus()
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         If CheckValidation() = False Then
             Exit Sub
         End If
@@ -196,7 +196,7 @@ Public Class Tag_Config_Manage
         End If
 
     End Sub
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         If txtRecordId.Text.Trim = String.Empty Then
             MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
             Exit Sub
@@ -235,7 +235,7 @@ Public Class Tag_Config_Manage
         txtTagName.Focus()
     End Sub
 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -293,7 +293,7 @@ Public Class Tag_Config_Manage
         frmtoolBar.EditOperation()
 
     End Sub
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         DisplayOperation(CLng(frmtoolBar.myDataSet.Tables(0).Rows(CInt(frmtoolBar.lngRecordIndex))(0)), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
     Private Function CheckValidation() As Boolean

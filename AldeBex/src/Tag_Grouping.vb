@@ -69,7 +69,7 @@ Public Class Tag_Grouping
     End Sub
 
 
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
 
         Dim lstTags As ListBox = Nothing
@@ -84,7 +84,7 @@ Public Class Tag_Grouping
         cmbSource.Focus()
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         If CheckValidation() = False Then Exit Sub
 
         Dim lngUnitId As Long = 0
@@ -147,7 +147,7 @@ Public Class Tag_Grouping
         End If
 
     End Sub
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         If txtRecordId.Text.Trim = String.Empty Then
             MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
             Exit Sub
@@ -165,7 +165,7 @@ Public Class Tag_Grouping
         frmtoolBar.SaveValidate()
         ClearControls(Me)
     End Sub
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim fSearch As New Search_Form
 
@@ -185,7 +185,7 @@ FROM Tag_Grouping TG INNER JOIN Source_Config SC ON SC.SourceId=TG.SourceId LEFT
         fSearch.Timer1.Enabled = True
         fSearch.ShowDialog()
     End Sub
-    Private Sub cmdRefresh_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdRefresh_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         Dim lstTags As ListBox = Nothing
         lstTags = frmTagSelection.Controls.Find("lstTags", True)(0)
@@ -239,7 +239,7 @@ FROM Tag_Grouping TG INNER JOIN Source_Config SC ON SC.SourceId=TG.SourceId LEFT
         frmtoolBar.lngRecordIndex = RecordIndex
         frmtoolBar.EditOperation()
     End Sub
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         ' Column 0 of each result row is GroupingId, the first column of the search query.
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex).Item(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub

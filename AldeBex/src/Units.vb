@@ -32,7 +32,7 @@ Public Class Units
         AddHandler Me.frmtoolBar.cmdLast.Click, AddressOf Navigation_Click
     End Sub
 
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         Me.frmtoolBar.strMode = "A"
         Me.frmtoolBar.SaveValidate()
@@ -48,7 +48,7 @@ Public Class Units
         End If
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             ' Sr. No, name and code are required and are checked in that order. The description
             ' may be empty.
@@ -125,7 +125,7 @@ Public Class Units
         End Try
     End Sub
 
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         Try
             If txtRecordId.Text.Trim = String.Empty Then
                 MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
@@ -168,7 +168,7 @@ Public Class Units
     End Sub
 
     '   #########################################           FIND SUB            ############################################################################ 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
         Dim FindDialogBox As New Search_Form()
         FindDialogBox.strFilterParameter = {"Name", "Code"}
@@ -217,7 +217,7 @@ Public Class Units
     End Sub
 
     '   #########################################           NAVIGATION BUTTONS CODE         ############################################################################ 
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         ' Item(0) of a row in the toolbar's dataset is UnitID, because it is the first column of
         ' the search query.
         DisplayOperation(Me.frmtoolBar.myDataSet.Tables(0).Rows(Me.frmtoolBar.lngRecordIndex).Item(0), Me.frmtoolBar.myDataSet, Me.frmtoolBar.lngRecordIndex)

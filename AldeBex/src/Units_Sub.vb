@@ -41,7 +41,7 @@ Public Class Units_Sub
         cmbUnitGroup.SelectedIndex = 0
     End Sub
 
-    Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdAdd_Click(sender As Object, e As EventArgs)
         ClearControls(Me)
         cmbUnitGroup.SelectedIndex = 0
         frmtoolBar.strMode = "A"
@@ -60,7 +60,7 @@ Public Class Units_Sub
         End If
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdSave_Click(sender As Object, e As EventArgs)
         Try
             If Not cmbUnitGroup.SelectedIndex > 0 Then
                 MsgBox("PLEASE SELECT " & strMenuName.ToUpper & " FROM LIST", MsgBoxStyle.Information)
@@ -143,7 +143,7 @@ Public Class Units_Sub
 
     End Sub
 
-    Private Sub cmdDelete_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdDelete_Click(sender As Object, e As EventArgs)
         Try
             If txtRecordId.Text.Trim = String.Empty Then
                 MsgBox("SELECT RECORD TO DELETE", MsgBoxStyle.Information)
@@ -182,7 +182,7 @@ Public Class Units_Sub
 
     End Sub
 
-    Private Sub cmdFind_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub cmdFind_Click(sender As Object, e As EventArgs)
         If MsgBox("ARE YOU SURE YOU WANT TO CHANGE TO FIND RECORDS MODE ", MsgBoxStyle.YesNo) = MsgBoxResult.No Then
             Exit Sub
         End If
@@ -228,7 +228,7 @@ Public Class Units_Sub
 
     End Sub
 
-    Private Sub Navigation_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub Navigation_Click(sender As Object, e As EventArgs)
         DisplayOperation(frmtoolBar.myDataSet.Tables(0).Rows(frmtoolBar.lngRecordIndex).Item(0), frmtoolBar.myDataSet, frmtoolBar.lngRecordIndex)
     End Sub
 End Class

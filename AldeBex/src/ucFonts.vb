@@ -53,10 +53,10 @@ Public Class ucFonts
     End Sub
 
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
-        ' When a target text box is set, Save only fills in the default font and hides the panel.
-        ' Nothing is written to the database.
+        ' When a target text box is set, Save only fills it with the chosen font and colours, as
+        ' stored below, and hides the panel. Nothing is written to the database.
         If txtFontText IsNot Nothing Then
-            txtFontText.Text = "Arial,10"
+            txtFontText.Text = txtFonts.Text & "|" & cmbFontColors.Text & "|" & cmbBgColor.Text
             Me.Visible = False
             Exit Sub
         End If

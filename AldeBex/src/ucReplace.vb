@@ -19,11 +19,11 @@ Public Class ucReplace
             ' Scanning stops at the first row whose first cell was never set, such as the new-row
             ' placeholder, so later rows are not saved.
             If grdReplace.Rows(i).Cells(0).Value Is Nothing Then Exit For
-            ' An empty first cell clears strStore, so the text box is then set to empty.
+            ' An empty first cell leaves the text box unchanged and the panel open.
             If grdReplace.Rows(i).Cells(0).Value = String.Empty Then
                 MsgBox("PLEASE ENTER TEXT WHICH NEEDS TO BE REPLACED", MsgBoxStyle.Information)
                 strStore = String.Empty
-                Exit For
+                Exit Sub
             End If
             ' Rows with no replacement text are left out.
             If grdReplace.Rows(i).Cells(0).Value <> String.Empty And grdReplace.Rows(i).Cells(1).Value <> String.Empty Then

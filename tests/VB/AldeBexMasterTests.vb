@@ -117,4 +117,19 @@ Public Class AldeBexMasterTests
         AldeBexUi.ToolBar(frmShifts).cmdDelete.PerformClick()
         Assert.Equal(0, AldeBexUi.Query("Select ShiftId From Shifts").Rows.Count)
     End Sub
+    <Fact>
+    Public Sub RecordScreens_AClickOnTheFormItselfRunsNoToolbarAction()
+        AldeBexUi.Prepare()
+        AldeBexUi.Login()
+        For Each strCommand As String In {"Units", "Units_Sub", "Products", "Esignature_Comment", "OPC_Config", "CSV_Config", "Other_Config", "SQL_Config", "Tag_Config_Manage", "Tag_Grouping"}
+            Dim frmForm As Form = AldeBexUi.OpenMenu(strCommand)
+            AldeBexUi.Messages.Clear()
+            AldeBexUi.OnFormType = GetType(AldeBex.Search_Form)
+            AldeBexUi.OnForm = Sub(frmSearch) AldeBexUi.Messages.Add("Search_Form")
+            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmForm, {EventArgs.Empty})
+            AldeBexUi.Pump()
+            Assert.True(AldeBexUi.Messages.Count = 0, strCommand & ": " & String.Join(" / ", AldeBexUi.Messages))
+            frmForm.Close()
+        Next
+    End Sub
 End Class
