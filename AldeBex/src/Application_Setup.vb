@@ -61,7 +61,8 @@ Public Class Application_Setup
         ' Audit rows are written only when the update reports 1. Each field is compared with
         ' MyDisplayDataTable, which holds the values from the last load. An unchanged field writes
         ' no audit row.
-        If UpdateSQLLiteTabelQuery(SqlString, strConfigDBName, True) = 1 Then
+        Dim intUpdated As Integer = UpdateSQLLiteTabelQuery(SqlString, strConfigDBName, True)
+        If intUpdated = 1 Then
 
             'AUDIT TRAIl UPDATE
 
@@ -116,7 +117,7 @@ Public Class Application_Setup
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information)
             End Try
-        Else
+        ElseIf intUpdated = 1 Then
             MsgBox("RECORD UPDATED SUCESSFULLY", MsgBoxStyle.Information)
 
         End If

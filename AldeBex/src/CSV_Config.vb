@@ -489,14 +489,17 @@ Public Class CSV_Config
         If txtFileFolderpath.Text.Trim = String.Empty And txtRecordId.Text = String.Empty Then
             MsgBox("PLEASE SELECT FILE PATH", vbInformation)
             cmdFilePath.Focus()
+            Exit Function
         End If
         If txtSperator.Text = String.Empty Then
             MsgBox("PLEASE ENTER SPERATOR", vbInformation)
             txtSperator.Focus()
+            Exit Function
         End If
         If grdCSVStructure.ColumnCount = 0 Then
             MsgBox("CSV FILE STRUCTURE IS MISSING. PLEASE CLICK PROCESS FILE", vbInformation)
             cmdProcessFile.Focus()
+            Exit Function
         End If
 
         If txtSQLAlias.Text.Trim = String.Empty Then

@@ -395,27 +395,26 @@ Partial Public Class Report_Config
         End If
         If MsgBox("ARE YOU SURE YOU WANT To TOGGLE PLACEMENT FLOW", vbYesNo, strApplicationName) = vbNo Then Exit Sub
         strQuery = "UPDATE Reports Set "
-        ' The tab index selects both the Reports column and the panel, following the seven-tab
-        ' order PH to PF.
-        If tbReport.SelectedIndex = 0 Then
+        ' The selected tab's section code selects both the Reports column and the panel.
+        If GetReportSection() = "PH" Then
             strQuery += " PHControlFlow="
             objFlowLayout = flpPH
-        ElseIf tbReport.SelectedIndex = 1 Then
+        ElseIf GetReportSection() = "PHL" Then
             strQuery += " PHLControlFlow="
             objFlowLayout = flpPHL
-        ElseIf tbReport.SelectedIndex = 2 Then
+        ElseIf GetReportSection() = "PHR" Then
             strQuery += " PHRControlFlow="
             objFlowLayout = flpPHR
-        ElseIf tbReport.SelectedIndex = 3 Then
+        ElseIf GetReportSection() = "RH" Then
             strQuery += " RHControlFlow="
             objFlowLayout = flpRH
-        ElseIf tbReport.SelectedIndex = 4 Then
+        ElseIf GetReportSection() = "DS" Then
             strQuery += " DSControlFlow="
             objFlowLayout = flpDS
-        ElseIf tbReport.SelectedIndex = 5 Then
+        ElseIf GetReportSection() = "RF" Then
             strQuery += " RFControlFlow="
             objFlowLayout = flpRF
-        ElseIf tbReport.SelectedIndex = 6 Then
+        ElseIf GetReportSection() = "PF" Then
             strQuery += " PFControlFlow="
             objFlowLayout = flpPF
         End If

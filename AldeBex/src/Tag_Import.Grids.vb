@@ -438,8 +438,9 @@ Partial Public Class Tag_Import
                                          MyErrorDataTable.AcceptChanges()
                                      Else
                                          ' An empty but non-null error table is the only case
-                                         ' reported as success.
+                                         ' reported as success, and the only one written to the audit trail.
                                          MsgBox("DATA IMPORTED SUCCESSFULLY", MsgBoxStyle.Information)
+                                         Call modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, cmbAction.Text, "", ReplaceStr1(cmbSource.Text.Trim) & " Import Data Successfully", String.Empty)
                                      End If
                                  Else
                                      ' A null table means nothing was produced, so the grid is

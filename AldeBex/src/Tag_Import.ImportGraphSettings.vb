@@ -94,6 +94,8 @@ Partial Public Class Tag_Import
                         lngTagConfigId = MyTempDataTable.Rows(0)("TagConfigId")
                     Catch ex As Exception
                         MyTempDataTable = Nothing
+                        MyExcelDataTable.Rows(i)("ImportError") = "Invalid Tag Path"
+                        MyErrorDataTable.ImportRow(MyExcelDataTable.Rows(i))
                     End Try
                     If MyTempDataTable Is Nothing Then Continue For
                     If MyTempDataTable.Rows.Count = 0 Then Continue For

@@ -128,8 +128,6 @@ Partial Public Class Tag_Import
             strAction = cmbAction.SelectedIndex.ToString
             strExcelFilePath = txtExcelFilePath.Text
             BackgroundWorker1.RunWorkerAsync()
-            ' Logged as soon as the worker starts, before its outcome is known.
-            Call modProjectFuntion.UpdateUserAuditTrail(intUserId, strLoginName, strUserName, cmbAction.Text, "", ReplaceStr1(cmbSource.Text.Trim) & " Import Data Successfully", String.Empty)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information)
             cmdProcessFile.Enabled = True

@@ -23,6 +23,9 @@ Public Class AldeBexSetupTests
         frmSetup.txtCompanyName.Text = "Acme Pharma"
         frmSetup.cmdUpdate.PerformClick()
         Assert.Equal("Acme Pharma", AldeBexUi.Query("Select CompanyName From ApplicationSetup").Rows(0)(0))
+        AldeBexUi.Query("Create Trigger tgLocked Before Update On ApplicationSetup Begin Select Raise(Abort, 'locked'); End")
+        frmSetup.cmdUpdate.PerformClick()
+        Assert.Equal(1, AldeBexUi.Messages.Where(Function(m) m = "RECORD UPDATED SUCESSFULLY").Count)
         Dim strImage As String = Path.Combine(Path.GetTempPath(), "logo_" & Guid.NewGuid.ToString("N") & ".png")
         Using bmpLogo As New Drawing.Bitmap(400, 100)
             bmpLogo.Save(strImage, Drawing.Imaging.ImageFormat.Png)

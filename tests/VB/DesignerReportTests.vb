@@ -224,6 +224,19 @@ Public Class DesignerReportTests
         Assert.Equal("H", AldeBexUi.Query("Select RHControlFlow From Reports Where ReportId=" & lngReportId).Rows(0)(0))
         Assert.Equal(FlowDirection.LeftToRight, frmConfig.flpRH.FlowDirection)
         frmConfig.Close()
+        ' Application type 2 drops the three page header tabs, so its first tab is the Report Header.
+        AldeBex.modFunctions.intApplicationType = AldeBex.modDeclaration.enmApplicationType.Web_Report_Applicaiton
+        Try
+            frmConfig = OpenDesigner()
+            lngReportId = DesignerDesign.NewReport(frmConfig, "DL", "Web Flow")
+            frmConfig.tbReport.SelectedIndex = 0
+            frmConfig.mnuHorizontal.PerformClick()
+            AldeBexUi.Pump()
+            Assert.Equal("H", AldeBexUi.Query("Select RHControlFlow From Reports Where ReportId=" & lngReportId).Rows(0)(0))
+            frmConfig.Close()
+        Finally
+            AldeBex.modFunctions.intApplicationType = AldeBex.modDeclaration.enmApplicationType.Development_Tool
+        End Try
     End Sub
 
     <Fact>

@@ -253,6 +253,10 @@ Public Class SourcesTests
         frmCSV.cmbPollSchedule.SelectedItem = "5"
         frmCSV.txtFileFolderpath.Text = Path.GetTempPath()
         frmCSV.cmdAddrecords.PerformClick()
+        frmCSV.txtSperator.Text = ""
+        Save(frmCSV)
+        Assert.Equal(0, AldeBexUi.Query("Select * From Source_Config Where SourceAlias='Sources CSV'").Rows.Count)
+        frmCSV.txtSperator.Text = ","
         Save(frmCSV)
         Dim strId As String = AldeBexUi.Query("Select SourceId From Source_Config Where SourceAlias='Sources CSV' And SourceType='SQL_CSV' And SourceDataBase='iRAS_CSV_'||SourceId And DateTimeCol='LogDate'").Rows(0)(0).ToString
         Assert.Equal(Path.GetTempPath(), AldeBexUi.Query("Select FilePath From Source_Config_Files Where SourceId=" & strId).Rows(0)(0))
