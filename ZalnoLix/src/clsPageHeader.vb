@@ -184,9 +184,8 @@ Public Class clsPageHeader
                     MyLeftTagDataTable(i) = objclsCreateReport.TableDataTable(MyLeft_Tables.Rows(i)("TableId"), MyLeft_Tables.Rows(i)("TableType"))
                     ' IndentationLeft is kept as the widest CellWidth among the left panel tables
                     ' and is only ever raised here. If a table has no cells, Compute gives DBNull,
-                    ' CInt throws, and the outer Catch skips the rest of the setup, including the
-                    ' right panel.
-                    IndentationLeftRightValue = CInt(MyReports_Tables_Cells.Compute("Max(CellWidth)", "TableId=" & MyLeft_Tables.Rows(i)("TableId")).ToString)
+                    ' which Val reads as 0.
+                    IndentationLeftRightValue = Val(MyReports_Tables_Cells.Compute("Max(CellWidth)", "TableId=" & MyLeft_Tables.Rows(i)("TableId")).ToString)
                     If IndentationLeftRightValue > IndentationLeft Then
                         IndentationLeft = IndentationLeftRightValue
                     End If
@@ -202,7 +201,7 @@ Public Class clsPageHeader
                     MyRightFormulaDataTable(i) = objclsCreateReport.TableDataTable(MyRight_Tables.Rows(i)("TableId"), "Formula")
                     MyRightTagDataTable(i) = objclsCreateReport.TableDataTable(MyRight_Tables.Rows(i)("TableId"), MyRight_Tables.Rows(i)("TableType"))
                     ' Same rule as the left panel, applied to IndentationRight.
-                    IndentationLeftRightValue = CInt(MyReports_Tables_Cells.Compute("Max(CellWidth)", "TableId=" & MyRight_Tables.Rows(i)("TableId")).ToString)
+                    IndentationLeftRightValue = Val(MyReports_Tables_Cells.Compute("Max(CellWidth)", "TableId=" & MyRight_Tables.Rows(i)("TableId")).ToString)
                     If IndentationLeftRightValue > IndentationRight Then
                         IndentationRight = IndentationLeftRightValue
                     End If
@@ -212,17 +211,17 @@ Public Class clsPageHeader
         Catch ex As Exception
 
         End Try
-        ' The application folder is tried first, then the web root through HttpContext. If neither
-        ' file exists, the logo is left unchanged.
+        ' The application folder is tried first, then the web root through HttpContext when there
+        ' is one. If neither file exists, the logo is left unchanged.
         If File.Exists(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_R.jpg") Then
             imgLogoRight = iTextSharp.text.Image.GetInstance(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_R.jpg")
-        ElseIf File.Exists(Current.Server.MapPath("~\Logo\Logo_R.jpg")) Then
+        ElseIf Current IsNot Nothing AndAlso File.Exists(Current.Server.MapPath("~\Logo\Logo_R.jpg")) Then
             imgLogoRight = iTextSharp.text.Image.GetInstance(Current.Server.MapPath("~\Logo\Logo_R.jpg"))
         End If
 
         If File.Exists(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_L.jpg") Then
             imgLogoLeft = iTextSharp.text.Image.GetInstance(System.Windows.Forms.Application.StartupPath & "\Logo\Logo_L.jpg")
-        ElseIf File.Exists(Current.Server.MapPath("~\Logo\Logo_L.jpg")) Then
+        ElseIf Current IsNot Nothing AndAlso File.Exists(Current.Server.MapPath("~\Logo\Logo_L.jpg")) Then
             imgLogoLeft = iTextSharp.text.Image.GetInstance(Current.Server.MapPath("~\Logo\Logo_L.jpg"))
         End If
 

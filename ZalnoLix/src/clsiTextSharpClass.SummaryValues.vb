@@ -137,6 +137,7 @@ Partial Public Class clsiTextSharpClass
                     End If
                 Catch ex As Exception
                     strTempString2 = Nothing
+                    strTempString = ex.Message
                 End Try
 
                 Try

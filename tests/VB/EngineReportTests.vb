@@ -138,6 +138,26 @@ Public Class EngineReportTests
     End Sub
 
     <Fact>
+    Public Sub PageHeader_DrawsTheRightPanelAfterALeftPanelTableWithoutCells()
+        ' Rows 1 and 2 move to a first left panel table (PHL) and a right panel table (PHR); a second PHL table gets no cells.
+        Dim lngReportId As Long = DefineReport("PDF", Nothing, "'STD', 1, 1, NULL, 0, 1", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Plant", ""},
+            New Object() {1, 0, Control_Type.TextLabel, "Line 1", ""}, New Object() {2, 0, Control_Type.TextLabel, "Shift A", ""}})
+        Dim drBody As DataRow = modDeclaration.Reports_Tables_DT.Rows(0)
+        For Each strSection As String In {"PHL", "PHL", "PHR"}
+            Dim drPanel As DataRow = modDeclaration.Reports_Tables_DT.Rows.Add(drBody.ItemArray)
+            drPanel("ReportSection") = strSection
+            drPanel("TableSrNo") = modDeclaration.Reports_Tables_DT.Rows.Count - 1
+            drPanel("TableId") = drBody("TableId") + modDeclaration.Reports_Tables_DT.Rows.Count - 1
+        Next
+        Dim drCells As DataRow() = modDeclaration.Reports_Tables_Cells_DT.Select("RowNo>0", "RowNo")
+        drCells(0)("TableId") = drBody("TableId") + 1 : drCells(0)("RowNo") = 0
+        drCells(1)("TableId") = drBody("TableId") + 3 : drCells(1)("RowNo") = 0
+        Dim strPage As String = PageText(lngReportId)
+        Assert.Contains("(Line 1)", strPage)
+        Assert.Contains("(Shift A)", strPage)
+    End Sub
+
+    <Fact>
     Public Sub CreateReport_KeepsTheCellsOfADatePivotWithFewerRowsThanDates()
         ' Three date columns, two data rows: the third column is left blank and the Pressure row still prints.
         Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'DPT', 2, 2, NULL, 0, 3", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""},
