@@ -334,8 +334,9 @@ Public Class clsPageHeader
             For i As Integer = MyFooterReports_Tables.Rows.Count - 1 To 0 Step -1
                 FooterTable = objItextSharp.CreateTable(i, MyFooterTagDataTable(i))
                 If i = MyFooterReports_Tables.Rows.Count - 1 Then
-                    ' Example: GetBottom(30) = 30, SpacingAfter 10 and table height 40 give y =
-                    ' 40. The next table then goes at 40 + 40 + 10 - 5 = 85.
+                    ' TableYPosition is the table's bottom edge. Example: GetBottom(30) = 30,
+                    ' SpacingAfter 10 and table height 40 give a bottom at 40, so the table is
+                    ' written from its top at 80. The next table's bottom is 40 + 40 + 10 - 5 = 85.
                     TableYPosition = document.PageSize.GetBottom(30) + MyFooterReports_Tables.Rows(i)("SpacingAfter")
                     YPosition_Temp = TableYPosition + FooterTable.TotalHeight + MyFooterReports_Tables.Rows(i)("SpacingAfter")
                 Else
@@ -343,7 +344,7 @@ Public Class clsPageHeader
                     YPosition_Temp = TableYPosition + FooterTable.TotalHeight + MyFooterReports_Tables.Rows(i)("SpacingAfter")
                 End If
                 FooterTable.TotalWidth = document.PageSize.Width - document.LeftMargin - document.RightMargin
-                FooterTable.WriteSelectedRows(0, -1, document.LeftMargin, TableYPosition, writer.DirectContent)
+                FooterTable.WriteSelectedRows(0, -1, document.LeftMargin, TableYPosition + FooterTable.TotalHeight, writer.DirectContent)
             Next
         End If
 

@@ -158,6 +158,20 @@ Public Class EngineReportTests
     End Sub
 
     <Fact>
+    Public Sub PageFooter_DrawsItsTableAboveTheBottomEdge()
+        ' Row 1 moves to a page footer (PF) table; its lower line of text must lie above y = 30.
+        Dim lngReportId As Long = DefineReport("PDF", Nothing, "'STD', 1, 1, NULL, 0, 1", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Plant", ""},
+            New Object() {1, 0, Control_Type.TextLabel, "Signed", ""}, New Object() {2, 0, Control_Type.TextLabel, "Checked", ""}})
+        Dim drFooter As DataRow = modDeclaration.Reports_Tables_DT.Rows.Add(modDeclaration.Reports_Tables_DT.Rows(0).ItemArray)
+        drFooter("ReportSection") = "PF" : drFooter("TableSrNo") = 2 : drFooter("TableId") = drFooter("TableId") + 1 : drFooter("SpacingAfter") = 0
+        For Each drCell As DataRow In modDeclaration.Reports_Tables_Cells_DT.Select("RowNo>0")
+            drCell("TableId") = drFooter("TableId") : drCell("RowNo") -= 1
+        Next
+        Dim objLine As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(PageText(lngReportId), "(-?[\d.]+) Tm[^(]*\(Checked\)")
+        Assert.True(Double.Parse(objLine.Groups(1).Value, Globalization.CultureInfo.InvariantCulture) >= 30, objLine.Value)
+    End Sub
+
+    <Fact>
     Public Sub CreateReport_KeepsTheCellsOfADatePivotWithFewerRowsThanDates()
         ' Three date columns, two data rows: the third column is left blank and the Pressure row still prints.
         Dim strPage As String = PageText(DefineReport("PDF", Nothing, "'DPT', 2, 2, NULL, 0, 3", New Object()() {New Object() {0, 0, Control_Type.TextLabel, "Temperature", ""},
