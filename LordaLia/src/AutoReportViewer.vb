@@ -104,9 +104,9 @@ Public Class AutoReportViewer
         tmpTbl = New DataTable
         tmpTbl.Columns.Add("FileName")
         tmpTbl.Columns.Add("FilePath")
-        ' A node whose text is three characters long takes the Else branch. That branch lists the
-        ' files one level down, in each subfolder, instead of the node's own files.
-        If Not tvFilePath.SelectedNode.Text.Length = 3 Then
+        ' A root whose text is three characters long (a drive such as "D:\") takes the Else branch.
+        ' That branch lists the files one level down, in each subfolder, instead of the node's own files.
+        If Not (tvFilePath.SelectedNode.Level = 0 And tvFilePath.SelectedNode.Text.Length = 3) Then
             Dim ReportFiles() As String = IO.Directory.GetFiles(tvFilePath.SelectedNode.FullPath)
             Dim strExtn As String = ".pdf"
             If ReportFiles.Length = 0 Then

@@ -270,6 +270,14 @@ Public Class LordaLiaToolsTests
         frmViewer.btnDelete.PerformClick()
         Assert.Equal({"Log_02012024.pdf"}, Directory.GetFiles(strUnitFolder).Select(Function(f) Path.GetFileName(f)).ToArray)
         Assert.Equal(1, frmViewer.dgvFileDtl.Rows.Count)
+
+        ' A folder with a three-character name lists its own files.
+        Directory.CreateDirectory(Path.Combine(strUnitFolder, "Jan"))
+        File.WriteAllText(Path.Combine(strUnitFolder, "Jan", "Log_04012024.pdf"), "%PDF")
+        objNode.Nodes(0).Nodes(0).Expand()
+        frmViewer.tvFilePath.SelectedNode = objNode.Nodes(0).Nodes(0).Nodes(0)
+        frmViewer.btnView.PerformClick()
+        Assert.Equal(1, frmViewer.dgvFileDtl.Rows.Count)
         frmViewer.Hide()
         frmViewer.Dispose()
     End Sub
