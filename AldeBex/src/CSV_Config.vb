@@ -249,6 +249,7 @@ Public Class CSV_Config
 
                 End If
             End If
+            DisplayPleaseWaitControl(frmWait, False)
             frmtoolBar.SaveValidate()
             If frmtoolBar.strMode = "A" Then
                 ClearControls(Me)
@@ -256,6 +257,7 @@ Public Class CSV_Config
                 txtSQLAlias.Focus()
             End If
         Catch ex As Exception
+            DisplayPleaseWaitControl(frmWait, False)
             MsgBox(ex.Message, vbInformation)
         End Try
     End Sub
@@ -747,6 +749,7 @@ Public Class CSV_Config
         Try
             cmdDB.Connection.Open() : cmdDB.ExecuteNonQuery() : cmdDB.Connection.Close()
         Catch ex As Exception
+            cmdDB.Connection.Close()
         End Try
 
         'CREATE TABLE
@@ -768,7 +771,7 @@ Public Class CSV_Config
             cmdDB = New SqlCommand(strQuery, connection2)
             cmdDB.Connection.Open() : cmdDB.ExecuteNonQuery() : cmdDB.Connection.Close()
         Catch
-
+            cmdDB.Connection.Close()
         End Try
     End Sub
     Private Sub GetSQLConnectionString(strDataBaseName As String)
@@ -788,7 +791,7 @@ Public Class CSV_Config
             strQuery = "SELECT * FROM Source_Config_Files SCF left outer join Units U ON SCF.UnitId=U.UnitId WHERE SCF.SourceId=" & txtRecordId.Text & " AND SCF.UnitId='" & IIf((MyCSVFile_Details.Rows(i)("UnitId") & "" = 0), DBNull.Value, MyCSVFile_Details.Rows(i)("UnitId")) & "'"
             dt = GetSQLiteDataTable(strQuery, strConfigDBName, True, Nothing)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
-                strQuery = "Update Source_Config_Files Set UnitId='" & IIf(MyCSVFile_Details.Rows(i)("UnitId") = 0, DBNull.Value, MyCSVFile_Details.Rows(i)("UnitId")) & "',FilePath = '" & ReplaceStr1(MyCSVFile_Details.Rows(i)("FilePath")) & "', FTP_URL = '" & txtFTPUrl.Text.Replace("'", "''") & "', FTP_UserName = '" & txtFTPUserName.Text.Replace("'", "''") & "', FTP_Password = '" & txtFTPPassword.Text.Replace("'", "''") & "' WHERE SourceId=" & txtRecordId.Text & " AND SourceFileId=" & dt.Rows(0)("SourceFileId")
+                strQuery = "Update Source_Config_Files Set UnitId='" & IIf(MyCSVFile_Details.Rows(i)("UnitId") = 0, DBNull.Value, MyCSVFile_Details.Rows(i)("UnitId")) & "',FilePath = '" & ReplaceStr1(MyCSVFile_Details.Rows(i)("FilePath")) & "', FTP_URL = '" & (MyCSVFile_Details.Rows(i)("FTP_URL") & "").Replace("'", "''") & "', FTP_UserName = '" & (MyCSVFile_Details.Rows(i)("FTP_UserName") & "").Replace("'", "''") & "', FTP_Password = '" & (MyCSVFile_Details.Rows(i)("FTP_Password") & "").Replace("'", "''") & "' WHERE SourceId=" & txtRecordId.Text & " AND SourceFileId=" & dt.Rows(0)("SourceFileId")
                 If UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True) = 0 Then
                     AddCSVFileDetails = False
                 Else
@@ -800,7 +803,7 @@ Public Class CSV_Config
             Else
                 strQuery = "INSERT INTO Source_Config_Files (SourceId, UnitId,FilePath, FTP_URL, FTP_UserName, FTP_Password ) VALUES (" & txtRecordId.Text & "
                 ,'" & IIf((MyCSVFile_Details.Rows(i)("UnitId") = 0), DBNull.Value, MyCSVFile_Details.Rows(i)("UnitId")) & "'
-                ,'" & ReplaceStr1(MyCSVFile_Details.Rows(i)("FilePath")) & "','" & txtFTPUrl.Text.Replace("'", "''") & "','" & txtFTPUserName.Text.Replace("'", "''") & "','" & txtFTPPassword.Text.Replace("'", "''") & "')"
+                ,'" & ReplaceStr1(MyCSVFile_Details.Rows(i)("FilePath")) & "','" & (MyCSVFile_Details.Rows(i)("FTP_URL") & "").Replace("'", "''") & "','" & (MyCSVFile_Details.Rows(i)("FTP_UserName") & "").Replace("'", "''") & "','" & (MyCSVFile_Details.Rows(i)("FTP_Password") & "").Replace("'", "''") & "')"
 
                 If InsertSQLLiteRecordQuery(strQuery, strConfigDBName, True) = 0 Then
                     AddCSVFileDetails = False

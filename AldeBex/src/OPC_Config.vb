@@ -250,8 +250,8 @@ Public Class OPC_Config
             txtOPCServer.Focus()
             Exit Sub
         End If
-        strQuery = "Update Source_Config Set SourceType='" & cmbSourceType.Text & "',SourceServer='" & txtOPCServer.Text.Replace("'", "''") & "'"
-        If UpdateSQLLiteTabelQuery(strQuery, strConfigDBName, True) = 1 Then MsgBox("CONFIGURATION UPDATED SUCESSFULLY", MsgBoxStyle.Information)
+        strQuery = "Update Source_Config Set SourceType='" & cmbSourceType.Text & "',SourceServer='" & txtOPCServer.Text.Replace("'", "''") & "' Where SourceId=@p0"
+        If ExecuteSQLiteQuery(strQuery, Params(Val(txtRecordId.Text))) = 1 Then MsgBox("CONFIGURATION UPDATED SUCESSFULLY", MsgBoxStyle.Information)
     End Sub
     Private Sub cmdConnectivity_Click(sender As Object, e As EventArgs) Handles cmdConnectivity.Click
         If txtOPCServer.Text = String.Empty Then

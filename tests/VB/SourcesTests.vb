@@ -136,6 +136,18 @@ Public Class SourcesTests
     End Sub
 
     <Fact>
+    Public Sub OPCConfig_UpdateChangesOnlyTheShownSource()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Source_Config (SourceType,SourceAlias,SourceServer) Values ('SQL','Plant SQL','127.0.0.1'),('OPC HDA','Plant HDA','opchda://localhost/Old')", "Config_DB.db", False)
+        Dim frmOPC As AldeBex.OPC_Config = AldeBexUi.OpenMenu("OPC_Config")
+        frmOPC.DisplayOperation(AldeBexUi.Query("Select SourceId From Source_Config Where SourceAlias='Plant HDA'").Rows(0)(0), Nothing, 0)
+        frmOPC.txtOPCServer.Text = "opchda://localhost/New"
+        DesignerUi.Raise(frmOPC, "cmdUpdate_Click")
+        Assert.Equal({"Plant SQL|SQL|127.0.0.1", "Plant HDA|OPC HDA|opchda://localhost/New"}, AldeBexUi.Query("Select SourceAlias||'|'||SourceType||'|'||SourceServer From Source_Config Where SourceAlias Like 'Plant%' Order By SourceId").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        frmOPC.Close()
+    End Sub
+
+    <Fact>
     Public Sub ScheduleConfig_SavesTheScheduleDetailsAndTask_AndDeletesThemAgain()
         Start()
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,ReportType,ReportStatus) Values ('Daily Log','DL',0);Insert Into Units (UnitSrno,UnitName,GroupLevel) Values (1,'Line 1',0)", "Config_DB.db", False)
@@ -265,6 +277,32 @@ Public Class SourcesTests
         Assert.EndsWith("DataProcessing.exe", objTask.Definition.Actions(0).Path)
         Assert.Equal(strId, objTask.Definition.Actions(0).Arguments)
         Call New AldeBex.clsScheduleTask().DeleteTask("Sources CSV")
+        frmCSV.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CSVConfig_SavesEachFilePathRowsOwnFTP_AndHidesThePleaseWaitWhenTheSaveFails()
+        Start()
+        ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Units (UnitSrno,UnitName,GroupLevel) Values (1,'Line 1',0),(2,'Line 2',0)", "Config_DB.db", False)
+        Dim strSample As String = Path.Combine(Path.GetTempPath(), "Sources_" & Guid.NewGuid.ToString("N") & ".csv")
+        File.WriteAllLines(strSample, {"LogDate,Temp", "2024-01-05 10:00:00,20.5"})
+        Dim frmCSV As AldeBex.CSV_Config = AldeBexUi.OpenMenu("CSV_Config")
+        frmCSV.txtFilePath.Text = strSample
+        frmCSV.cmdProcessFile.PerformClick()
+        frmCSV.cmbDateTimeCol.SelectedItem = "LogDate"
+        frmCSV.txtSQLAlias.Text = "Sources FTP"
+        frmCSV.cmbSQLServer.Text = "127.0.0.1,1;Connect Timeout=1"
+        frmCSV.txtTimeOffSet.Text = "0"
+        For Each intUnit As Integer In {1, 2}
+            frmCSV.cmbUnit.SelectedIndex = intUnit
+            frmCSV.txtFileFolderpath.Text = "/in" & intUnit & "/"
+            frmCSV.txtFTPUrl.Text = "ftp://plant" & intUnit
+            frmCSV.cmdAddrecords.PerformClick()
+        Next
+        File.Delete(strSample) ' the sample file is gone when the save copies it
+        Save(frmCSV)
+        Assert.Equal({"ftp://plant1", "ftp://plant2"}, AldeBexUi.Query("Select FTP_URL From Source_Config_Files Order By UnitId").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        Assert.False(AldeBex.modFunctions.frmWait.Visible)
         frmCSV.Close()
     End Sub
 
