@@ -66,22 +66,22 @@ Public Class Application_Setup
 
             'AUDIT TRAIl UPDATE
 
-            If txtCompanyName.Text.Trim <> MyDisplayDataTable.Rows(0)("CompanyName") Then
+            If txtCompanyName.Text.Trim <> MyDisplayDataTable.Rows(0)("CompanyName") & "" Then
                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Company Name", MyDisplayDataTable.Rows(0)("CompanyName") & "", txtCompanyName.Text.Trim, String.Empty)
             End If
 
-            If txtApplicationName.Text.Trim <> MyDisplayDataTable.Rows(0)("ApplicationName") Then
+            If txtApplicationName.Text.Trim <> MyDisplayDataTable.Rows(0)("ApplicationName") & "" Then
                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Application Name", MyDisplayDataTable.Rows(0)("ApplicationName") & "", txtApplicationName.Text.Trim, String.Empty)
             End If
 
-            If txtFilePath.Text.Trim <> MyDisplayDataTable.Rows(0)("FilePath") Then
+            If txtFilePath.Text.Trim <> MyDisplayDataTable.Rows(0)("FilePath") & "" Then
                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "File Path", MyDisplayDataTable.Rows(0)("FilePath") & "", txtFilePath.Text.Trim, String.Empty)
             End If
 
             ' Index 0 ("Yes") is stored as "Y" and index 1 ("No") as "N", the same mapping used in
             ' the SQL above.
             Dim strDataCaching As String = If(cmbDataCaching.SelectedIndex = 0, "Y", "N")
-            If strDataCaching <> MyDisplayDataTable.Rows(0)("DataCaching") Then
+            If strDataCaching <> MyDisplayDataTable.Rows(0)("DataCaching") & "" Then
                 UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Data Caching", MyDisplayDataTable.Rows(0)("DataCaching") & "", strDataCaching, String.Empty)
             End If
 

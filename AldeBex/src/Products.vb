@@ -108,6 +108,7 @@ Public Class Products
             End If
             txtName.Focus()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -607,7 +607,7 @@ Public Class TableCellControlProperties
         intRowHeight = 100 / Table.RowCount
 
         For RowLoop = 0 To Table.RowCount - 1
-            objRowStyle = Table.RowStyles.Item(RowLoop)
+            objRowStyle = If(RowLoop < Table.RowStyles.Count, Table.RowStyles.Item(RowLoop), Nothing)
             If objRowStyle Is Nothing Then
                 objRowStyle = New RowStyle
                 objRowStyle.SizeType = SizeType.Absolute

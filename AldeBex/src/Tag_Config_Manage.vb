@@ -56,8 +56,11 @@ Public Class Tag_Config_Manage
 
         cmbSourceType.DisplayMember = "Value"
         cmbSourceType.ValueMember = "Key"
-        cmbSourceType.DataSource = New BindingSource(mySourceArray, Nothing)
-        cmbSourceType.SelectedIndex = 0
+        ' With no source configured yet the list stays empty, and Save asks for a source.
+        If mySourceArray.Count > 0 Then
+            cmbSourceType.DataSource = New BindingSource(mySourceArray, Nothing)
+            cmbSourceType.SelectedIndex = 0
+        End If
 
         If Not myDataTable Is Nothing Then
             myDataTable.Dispose()
@@ -162,8 +165,8 @@ Public Class Tag_Config_Manage
                 If cmbSourceType.SelectedValue <> myDataTable.Rows(0)("SourceID") Then
                     UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Source ID", myDataTable.Rows(0)("SourceID") & "", cmbSourceType.SelectedValue, String.Empty)
                 End If
-                If ReplaceStr1(cmbSourceType.Text.Trim) <> myDataTable.Rows(0)("SourceType") Then
-                    UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Source Type", myDataTable.Rows(0)("SourceType") & "", ReplaceStr1(cmbSourceType.Text.Trim), String.Empty)
+                If txtSourceType.Text <> myDataTable.Rows(0)("SourceType") Then
+                    UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Source Type", myDataTable.Rows(0)("SourceType") & "", txtSourceType.Text, String.Empty)
                 End If
                 If cmbReportType.SelectedValue <> myDataTable.Rows(0)("TagGroup") Then
                     UpdateUserAuditTrail(intUserId, strLoginName, strUserName, "Tag Group", myDataTable.Rows(0)("TagGroup") & "", cmbReportType.SelectedValue, String.Empty)

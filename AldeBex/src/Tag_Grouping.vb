@@ -314,7 +314,7 @@ FROM Tag_Grouping TG INNER JOIN Source_Config SC ON SC.SourceId=TG.SourceId LEFT
     End Sub
     Private Sub PopulateSubUnit()
         Try
-            If cmbSubUnit.Items.Count > 0 Then cmbSubUnit.Items.Clear()
+            If cmbSubUnit.Items.Count > 0 Then cmbSubUnit.DataSource = Nothing
             strQuery = "SELECT UnitId,UnitName,UnitCode,UnitDesc FROM Units WHERE UnitGroupId='" & CStr(cmbUnit.SelectedValue & "").Replace("'", "''") & "'"
 
             If ApplicationSetup_DT.Rows(0)("SortRecordBy") = "A" Then

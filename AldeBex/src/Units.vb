@@ -121,7 +121,7 @@ Public Class Units
             End If
             txtSrNo.Focus()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
 

@@ -29,6 +29,9 @@ Public Class AldeBexMasterTests
         ZalnoLix.modSQLite.UpdateSQLLiteTabelQuery("Insert Into Reports (ReportName,UnitId) Values ('Batch','" & lngUnitId & "')", "Config_DB.db", False)
         FindAndShow(frmUnits, "Reactor 1")
         Assert.Equal(lngUnitId.ToString, frmUnits.txtRecordId.Text)
+        frmUnits.txtSrNo.Text = "1A" ' pasted: only typed keys are filtered
+        AldeBexUi.ToolBar(frmUnits).cmdSave.PerformClick()
+        Assert.Contains(AldeBexUi.Messages, Function(m) m.Contains("1A"))
         AldeBexUi.ToolBar(frmUnits).cmdDelete.PerformClick()
         Assert.Contains("RECORD CANNOT BE DELETED AS REFERENCE IN REPORT CONFIGURATION ALREADY EXIST.", AldeBexUi.Messages)
         Assert.Equal(1, AldeBexUi.Query("Select UnitId From Units Where UnitId=" & lngUnitId).Rows.Count)
@@ -67,6 +70,13 @@ Public Class AldeBexMasterTests
         Assert.Equal(1, AldeBexUi.Query("Select ProductId From Products Where ProductName='Aspirin' And UnitIds<>''").Rows.Count)
         FindAndShow(frmProducts, "Aspirin")
         Assert.Equal("ASP", frmProducts.txtCode.Text)
+        ' A save while the database is out of reach ends in a message after the database error.
+        Dim strDBPath As String = ZalnoLix.modDeclaration.strDBPath
+        ZalnoLix.modDeclaration.strDBPath = strDBPath & "Missing" & IO.Path.DirectorySeparatorChar
+        AldeBexUi.Messages.Clear()
+        AldeBexUi.ToolBar(frmProducts).cmdSave.PerformClick()
+        ZalnoLix.modDeclaration.strDBPath = strDBPath
+        Assert.Equal(2, AldeBexUi.Messages.Count)
         AldeBexUi.ToolBar(frmProducts).cmdDelete.PerformClick()
         Assert.Equal(0, AldeBexUi.Query("Select ProductId From Products Where ProductName='Aspirin'").Rows.Count)
     End Sub

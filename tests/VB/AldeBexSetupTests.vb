@@ -26,6 +26,13 @@ Public Class AldeBexSetupTests
         AldeBexUi.Query("Create Trigger tgLocked Before Update On ApplicationSetup Begin Select Raise(Abort, 'locked'); End")
         frmSetup.cmdUpdate.PerformClick()
         Assert.Equal(1, AldeBexUi.Messages.Where(Function(m) m = "RECORD UPDATED SUCESSFULLY").Count)
+        ' A setup row without a file path is saved as well.
+        AldeBexUi.Query("Drop Trigger tgLocked; Update ApplicationSetup Set FilePath=NULL")
+        frmSetup.cmdRefresh.PerformClick()
+        AldeBexUi.Pump()
+        frmSetup.txtFilePath.Text = ".\Reports"
+        frmSetup.cmdUpdate.PerformClick()
+        Assert.Equal(2, AldeBexUi.Messages.Where(Function(m) m = "RECORD UPDATED SUCESSFULLY").Count)
         Dim strImage As String = Path.Combine(Path.GetTempPath(), "logo_" & Guid.NewGuid.ToString("N") & ".png")
         Using bmpLogo As New Drawing.Bitmap(400, 100)
             bmpLogo.Save(strImage, Drawing.Imaging.ImageFormat.Png)

@@ -246,7 +246,7 @@ Public Class DesignerReportTests
         Dim frmConfig As AldeBex.Report_Config = OpenDesigner()
         DesignerDesign.NewReport(frmConfig, "DL", "Types")
         ' Columns first, then the rows each type asks for (data: header rows, summary: header and summary rows, split: sections).
-        DesignerDesign.AddTable(frmConfig, 3, frmConfig.cmdTable, "3", "2")
+        Dim tblStd As TableLayoutPanel = DesignerDesign.AddTable(frmConfig, 3, frmConfig.cmdTable, "3", "2")
         DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdDataTable, "3", "2")
         DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdSummaryTable, "3", "1", "2")
         DesignerDesign.AddTable(frmConfig, 4, frmConfig.cmdMKTTable, "3")
@@ -257,6 +257,16 @@ Public Class DesignerReportTests
         Assert.Equal({"STD RH 2x3 0", "DAT DS 3x3 0", "SUT DS 4x3 2", "MKT DS 2x3 0", "SPT DS 4x3 0", "DPT DS 1x3 0", "EVT DS 2x3 0"}, strTables)
         DesignerDesign.RightClick(frmConfig, tblEvent, 0, 0)
         Assert.Equal("whr_" & tblEvent.Name.Replace("tbl_", ""), DesignerDesign.MenuItem(frmConfig, "Where Condition For Event_Start_Time").Name)
+        ' Rows raised in Table Settings, closed without OK: a control added then still lays out every row.
+        frmConfig.tbReport.SelectedIndex = 3
+        DesignerDesign.RightClick(frmConfig, tblStd, 0, 0)
+        DesignerUi.Answer(Sub(frmProps)
+                              DesignerUi.AllControls(frmProps).OfType(Of PropertyGrid).First.SelectedObject.RowCount += 2
+                              frmProps.Close()
+                          End Sub)
+        frmConfig.mnuTable.PerformClick()
+        DesignerDesign.AddControl(frmConfig, tblStd, 0, 0, Control_Type.TextLabel, "Title")
+        Assert.Equal(tblStd.RowCount, tblStd.RowStyles.Count)
         frmConfig.Close()
     End Sub
 

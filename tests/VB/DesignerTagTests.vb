@@ -70,6 +70,7 @@ Public Class DesignerTagTests
     <Fact>
     Public Sub TagConfigManage_AddsFindsEditsAndDeletesATag()
         AldeBexUi.Prepare()
+        AldeBexUi.Query("Update ApplicationSetup Set AuditLog='Y'")
         AldeBexUi.Login()
         Dim frmTag As AldeBex.Tag_Config_Manage = AldeBexUi.OpenMenu("Tag_Config_Manage")
         Dim ucBar = AldeBexUi.ToolBar(frmTag)
@@ -89,10 +90,16 @@ Public Class DesignerTagTests
         ucBar.cmdSave.PerformClick()
         AldeBexUi.Pump()
         Assert.Equal("TT102", AldeBexUi.Query("Select TagPath From Tag_Configuration Where TagName='Temperature'").Rows(0)(0))
+        Assert.Equal(0, AldeBexUi.Query("Select * From Log_Audit Where Parameter='Source Type'").Rows.Count) ' the source was not changed
         ucBar.cmdDelete.PerformClick()
         AldeBexUi.Pump()
         Assert.Equal(0, AldeBexUi.Query("Select * From Tag_Configuration").Rows.Count)
         frmTag.Close()
+        ' With no source configured yet the screen still opens.
+        AldeBexUi.Query("Delete From Source_Config")
+        AldeBexUi.Messages.Clear()
+        Assert.IsType(Of AldeBex.Tag_Config_Manage)(AldeBexUi.OpenMenu("Tag_Config_Manage"))
+        Assert.Empty(AldeBexUi.Messages)
     End Sub
 
     <Fact>
